@@ -634,4 +634,44 @@ Partial Public Class ComPorts
         Return flagF
     End Function
 
+    ' SCAFFOLD: replaced by the real parser.
+    Friend Function Process_F_Message(ByVal Reply As String) As Boolean
+        Return False
+    End Function
+
+    ' SCAFFOLD: replaced by the real parser.
+    Friend Function Process_E_Message(ByVal Reply As String) As Boolean
+        Return False
+    End Function
+
+    ' SCAFFOLD: replaced by the real parser.
+    Friend Function Process_A_Message(ByVal Reply As String) As Boolean
+        Return False
+    End Function
+
+    ' SCAFFOLD: replaced by the real parser.
+    Friend Function Process_R_Message(ByVal Reply As String) As Boolean
+        Return False
+    End Function
+
+    ' SCAFFOLD: replaced by the real parser.
+    Friend Function Process_DF_Message(ByVal Reply As String) As Boolean
+        Return False
+    End Function
+
+    ' SCAFFOLD: replaced by the real parser.
+    Friend Function Process_PS_Message(ByVal Reply As String) As Boolean
+        Return False
+    End Function
+
+    ' SCAFFOLD: replaced by the real parser.
+    Friend Function Process_FP_Message(ByVal Reply As String) As Boolean
+        Return False
+    End Function
+
+    ' SCAFFOLD: replaced by the real parser.
+    Friend Function Process_READ_Message(ByVal Reply As String) As Boolean
+        Return False
+    End Function
+
 End Class

@@ -1,0 +1,3 @@
+Public Class AnalogOutCalDialog
+
+End Class

@@ -1,0 +1,3 @@
+Public Class EL_FromEE
+
+End Class

@@ -1,0 +1,5 @@
+Partial Class FlowAlarmPanel
+    Inherits TaskPanelBase
+
+
+End Class

@@ -1,0 +1,3 @@
+Public Class Mixture
+
+End Class

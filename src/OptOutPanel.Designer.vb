@@ -1,0 +1,5 @@
+Partial Class OptOutPanel
+    Inherits TaskPanelBase
+
+
+End Class

@@ -1,0 +1,3 @@
+Public Class SetSpanForm
+
+End Class
