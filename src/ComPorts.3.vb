@@ -251,9 +251,6 @@ Partial Public Class ComPorts
                 Case "104"
                     If Len(Reply) > 0 Then
                         allGiDevices(MainForm.CurDevInd).FD_at_STD = Reply
-                        If Not CopyIsUpdated Then
-                            CopyFilePanel.GetInstance.lblDeviceFunction.Text = allGiDevices(MainForm.CurDevInd).FD_at_STD
-                        End If
                         If Not sFlagGasStandardDensity_Updated Then
                             GasTablePanel.GetInstance.lbGasStdDensity.Text = allGiDevices(MainForm.CurDevInd).FD_at_STD
                         End If
@@ -349,9 +346,6 @@ Partial Public Class ComPorts
                 Case "108"
                     If Len(Reply) > 0 Then
                         allGiDevices(MainForm.CurDevInd).GT_CalibrationDate = Reply
-                        If Not CopyIsUpdated Then
-                            CopyFilePanel.GetInstance.lblTPOption.Text = allGiDevices(MainForm.CurDevInd).GT_CalibrationDate
-                        End If
 
                         If Not sFlagGasStandardDensity_Updated Then
                             GasTablePanel.GetInstance.lblDateCalibrated.Text = allGiDevices(MainForm.CurDevInd).GT_CalibrationDate

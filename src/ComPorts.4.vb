@@ -234,7 +234,7 @@ Partial Public Class ComPorts
                                 'report command came from device with index CurDevIndexTmp 
                                 'which  responded on Run All PI update command
                                 If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
-                                    allGiDevices(MainForm.CurDevInd).FlowUnitsConditions = "S"
+                                    allGiDevices(MainForm.CurDevInd).FlowUnitsConditions = "A"
                                     MainForm.ToolStripStatusLabel17.Text = "FC:" + myWord3
                                     MainForm.ToolStripStatusLabel16.Text = "T/P: Yes"
                                     allGiDevices(MainForm.CurDevInd).TPoption = "Y"

@@ -133,7 +133,7 @@ Partial Public Class ComPorts
                     ' The third character of the reply, not the command argument, decides which
                     ' limit is written; the alarm panel is not refreshed here.
                     strLeft = Microsoft.VisualBasic.Left(Reply, 3)
-                    replybuffer = Mid(Reply, colonpos + 1)
+                    replybuffer = Mid(Reply, 4)
                     If strLeft = "TAH" Then
                         allGiDevices(MainForm.CurDevInd).HighTempAlarmLimit = replybuffer
                     ElseIf strLeft = "TAL" Then
@@ -306,7 +306,7 @@ Partial Public Class ComPorts
                     ' The third character of the reply chooses the limit; the pressure panel is
                     ' not refreshed here.
                     strLeft = Microsoft.VisualBasic.Left(Reply, 3)
-                    replybuffer = Mid(Reply, colonpos + 1)
+                    replybuffer = Mid(Reply, 4)
                     If strLeft = "PAH" Then
                         allGiDevices(MainForm.CurDevInd).HighPresAlarmLimit = replybuffer
                     ElseIf strLeft = "PAL" Then

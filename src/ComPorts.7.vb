@@ -421,6 +421,53 @@ Partial Public Class ComPorts
                     'Number of arguments is wrong
                 End If
 
+            Case "2"
+                ' Totalizer #2: "t,2,r" gives the bare total, "t,2,z" gives "TZ", and "t,2,s" and
+                ' every t,2 set give "TS:<E|D>,<start %FS>,<limit>,<direction 0|1>,<PO delay>,
+                ' <AR delay>,<auto reset 0|1>,<locked Y|N>".
+                AllArgReadCondition = 1
+                Select Case myCommandInfo.Arguments(1)
+                    Case "r"
+                        If (Len(Reply) > 0) Then
+                            If Not IsTotal2PanelNull Then Total2Panel.GetInstance.lblToalReading.Text = Reply
+                            i = i + 1
+                        Else
+                            Console.WriteLine("T,2,R reply is empty")
+                        End If
+                    Case "z"
+                        If Reply = "TZ" Then
+                            If Not IsTotal2PanelNull Then Total2Panel.GetInstance.lblToalReading.Text = "0.0"
+                            i = i + 1
+                        Else
+                            Console.WriteLine("Reply is not TZ")
+                        End If
+                    Case Else
+                        Dim Fields() As String = Split(GetReplyData(Reply, "TS"), ",")
+                        If UBound(Fields) = 7 And (Fields(0) = "E" Or Fields(0) = "D") Then
+                            allGiDevices(MainForm.CurDevInd).Total2Mode = Fields(0)
+                            allGiDevices(MainForm.CurDevInd).StartTotal2atFlow = Val(Fields(1))
+                            allGiDevices(MainForm.CurDevInd).Total2VolLimit = Val(Fields(2))
+                            allGiDevices(MainForm.CurDevInd).Total2CountDirection = Fields(3)
+                            allGiDevices(MainForm.CurDevInd).Total2PODelay = Fields(4)
+                            allGiDevices(MainForm.CurDevInd).Total2ARDelay = Fields(5)
+                            allGiDevices(MainForm.CurDevInd).Total2AutoResetMode = (Fields(6) = "1")
+                            allGiDevices(MainForm.CurDevInd).Total2Locked = (Fields(7) = "Y")
+                            If Not IsTotal2PanelNull Then
+                                Total2Panel.GetInstance.RadioButton1.Checked = (Fields(0) = "E")
+                                Total2Panel.GetInstance.RadioButton2.Checked = (Fields(0) = "D")
+                                Total2Panel.GetInstance.txtAlarmHFL.Text = Fields(1)
+                                Total2Panel.GetInstance.txtAlarmLFL.Text = Fields(2)
+                                Total2Panel.GetInstance.cmbFlowAlarmPV.SelectedIndex = CInt(Val(Fields(3)))
+                                Total2Panel.GetInstance.txtPODelay.Text = Fields(4)
+                                Total2Panel.GetInstance.txtARDelay.Text = Fields(5)
+                                Total2Panel.GetInstance.chbARMode.Checked = (Fields(6) = "1")
+                            End If
+                            i = i + 1
+                        Else
+                            Console.WriteLine("T,2 reply is not TS:<mode>,...,<locked>: " & Reply)
+                        End If
+                End Select
+
         End Select
 
         ' Both counts start at zero. A path that sets neither, including an unmatched subcommand,

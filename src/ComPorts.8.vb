@@ -811,6 +811,29 @@ Partial Public Class ComPorts
                     Console.WriteLine("Wrong Number of Arguments for C,C command")
                     Return success
                 End If
+            Case "p", "f", "t", "l"
+                ' CalibrationPanel's parameters: "CP:<power on delay s>", "CF:<full scale L/min>",
+                ' "CT:<calibration timer hours>" (c,t,z answers "CT:0.0") and "CL:<low flow cut off
+                ' %FS>"; a set answers the same shape with the new value.
+                Dim Data As String = GetReplyData(Reply, "C" & UCase(myCommandInfo.Arguments(0)))
+                Dim calPanelNotOpen As Boolean = (CalibrationPanel.panelInstance Is Nothing)
+                If IsNumeric(Data) Then
+                    Select Case myCommandInfo.Arguments(0)
+                        Case "p"
+                            allGiDevices(MainForm.CurDevInd).PowerOnDelay = Data
+                            If Not calPanelNotOpen Then CalibrationPanel.GetInstance.numPUDelay.Value = CDec(Val(Data))
+                        Case "f"
+                            allGiDevices(MainForm.CurDevInd).FullScaleFlow = Data
+                            If Not calPanelNotOpen Then CalibrationPanel.GetInstance.txtFSrange.Text = Data
+                        Case "t"
+                            If Not calPanelNotOpen Then CalibrationPanel.GetInstance.lblCalTimer.Text = Data
+                        Case "l"
+                            allGiDevices(MainForm.CurDevInd).LowFlowCutOff = Data
+                            If Not calPanelNotOpen Then CalibrationPanel.GetInstance.txtLowFlowCO.Text = Data
+                    End Select
+                Else
+                    Console.WriteLine("C reply is not valid: " & Reply)
+                End If
             Case Else
                 ' not valid command
         End Select

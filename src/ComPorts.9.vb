@@ -266,8 +266,8 @@ Partial Public Class ComPorts
         InnerDelimit = ":"
         Dim isOpened As Boolean = False
         Dim isOpened2 As Boolean = False
-        ' isOpened is True when no SEL panel instance exists, and every panel update in this
-        ' function is gated on it.
+        ' isOpened is True when no SEL panel instance exists, and every SEL panel update in this
+        ' function is gated on it; isOpened2 gates the SEM panel mask.
         isOpened = SEL_Panel.panelInstance Is Nothing
         isOpened2 = SEM_Panel.panelInstance Is Nothing
         Dim dataString As String
@@ -344,7 +344,7 @@ Partial Public Class ComPorts
                                 Data = "&H" & dataString
                                 DataF = CInt(Data)
 
-                                If Not isOpened Then
+                                If Not isOpened2 Then
                                     For i As Byte = 0 To 15
                                         SL = 1 << i
                                         Masked = SL And DataF

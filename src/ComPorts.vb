@@ -628,50 +628,582 @@ Partial Public Class ComPorts
                     Process_DL_Message(xr)
                 Case "read"
                     Process_READ_Message(xr)
+                Case "mi"
+                    Process_DI_Message(xr)
+                Case "og"
+                    Process_OG_Message(xr)
+                Case "ng"
+                    Process_NG_Message(xr)
+                Case "l"
+                    Process_L_Message(xr)
+                Case "de"
+                    Process_DE_Message(xr)
+                Case "s"
+                    Process_S_Message(xr)
+                Case "ao"
+                    Process_AO_Message(xr)
+                Case "sc"
+                    Process_SC_Message(xr)
+                Case "ft"
+                    Process_FT_Message(xr)
+                Case "ff"
+                    Process_FF_Message(xr)
+                Case "fd"
+                    Process_FD_Message(xr)
+                Case "p"
+                    Process_P_Message(xr)
                 Case Else
             End Select
         End If
         Return flagF
     End Function
 
-    ' SCAFFOLD: replaced by the real parser.
+    ''' <summary>
+    ''' Returns the text after "Header:" in a reply such as "SCD:20", or "" with a console line when
+    ''' the colon, the header or the data is missing.
+    ''' </summary>
+    Private Function GetReplyData(ByVal Reply As String, ByVal Header As String) As String
+        Dim colonpos As Integer = InStr(Reply, ":")
+        If colonpos > 0 Then
+            If Left(Reply, colonpos - 1) = Header Then
+                If Len(Reply) > colonpos Then Return Mid(Reply, colonpos + 1)
+                Console.WriteLine("Data Field #1 is missing")
+            Else
+                Console.WriteLine("Command is not: " & Header)
+            End If
+        Else
+            Console.WriteLine("Delimiter ':' is missing")
+        End If
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' Parses the reply to F, the flow reading as a bare number in the meter's current volumetric
+    ''' units, e.g. "12.345". It is stored as received, with the TR/PR gating, and Diagnostic shows
+    ''' it as reading 0.
+    ''' </summary>
     Friend Function Process_F_Message(ByVal Reply As String) As Boolean
-        Return False
+        Process_F_Message = False
+        If Len(Reply) > 0 And IsNumeric(Reply) Then
+            ' Stored outside both update modes and during the all-device update, never during
+            ' sync-all.
+            If Not MainForm.SyncAllActive Then allPiDevices(MainForm.CurDevInd).VolFlow = Reply
+            If Diagnostic.FormCompLoaded Then Diagnostic.lblDescr(0).Text = Reply
+            Process_F_Message = True
+        Else
+            Console.WriteLine("Flow reading is not a number: " & Reply)
+        End If
     End Function
 
-    ' SCAFFOLD: replaced by the real parser.
+    ''' <summary>
+    ''' Parses "E:&lt;hex&gt;", the event register: bit i set means EventCodeDesc(i) is active. The hex
+    ''' text is kept for the current device; during a live read the main window shows it and the
+    ''' list of active events. Returns True when the register parses.
+    ''' </summary>
     Friend Function Process_E_Message(ByVal Reply As String) As Boolean
-        Return False
+        Dim Data As String = GetReplyData(Reply, "E")
+        Dim EventCode As Integer
+        Dim EventsList As String = ""
+        Process_E_Message = False
+        If Len(Data) > 0 Then
+            If IsNumeric("&H" & Data) Then
+                EventCode = CInt("&H" & Data)
+                allPiDevices(MainForm.CurDevInd).DiagnosticEventReg = Data
+                If MainForm.RunPIupdateActive Then
+                    For i As Integer = 0 To 8
+                        If (EventCode And (1 << i)) > 0 Then EventsList = EventsList & EventCodeDesc(i) & vbCrLf
+                    Next
+                    MainForm.txtEvRegister.Text = Data
+                    MainForm.lblDEventsList.Text = EventsList
+                    MainForm.EventCodeHold = EventCode
+                End If
+                Process_E_Message = True
+            Else
+                Console.WriteLine("Event register is not hex: " & Data)
+            End If
+        End If
     End Function
 
-    ' SCAFFOLD: replaced by the real parser.
+    ''' <summary>
+    ''' Parses a reply to an A (flow alarm) command, like Process_TA_Message: "AS:&lt;R|S&gt;,&lt;low&gt;,&lt;high&gt;"
+    ''' for a,s; "AE"/"AD" for a,E/a,D; "AH&lt;v&gt;"/"AL&lt;v&gt;" for a,h/a,l; "N", "L", "H" or "D" for a,r.
+    ''' The E/D reply is handled like T's: during the all-device update it goes to the row that
+    ''' asked (AllPI_Alm_Index), otherwise to the current device.
+    ''' </summary>
     Friend Function Process_A_Message(ByVal Reply As String) As Boolean
-        Return False
+        Dim Fields() As String
+        Dim ReplyDataString As String
+        Dim isLoading As Boolean
+        Process_A_Message = False
+        isLoading = (FlowAlarmPanel.panelInstance Is Nothing)
+        Select Case myCommandInfo.Arguments(0)
+            Case "s"
+                If myCommandInfo.NumOfArg = 1 Then
+                    Fields = Split(GetReplyData(Reply, "AS"), ",", 3)
+                    If UBound(Fields) = 2 And Len(Fields(0)) > 0 Then
+                        ' The mode is stored as given, R (enabled) or S (disabled), as TS: does for
+                        ' Total1Mode.
+                        allGiDevices(MainForm.CurDevInd).FlowAlarmMode = Fields(0)
+                        allGiDevices(MainForm.CurDevInd).LowFlowAlarmLimit = Val(Fields(1))
+                        allGiDevices(MainForm.CurDevInd).HighFlowAlarmLimit = Val(Fields(2))
+                        If Not isLoading Then
+                            FlowAlarmPanel.GetInstance.RadioButton1.Checked = (Fields(0) = "R")
+                            FlowAlarmPanel.GetInstance.txtAlarmLFL.Text = Fields(1)
+                            FlowAlarmPanel.GetInstance.txtAlarmHFL.Text = Fields(2)
+                        End If
+                        Process_A_Message = True
+                    Else
+                        Console.WriteLine("A,S reply is not AS:<mode>,<low>,<high>: " & Reply)
+                    End If
+                End If
+            Case "E", "D"
+                If myCommandInfo.NumOfArg = 1 Then
+                    If Reply = "AE" Or Reply = "AD" Then
+                        ReplyDataString = Mid(Reply, 2)
+                        If MainForm.RunAllPIupdateActive Then
+                            ' Used once per request, for the row whose button was clicked.
+                            If MainForm.AllPI_Alm_Request Then
+                                allGiDevices(MainForm.AllPI_Alm_Index).FlowAlarmMode = ReplyDataString
+                                If ReplyDataString = "D" Then
+                                    MainForm.AlmOnOff(MainForm.AllPI_Alm_RawIndex).BackColor = Color.Red
+                                    MainForm.AlmOnOff(MainForm.AllPI_Alm_RawIndex).Text = "D"
+                                Else
+                                    MainForm.AlmOnOff(MainForm.AllPI_Alm_RawIndex).BackColor = Color.GreenYellow
+                                    MainForm.AlmOnOff(MainForm.AllPI_Alm_RawIndex).Text = "E"
+                                End If
+                                MainForm.AllPI_Alm_Request = False
+                            End If
+                        Else
+                            allGiDevices(MainForm.CurDevInd).FlowAlarmMode = ReplyDataString
+                        End If
+                        If Not isLoading Then
+                            FlowAlarmPanel.GetInstance.RadioButton1.Checked = (allGiDevices(MainForm.CurDevInd).FlowAlarmMode = "E")
+                        End If
+                        ' In single-device mode the only table row is 0.
+                        If MainForm.RunPIupdateActive Then
+                            If Not MainForm.SyncCurrentActive Then
+                                If ReplyDataString = "D" Then
+                                    MainForm.AlmOnOff(0).BackColor = Color.Red
+                                    MainForm.AlmOnOff(0).Text = "D"
+                                Else
+                                    MainForm.AlmOnOff(0).BackColor = Color.GreenYellow
+                                    MainForm.AlmOnOff(0).Text = "E"
+                                End If
+                            End If
+                        End If
+                        Process_A_Message = True
+                    Else
+                        Console.WriteLine("Command is not: A,E or A,D")
+                    End If
+                End If
+            Case "h", "l"
+                If myCommandInfo.NumOfArg = 2 Then
+                    ReplyDataString = Mid(Reply, 3)
+                    If Left(Reply, 2) = "AH" And Len(ReplyDataString) > 0 Then
+                        allGiDevices(MainForm.CurDevInd).HighFlowAlarmLimit = Val(ReplyDataString)
+                        If Not isLoading Then FlowAlarmPanel.GetInstance.txtAlarmHFL.Text = ReplyDataString
+                        Process_A_Message = True
+                    ElseIf Left(Reply, 2) = "AL" And Len(ReplyDataString) > 0 Then
+                        allGiDevices(MainForm.CurDevInd).LowFlowAlarmLimit = Val(ReplyDataString)
+                        If Not isLoading Then FlowAlarmPanel.GetInstance.txtAlarmLFL.Text = ReplyDataString
+                        Process_A_Message = True
+                    Else
+                        Console.WriteLine("Command is not: A,H or A,L")
+                    End If
+                Else
+                    Console.WriteLine("Wrong number of arguments")
+                End If
+            Case "r"
+                If myCommandInfo.NumOfArg = 1 Then
+                    If Reply = "N" Or Reply = "L" Or Reply = "H" Or Reply = "D" Then
+                        allPiDevices(MainForm.CurDevInd).FlowAlarmReading = Reply
+                        If Not isLoading Then
+                            ' A disabled alarm shows a greyed "D", whatever the reading.
+                            If allGiDevices(MainForm.CurDevInd).FlowAlarmMode = "S" Or allGiDevices(MainForm.CurDevInd).FlowAlarmMode = "D" Then
+                                FlowAlarmPanel.GetInstance.lblFAlarmStatus.Text = "D"
+                                FlowAlarmPanel.GetInstance.lblFAlarmStatus.BackColor = Color.WhiteSmoke
+                                FlowAlarmPanel.GetInstance.lblFAlarmStatus.Enabled = False
+                            Else
+                                FlowAlarmPanel.GetInstance.lblFAlarmStatus.Enabled = True
+                                FlowAlarmPanel.GetInstance.lblFAlarmStatus.Text = Reply
+                                If Not (Reply = "N") Then
+                                    FlowAlarmPanel.GetInstance.lblFAlarmStatus.BackColor = Color.Yellow
+                                Else
+                                    FlowAlarmPanel.GetInstance.lblFAlarmStatus.BackColor = Color.WhiteSmoke
+                                End If
+                            End If
+                        End If
+                        Process_A_Message = True
+                    Else
+                        Console.WriteLine("A,R reply is not N, L, H or D: " & Reply)
+                    End If
+                End If
+        End Select
     End Function
 
-    ' SCAFFOLD: replaced by the real parser.
+    ''' <summary>
+    ''' Parses "R:&lt;o1&gt;,&lt;o2&gt;", the two relay outputs (r,s and r,&lt;o1&gt;,&lt;o2&gt;). Each is 0..9: 0 not
+    ''' assigned, k the event EventCodeDesc(k - 1).
+    ''' </summary>
     Friend Function Process_R_Message(ByVal Reply As String) As Boolean
-        Return False
+        Dim Fields() As String = Split(GetReplyData(Reply, "R"), ",")
+        Process_R_Message = False
+        If UBound(Fields) = 1 Then
+            If IsNumeric(Fields(0)) And IsNumeric(Fields(1)) Then
+                If Val(Fields(0)) >= 0 And Val(Fields(0)) <= 9 And Val(Fields(1)) >= 0 And Val(Fields(1)) <= 9 Then
+                    allGiDevices(MainForm.CurDevInd).DigOptOut1 = Fields(0)
+                    allGiDevices(MainForm.CurDevInd).DigOptOut2 = Fields(1)
+                    If Not OptOutPanel.panelInstance Is Nothing Then
+                        OptOutPanel.GetInstance.cmbOutput1.SelectedIndex = CInt(Fields(0))
+                        OptOutPanel.GetInstance.cmbOutput2.SelectedIndex = CInt(Fields(1))
+                    End If
+                    Process_R_Message = True
+                    Return Process_R_Message
+                End If
+            End If
+        End If
+        Console.WriteLine("R reply is not R:<0..9>,<0..9>: " & Reply)
     End Function
 
-    ' SCAFFOLD: replaced by the real parser.
+    ''' <summary>
+    ''' Nothing sends DF; the reply "DF:&lt;value&gt;" is only checked, since no field is its own.
+    ''' </summary>
     Friend Function Process_DF_Message(ByVal Reply As String) As Boolean
-        Return False
+        Return Len(GetReplyData(Reply, "DF")) > 0
     End Function
 
-    ' SCAFFOLD: replaced by the real parser.
+    ''' <summary>
+    ''' Parses the programmed set point steps (nothing sends PS yet). "ps" gives
+    ''' "PSP:&lt;loop&gt;,&lt;run Y|N&gt;,&lt;step mask hex&gt;"; "ps,&lt;n&gt;" gives step n (0..MaxSteps) as
+    ''' "PSP:&lt;n&gt;,&lt;set point&gt;,&lt;time&gt;,&lt;E|D&gt;".
+    ''' </summary>
     Friend Function Process_PS_Message(ByVal Reply As String) As Boolean
-        Return False
+        Dim Fields() As String = Split(GetReplyData(Reply, "PSP"), ",")
+        Dim StepMask As Integer
+        Process_PS_Message = False
+        If myCommandInfo.NumOfArg = 0 Then
+            If UBound(Fields) = 2 Then
+                If IsNumeric("&H" & Fields(2)) Then
+                    allGiDevices(MainForm.CurDevInd).PSP_Loop = Fields(0)
+                    allGiDevices(MainForm.CurDevInd).PSP_RunFlag = (Fields(1) = "Y")
+                    allGiDevices(MainForm.CurDevInd).PSP_Mask = Fields(2)
+                    StepMask = CInt("&H" & Fields(2))
+                    For i As Integer = 0 To MaxSteps
+                        PSPmask(i) = (StepMask And (1 << i)) > 0
+                    Next
+                    Process_PS_Message = True
+                End If
+            End If
+        ElseIf myCommandInfo.NumOfArg = 1 Then
+            ' The step number must echo the one asked for.
+            If UBound(Fields) = 3 Then
+                If Fields(0) = myCommandInfo.Arguments(0) And Val(Fields(0)) >= 0 And Val(Fields(0)) <= MaxSteps Then
+                    PSPsetPoint(CInt(Val(Fields(0)))) = Fields(1)
+                    PSPtime(CInt(Val(Fields(0)))) = Fields(2)
+                    PSPmask(CInt(Val(Fields(0)))) = (Fields(3) = "E")
+                    Process_PS_Message = True
+                End If
+            End If
+        End If
+        If Not Process_PS_Message Then Console.WriteLine("PS reply is not valid: " & Reply)
     End Function
 
-    ' SCAFFOLD: replaced by the real parser.
+    ''' <summary>
+    ''' Nothing sends FP; the reply "FP:&lt;value&gt;" is only checked, since no field is its own.
+    ''' </summary>
     Friend Function Process_FP_Message(ByVal Reply As String) As Boolean
-        Return False
+        Return Len(GetReplyData(Reply, "FP")) > 0
     End Function
 
-    ' SCAFFOLD: replaced by the real parser.
+    ''' <summary>
+    ''' Parses the bare reply to read,n: ADC counts for n = 1..3 and 5..12, "D"/"N" for read,4, the
+    ''' meter clock for read,13 and "Y"/"N" for read,14. Each goes where its caller reads it: the
+    ''' span or offset label of the sensor calibration running (read,1 temperature, read,10
+    ''' pressure), LTCalibration's sensor counts (read,7) and Diagnostic's readings.
+    ''' </summary>
     Friend Function Process_READ_Message(ByVal Reply As String) As Boolean
-        Return False
+        Dim n As Integer = CInt(Val(myCommandInfo.Arguments(0)))
+        Process_READ_Message = False
+        If Len(Reply) = 0 Or (Not IsNumeric(Reply) And n <> 4 And n <> 13 And n <> 14) Then
+            Console.WriteLine("READ reply is not valid: " & Reply)
+            Return Process_READ_Message
+        End If
+        Select Case n
+            Case 1
+                ' TempSensorCal is 1 while the span temperature is applied and 2 for the offset.
+                If TempSensorCal = 1 Then
+                    TemperatureSensorCal.lblADCSpan.Text = Reply
+                ElseIf TempSensorCal = 2 Then
+                    TemperatureSensorCal.lblADCOffset.Text = Reply
+                End If
+            Case 7
+                LTCalibration.lblSensorCounts.Text = Reply
+            Case 10
+                ' PcalOption 1 is the voltage-source path, 2 the actual-pressure path.
+                If PresSensorCal = 1 Then
+                    If PressureSensCal.PcalOption = 1 Then
+                        PressureSensCal.lblADCSpan.Text = Reply
+                    Else
+                        PressureSensCal.lblHiCounts.Text = Reply
+                    End If
+                ElseIf PresSensorCal = 2 Then
+                    If PressureSensCal.PcalOption = 1 Then
+                        PressureSensCal.lblADCOffset.Text = Reply
+                    Else
+                        PressureSensCal.lblLowCounts.Text = Reply
+                    End If
+                End If
+        End Select
+        If Diagnostic.FormCompLoaded Then
+            If n = 4 Then Diagnostic.lblADUstatus.Text = "Update Disabled: " & Reply
+            If n > 0 And n <= 16 Then
+                If Diagnostic.lblDescr(n) IsNot Nothing Then Diagnostic.lblDescr(n).Text = Reply
+            End If
+        End If
+        Process_READ_Message = True
+    End Function
+
+    ''' <summary>
+    ''' Parses "AO&lt;n&gt;S:&lt;pv&gt;,&lt;4 mA value&gt;,&lt;20 mA value&gt;" for ao,n (n = 1 or 2). A volumetric flow PV
+    ''' (pv 1) comes back as fractions of full scale, as the panels send it; the values are turned
+    ''' back into the engineering units the panels show and compare (the inverse of their ENGtoPFS).
+    ''' </summary>
+    Friend Function Process_AO_Message(ByVal Reply As String) As Boolean
+        Dim Fields() As String = Split(GetReplyData(Reply, "AO" & myCommandInfo.Arguments(0) & "S"), ",")
+        Dim EUindex As Integer = CInt(Val(allGiDevices(MainForm.CurDevInd).VolFlowEUindex))
+        Process_AO_Message = False
+        If UBound(Fields) = 2 Then
+            If IsNumeric(Fields(0)) And IsNumeric(Fields(1)) And IsNumeric(Fields(2)) And Val(Fields(0)) >= 0 And Val(Fields(0)) <= 4 Then
+                If Val(Fields(0)) = 1 Then
+                    ' EU index 0 is percent: 0.25 shows as 25. Otherwise the fraction is scaled
+                    ' by the full scale in the current unit.
+                    For i As Integer = 1 To 2
+                        If EUindex = 0 Then
+                            Fields(i) = Format(Val(Fields(i)) * 100.0, "#0.0###")
+                        Else
+                            Fields(i) = Format(Val(Fields(i)) * Val(allGiDevices(MainForm.CurDevInd).FullScaleFlow) * myDblArray(EUindex), "#0.0###")
+                        End If
+                    Next
+                End If
+                If myCommandInfo.Arguments(0) = "1" Then
+                    allGiDevices(MainForm.CurDevInd).AO1PV = Fields(0)
+                    allGiDevices(MainForm.CurDevInd).AO1Value4mA = Fields(1)
+                    allGiDevices(MainForm.CurDevInd).AO1Value20mA = Fields(2)
+                    If Not AOut1Panel.panelInstance Is Nothing Then
+                        AOut1Panel.GetInstance.cmbFlowAlarmPV.SelectedIndex = CInt(Fields(0))
+                        AOut1Panel.GetInstance.txtAlarmHFL.Text = Fields(1)
+                        AOut1Panel.GetInstance.txtAlarmLFL.Text = Fields(2)
+                    End If
+                Else
+                    allGiDevices(MainForm.CurDevInd).AO2PV = Fields(0)
+                    allGiDevices(MainForm.CurDevInd).AO2Value4mA = Fields(1)
+                    allGiDevices(MainForm.CurDevInd).AO2Value20mA = Fields(2)
+                    If Not AOut2Panel.panelInstance Is Nothing Then
+                        AOut2Panel.GetInstance.cmbFlowAlarmPV.SelectedIndex = CInt(Fields(0))
+                        AOut2Panel.GetInstance.txtAlarmHFL.Text = Fields(1)
+                        AOut2Panel.GetInstance.txtAlarmLFL.Text = Fields(2)
+                    End If
+                End If
+                Process_AO_Message = True
+                Return Process_AO_Message
+            End If
+        End If
+        Console.WriteLine("AO reply is not AO<n>S:<pv>,<4mA>,<20mA>: " & Reply)
+    End Function
+
+    ''' <summary>
+    ''' Parses the signal conditioner replies of PWM_DSP_Panel: "SCM:&lt;N|F|A&gt;", "SCD:&lt;ms&gt;",
+    ''' "SCF:&lt;samples&gt;,&lt;time&gt;,&lt;error %FS&gt;" and "SCL:&lt;E|D&gt;", chosen by Arguments(0).
+    ''' </summary>
+    Friend Function Process_SC_Message(ByVal Reply As String) As Boolean
+        Dim Data As String = GetReplyData(Reply, "SC" & UCase(myCommandInfo.Arguments(0)))
+        Dim Fields() As String = Split(Data, ",")
+        Dim isLoading As Boolean = (PWM_DSP_Panel.panelInstance Is Nothing)
+        Process_SC_Message = False
+        Select Case myCommandInfo.Arguments(0)
+            Case "m"
+                If Data = "N" Or Data = "F" Or Data = "A" Then
+                    allGiDevices(MainForm.CurDevInd).PWM_VortexFreqSource = Data
+                    ' The list order is N, F, A.
+                    If Not isLoading Then PWM_DSP_Panel.GetInstance.ComboBox1.SelectedIndex = InStr("NFA", Data) - 1
+                    Process_SC_Message = True
+                End If
+            Case "d"
+                If IsNumeric(Data) Then
+                    allGiDevices(MainForm.CurDevInd).PWM_FlowDamping = Data
+                    If Not isLoading Then PWM_DSP_Panel.GetInstance.numFlowDamp.Value = CDec(Val(Data))
+                    Process_SC_Message = True
+                End If
+            Case "f"
+                If UBound(Fields) = 2 Then
+                    If IsNumeric(Fields(0)) And IsNumeric(Fields(1)) And IsNumeric(Fields(2)) Then
+                        allGiDevices(MainForm.CurDevInd).PWM_NRF_NumSampl = Fields(0)
+                        allGiDevices(MainForm.CurDevInd).PWM_NRF_TimeLimit = Fields(1)
+                        allGiDevices(MainForm.CurDevInd).PWM_NRF_ErrorLimit = Fields(2)
+                        If Not isLoading Then
+                            PWM_DSP_Panel.GetInstance.numNRF_SN.Value = CDec(Val(Fields(0)))
+                            PWM_DSP_Panel.GetInstance.numNRF_TL.Value = CDec(Val(Fields(1)))
+                            PWM_DSP_Panel.GetInstance.txtNRF_EL.Text = Fields(2)
+                        End If
+                        Process_SC_Message = True
+                    End If
+                End If
+            Case "l"
+                If Data = "E" Or Data = "D" Then
+                    allGiDevices(MainForm.CurDevInd).PWM_FlowLinearizer = Data
+                    If Not isLoading Then
+                        PWM_DSP_Panel.GetInstance.RadioButton1.Checked = (Data = "E")
+                        PWM_DSP_Panel.GetInstance.RadioButton2.Checked = (Data = "D")
+                    End If
+                    Process_SC_Message = True
+                End If
+        End Select
+        If Not Process_SC_Message Then Console.WriteLine("SC reply is not valid: " & Reply)
+    End Function
+
+    ''' <summary>
+    ''' Parses the FFT replies of FFT_DSP_Panel: "FTM:&lt;E|D&gt;", "FTT:&lt;n&gt;", "FTS:&lt;0..5&gt;", "FTD:&lt;E|D&gt;",
+    ''' "FTN:&lt;n&gt;" and "FTA:&lt;A|M&gt;,&lt;0..4095&gt;", chosen by Arguments(0).
+    ''' </summary>
+    Friend Function Process_FT_Message(ByVal Reply As String) As Boolean
+        Dim Data As String = GetReplyData(Reply, "FT" & UCase(myCommandInfo.Arguments(0)))
+        Dim Fields() As String = Split(Data, ",")
+        Dim isLoading As Boolean = (FFT_DSP_Panel.panelInstance Is Nothing)
+        Process_FT_Message = False
+        Select Case myCommandInfo.Arguments(0)
+            Case "m"
+                If Data = "E" Or Data = "D" Then
+                    allGiDevices(MainForm.CurDevInd).FFT_Mode = Data
+                    If Not isLoading Then
+                        FFT_DSP_Panel.GetInstance.RadioButton1.Checked = (Data = "E")
+                        FFT_DSP_Panel.GetInstance.RadioButton2.Checked = (Data = "D")
+                    End If
+                    Process_FT_Message = True
+                End If
+            Case "t"
+                If IsNumeric(Data) Then
+                    allGiDevices(MainForm.CurDevInd).FFT_TriggerLevel = Data
+                    If Not isLoading Then FFT_DSP_Panel.GetInstance.numFFTtrigLevel.Value = CDec(Val(Data))
+                    Process_FT_Message = True
+                End If
+            Case "s"
+                ' Stored as the list index text, which the panel compares with CStr(SelectedIndex).
+                If Len(Data) = 1 And InStr("012345", Data) > 0 Then
+                    allGiDevices(MainForm.CurDevInd).FFT_SampleRate = Data
+                    If Not isLoading Then FFT_DSP_Panel.GetInstance.ComboBox1.SelectedIndex = CInt(Data)
+                    Process_FT_Message = True
+                End If
+            Case "d"
+                If Data = "E" Or Data = "D" Then
+                    allGiDevices(MainForm.CurDevInd).FFT_DampingMode = Data
+                    If Not isLoading Then
+                        FFT_DSP_Panel.GetInstance.RadioButton4.Checked = (Data = "E")
+                        FFT_DSP_Panel.GetInstance.RadioButton3.Checked = (Data = "D")
+                    End If
+                    Process_FT_Message = True
+                End If
+            Case "n"
+                If IsNumeric(Data) Then
+                    allGiDevices(MainForm.CurDevInd).FFT_NoizeThresh = Data
+                    If Not isLoading Then FFT_DSP_Panel.GetInstance.numFFT_MNT.Value = CDec(Val(Data))
+                    Process_FT_Message = True
+                End If
+            Case "a"
+                If UBound(Fields) = 1 Then
+                    If (Fields(0) = "A" Or Fields(0) = "M") And IsNumeric(Fields(1)) Then
+                        allGiDevices(MainForm.CurDevInd).FFT_AttMode = Fields(0)
+                        allGiDevices(MainForm.CurDevInd).FFT_TargetLevel = Fields(1)
+                        If Not isLoading Then
+                            ' The list order is Automatic, Manual.
+                            FFT_DSP_Panel.GetInstance.ComboBox2.SelectedIndex = InStr("AM", Fields(0)) - 1
+                            FFT_DSP_Panel.GetInstance.numFFT_TL.Value = CDec(Val(Fields(1)))
+                        End If
+                        Process_FT_Message = True
+                    End If
+                End If
+        End Select
+        If Not Process_FT_Message Then Console.WriteLine("FT reply is not valid: " & Reply)
+    End Function
+
+    ''' <summary>
+    ''' Parses "FF:&lt;0|1&gt;,&lt;index&gt;", the flowing fluid: list 0 liquids, 1 gases, and the index in that
+    ''' list, as FF_Panel's two lists send it.
+    ''' </summary>
+    Friend Function Process_FF_Message(ByVal Reply As String) As Boolean
+        Dim Fields() As String = Split(GetReplyData(Reply, "FF"), ",")
+        Process_FF_Message = False
+        If UBound(Fields) = 1 Then
+            If (Fields(0) = "0" Or Fields(0) = "1") And IsNumeric(Fields(1)) Then
+                allGiDevices(MainForm.CurDevInd).FF_Type = Fields(0)
+                allGiDevices(MainForm.CurDevInd).FF_Index = Fields(1)
+                If Not FF_Panel.panelInstance Is Nothing Then
+                    If Fields(0) = "0" Then
+                        FF_Panel.GetInstance.ComboBox1.SelectedIndex = CInt(Fields(1))
+                        FF_Panel.GetInstance.lblSFType.Text = "Liquid"
+                        FF_Panel.GetInstance.lblCSFluid.Text = FF_Panel.GetInstance.ComboBox1.Text
+                    Else
+                        FF_Panel.GetInstance.ComboBox2.SelectedIndex = CInt(Fields(1))
+                        FF_Panel.GetInstance.lblSFType.Text = "Gas"
+                        FF_Panel.GetInstance.lblCSFluid.Text = FF_Panel.GetInstance.ComboBox2.Text
+                    End If
+                End If
+                Process_FF_Message = True
+                Return Process_FF_Message
+            End If
+        End If
+        Console.WriteLine("FF reply is not FF:<0|1>,<index>: " & Reply)
+    End Function
+
+    ''' <summary>
+    ''' Parses "FD:&lt;g/cm3&gt;", the fluid density at standard conditions.
+    ''' </summary>
+    Friend Function Process_FD_Message(ByVal Reply As String) As Boolean
+        Dim Data As String = GetReplyData(Reply, "FD")
+        Process_FD_Message = False
+        If IsNumeric(Data) Then
+            allGiDevices(MainForm.CurDevInd).FD_at_STD = Data
+            If Not FF_Panel.panelInstance Is Nothing Then FF_Panel.GetInstance.txtFDatSTD.Text = Data
+            Process_FD_Message = True
+        Else
+            Console.WriteLine("FD reply is not FD:<density>: " & Reply)
+        End If
+    End Function
+
+    ''' <summary>
+    ''' Parses the pulse output replies: "PQ:&lt;pulses&gt;" for p,q, and for p,s and every p set
+    ''' "PS:&lt;E|D&gt;,&lt;units per pulse&gt;,&lt;active time ms&gt;,&lt;start flow %FS&gt;".
+    ''' </summary>
+    Friend Function Process_P_Message(ByVal Reply As String) As Boolean
+        Dim Fields() As String
+        Dim isLoading As Boolean = (PulseOutput.panelInstance Is Nothing)
+        Process_P_Message = False
+        If myCommandInfo.Arguments(0) = "q" Then
+            Dim Data As String = GetReplyData(Reply, "PQ")
+            If IsNumeric(Data) Then
+                If Not isLoading Then PulseOutput.GetInstance.lblPoutQueue.Text = Data
+                Process_P_Message = True
+            End If
+        Else
+            Fields = Split(GetReplyData(Reply, "PS"), ",")
+            If UBound(Fields) = 3 Then
+                If Fields(0) = "E" Or Fields(0) = "D" Then
+                    ' Kept as text: the panel compares the active time and start flow as text.
+                    allGiDevices(MainForm.CurDevInd).POMode = Fields(0)
+                    allGiDevices(MainForm.CurDevInd).POUnitPerPulse = Fields(1)
+                    allGiDevices(MainForm.CurDevInd).POActiveTime = Fields(2)
+                    allGiDevices(MainForm.CurDevInd).POStartFlow = Fields(3)
+                    If Not isLoading Then
+                        PulseOutput.GetInstance.RadioButton1.Checked = (Fields(0) = "E")
+                        PulseOutput.GetInstance.RadioButton2.Checked = (Fields(0) = "D")
+                        PulseOutput.GetInstance.txtAlarmHFL.Text = Fields(1)
+                        PulseOutput.GetInstance.txtAlarmLFL.Text = Fields(2)
+                        PulseOutput.GetInstance.txtStartFlow.Text = Fields(3)
+                    End If
+                    Process_P_Message = True
+                End If
+            End If
+        End If
+        If Not Process_P_Message Then Console.WriteLine("P reply is not valid: " & Reply)
     End Function
 
 End Class
