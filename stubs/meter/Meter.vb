@@ -94,7 +94,10 @@ Module Program
             Dim f() As String = line.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
             SyncLock Meters
                 For Each m As Meter In Meters
-                    If f.Length = 3 AndAlso Meter.Number(m.Address) = Meter.Number(f(0)) Then m.Apply(f(1), Val(f(2)))
+                    If f.Length = 3 AndAlso Meter.Number(m.Address) = Meter.Number(f(0)) Then
+                        m.Apply(f(1), Val(f(2)))
+                        Console.WriteLine("Meter " & m.Address & " " & m.Tag & ": " & If(f(1) = "t", "deg C", "PSIA") & " " & Val(f(2)).ToString(CultureInfo.InvariantCulture))
+                    End If
                 Next
             End SyncLock
             line = Console.ReadLine()
