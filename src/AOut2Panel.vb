@@ -14,6 +14,10 @@ Public Class AOut2Panel
                                      1.660000 * 10 ^ -8, 0.000001, 0.00006, 0.00144, _
                                      0.00010483, 0.0062898, 0.3773928, 9.0574286, 1}
 
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
     ''' <summary>
     ''' One shared panel, created on first call and reused afterwards.
     ''' </summary>

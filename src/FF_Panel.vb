@@ -5,6 +5,10 @@ Public Class FF_Panel
     Public Shared panelInstance As FF_Panel
     Friend SetUpCompleted As Boolean = False
 
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
     Public Shared Function GetInstance() As FF_Panel
         If panelInstance Is Nothing Then
             panelInstance = New FF_Panel()

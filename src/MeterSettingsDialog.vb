@@ -43,12 +43,31 @@ Public Class MeterSettingsDialog
         TreeView1.Nodes.Item(0).Nodes.Add("Flow Totalizer")
         TreeView1.Nodes.Item(0).Nodes.Add("Relays Assignment")
         TreeView1.Nodes.Item(0).Nodes.Add("General Settings")
+        ' Added after the nodes above, so "Alarms" keeps its index.
+        With TreeView1.Nodes.Item(0).Nodes.Add("System Events")
+            .Nodes.Add("System Events Register")
+            .Nodes.Add("System Events Log")
+            .Nodes.Add("System Events Log Mask")
+        End With
+        TreeView1.Nodes.Item(0).Nodes.Add("Analog Output #1")
+        TreeView1.Nodes.Item(0).Nodes.Add("Analog Output #2")
+        TreeView1.Nodes.Item(0).Nodes.Add("Pulse Output")
+        TreeView1.Nodes.Item(0).Nodes.Add("Flow Totalizer #2")
+        TreeView1.Nodes.Item(0).Nodes.Add("Calibration Parameters")
+        With TreeView1.Nodes.Item(0).Nodes.Add("Flowing Fluid")
+            .Nodes.Add("Natural Gas Data")
+            .Nodes.Add("Other Gas Data")
+        End With
+        TreeView1.Nodes.Item(0).Nodes.Add("FFT DSP Parameters")
+        TreeView1.Nodes.Item(0).Nodes.Add("Signal Conditioner")
+        TreeView1.Nodes.Item(0).Nodes.Add("LCD Settings")
         TreeView1.EndUpdate()
     End Sub
 
     Private Sub TreeView1_AfterSelect(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles TreeView1.AfterSelect
         ' Matching is by node text, so these labels must match InitializeTreeView exactly. "Device
-        ' Parameters" and "Alarms" fall to Case Else and leave the current panel shown.
+        ' Parameters", "Alarms" and "System Events" fall to Case Else and leave the current panel
+        ' shown.
         Select Case e.Node.Text
             Case "General Info"
                 SplitContainer1.Panel2.Controls.Clear()
@@ -96,6 +115,62 @@ Public Class MeterSettingsDialog
             Case "General Settings"
                 SplitContainer1.Panel2.Controls.Clear()
                 SplitContainer1.Panel2.Controls.Add(FUC_Panel.GetInstance)
+
+            Case "System Events Register"
+                SplitContainer1.Panel2.Controls.Clear()
+                SplitContainer1.Panel2.Controls.Add(AER_Panel.GetInstance)
+
+            Case "System Events Log"
+                SplitContainer1.Panel2.Controls.Clear()
+                SplitContainer1.Panel2.Controls.Add(SEL_Panel.GetInstance)
+
+            Case "System Events Log Mask"
+                SplitContainer1.Panel2.Controls.Clear()
+                SplitContainer1.Panel2.Controls.Add(SEM_Panel.GetInstance)
+
+            Case "Analog Output #1"
+                SplitContainer1.Panel2.Controls.Clear()
+                SplitContainer1.Panel2.Controls.Add(AOut1Panel.GetInstance)
+
+            Case "Analog Output #2"
+                SplitContainer1.Panel2.Controls.Clear()
+                SplitContainer1.Panel2.Controls.Add(AOut2Panel.GetInstance)
+
+            Case "Pulse Output"
+                SplitContainer1.Panel2.Controls.Clear()
+                SplitContainer1.Panel2.Controls.Add(PulseOutput.GetInstance)
+
+            Case "Flow Totalizer #2"
+                SplitContainer1.Panel2.Controls.Clear()
+                SplitContainer1.Panel2.Controls.Add(Total2Panel.GetInstance)
+
+            Case "Calibration Parameters"
+                SplitContainer1.Panel2.Controls.Clear()
+                SplitContainer1.Panel2.Controls.Add(CalibrationPanel.GetInstance)
+
+            Case "Flowing Fluid"
+                SplitContainer1.Panel2.Controls.Clear()
+                SplitContainer1.Panel2.Controls.Add(FF_Panel.GetInstance)
+
+            Case "Natural Gas Data"
+                SplitContainer1.Panel2.Controls.Clear()
+                SplitContainer1.Panel2.Controls.Add(NG_Panel.GetInstance)
+
+            Case "Other Gas Data"
+                SplitContainer1.Panel2.Controls.Clear()
+                SplitContainer1.Panel2.Controls.Add(OtherGasPanel.GetInstance)
+
+            Case "FFT DSP Parameters"
+                SplitContainer1.Panel2.Controls.Clear()
+                SplitContainer1.Panel2.Controls.Add(FFT_DSP_Panel.GetInstance)
+
+            Case "Signal Conditioner"
+                SplitContainer1.Panel2.Controls.Clear()
+                SplitContainer1.Panel2.Controls.Add(PWM_DSP_Panel.GetInstance)
+
+            Case "LCD Settings"
+                SplitContainer1.Panel2.Controls.Clear()
+                SplitContainer1.Panel2.Controls.Add(LCD_Panel.GetInstance)
 
             Case Else
                 Return

@@ -13,6 +13,10 @@ Public Class PresAlarmPanel
 
     Friend SetUpCompleted As Boolean = False
 
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
     ' Define a static method to return an instance of the class.
     Public Shared Function GetInstance() As PresAlarmPanel
         ' Created on the first call; every later call returns the same panel.

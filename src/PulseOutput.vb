@@ -5,6 +5,10 @@ Public Class PulseOutput
 
     Friend SetUpCompleted As Boolean = False
     Public RestoreCompleted As Boolean = False
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
     ' method to get the instance
 
     Public Shared Function GetInstance() As PulseOutput
