@@ -45,7 +45,7 @@ Partial Class FindDirectoriesPanel
         '
         Me.DescriptionTextBox.Multiline = True
         Me.DescriptionTextBox.Size = New System.Drawing.Size(361, 67)
-        Me.DescriptionTextBox.Text = "Sets / reads the volumetric flow units (a user defined unit ""UD"" takes its own K-factor, time base and use of density) and the K-factor mode: disabled, an internal K-factor chosen by index, or a user defined value. Click ""Set Values"" to upload, ""Read Values"" to read again."
+        Me.DescriptionTextBox.Text = "Sets / reads the volumetric flow units, with K-factor, time base and use of density for the user defined unit ""UD"", and the K-factor: disabled, internal (chosen by index) or user defined. Click ""Set Values"" to upload, ""Read Values"" to read again."
         '
         'GroupBox2
         '

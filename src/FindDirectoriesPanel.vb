@@ -31,7 +31,7 @@ Public Class FindDirectoriesPanel
 
     Private Sub FindDirectories_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.SuspendLayout()
-        Me.GroupBox2.Text = "Measuring Units & K-Factors"
+        Me.GroupBox2.Text = "Measuring Units && K-Factors"
         Me.ExececuteMethodButton.Visible = True
         InitializeUserControls()
         Me.ResumeLayout()

@@ -9,4 +9,11 @@ Public Class TaskPanelBase
         InitializeComponent()
     End Sub
 
+    Private Sub TaskPanelBase_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        ' Under Mono a multiline text box keeps the line breaks of the width it had when its text
+        ' was set; wrapping again fits the description to the size the panel's designer gave it.
+        DescriptionTextBox.WordWrap = False
+        DescriptionTextBox.WordWrap = True
+    End Sub
+
 End Class
