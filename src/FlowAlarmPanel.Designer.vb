@@ -8,6 +8,8 @@ Partial Class FlowAlarmPanel
     Friend WithEvents RadioButton1 As System.Windows.Forms.RadioButton
     Friend WithEvents txtAlarmLFL As System.Windows.Forms.TextBox
     Friend WithEvents txtAlarmHFL As System.Windows.Forms.TextBox
+    Friend WithEvents lblLFU As System.Windows.Forms.Label
+    Friend WithEvents lblHFU As System.Windows.Forms.Label
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents lblFAlarmStatus As System.Windows.Forms.Label
 
@@ -19,6 +21,8 @@ Partial Class FlowAlarmPanel
         Me.RadioButton1 = New System.Windows.Forms.RadioButton()
         Me.txtAlarmLFL = New System.Windows.Forms.TextBox()
         Me.txtAlarmHFL = New System.Windows.Forms.TextBox()
+        Me.lblLFU = New System.Windows.Forms.Label()
+        Me.lblHFU = New System.Windows.Forms.Label()
         Me.Label1 = New System.Windows.Forms.Label()
         Me.lblFAlarmStatus = New System.Windows.Forms.Label()
         Me.GroupBox2.SuspendLayout()
@@ -29,12 +33,14 @@ Partial Class FlowAlarmPanel
         '
         Me.DescriptionTextBox.Multiline = True
         Me.DescriptionTextBox.Size = New System.Drawing.Size(361, 67)
-        Me.DescriptionTextBox.Text = "Sets / reads the status of the flow alarm. High alarm value has to be more than low alarm value, neither below 0. Click ""Set Values"" button to upload new values, ""Read Values"" to read them again."
+        Me.DescriptionTextBox.Text = "Sets / reads the status of the flow alarm. High alarm value has to be more than low alarm value, neither below 0, in the flow units of the meter. Click ""Set Values"" button to upload new values, ""Read Values"" to read them again."
         '
         'GroupBox2
         '
         Me.GroupBox2.Controls.Add(Me.lblFAlarmStatus)
         Me.GroupBox2.Controls.Add(Me.Label1)
+        Me.GroupBox2.Controls.Add(Me.lblHFU)
+        Me.GroupBox2.Controls.Add(Me.lblLFU)
         Me.GroupBox2.Controls.Add(Me.txtAlarmHFL)
         Me.GroupBox2.Controls.Add(Me.txtAlarmLFL)
         Me.GroupBox2.Controls.Add(Me.GroupBox3)
@@ -47,6 +53,8 @@ Partial Class FlowAlarmPanel
         Me.GroupBox2.Controls.SetChildIndex(Me.GroupBox3, 0)
         Me.GroupBox2.Controls.SetChildIndex(Me.txtAlarmLFL, 0)
         Me.GroupBox2.Controls.SetChildIndex(Me.txtAlarmHFL, 0)
+        Me.GroupBox2.Controls.SetChildIndex(Me.lblLFU, 0)
+        Me.GroupBox2.Controls.SetChildIndex(Me.lblHFU, 0)
         Me.GroupBox2.Controls.SetChildIndex(Me.Label1, 0)
         Me.GroupBox2.Controls.SetChildIndex(Me.lblFAlarmStatus, 0)
         '
@@ -115,13 +123,31 @@ Partial Class FlowAlarmPanel
         Me.txtAlarmHFL.Size = New System.Drawing.Size(79, 20)
         Me.txtAlarmHFL.TabIndex = 18
         '
+        'lblLFU
+        '
+        Me.lblLFU.AutoSize = True
+        Me.lblLFU.Location = New System.Drawing.Point(279, 187)
+        Me.lblLFU.Name = "lblLFU"
+        Me.lblLFU.Size = New System.Drawing.Size(24, 13)
+        Me.lblLFU.TabIndex = 19
+        Me.lblLFU.Text = "L/min"
+        '
+        'lblHFU
+        '
+        Me.lblHFU.AutoSize = True
+        Me.lblHFU.Location = New System.Drawing.Point(279, 144)
+        Me.lblHFU.Name = "lblHFU"
+        Me.lblHFU.Size = New System.Drawing.Size(24, 13)
+        Me.lblHFU.TabIndex = 20
+        Me.lblHFU.Text = "L/min"
+        '
         'Label1
         '
         Me.Label1.AutoSize = True
         Me.Label1.Location = New System.Drawing.Point(137, 51)
         Me.Label1.Name = "Label1"
         Me.Label1.Size = New System.Drawing.Size(102, 13)
-        Me.Label1.TabIndex = 19
+        Me.Label1.TabIndex = 21
         Me.Label1.Text = "Flow Alarm Status:"
         '
         'lblFAlarmStatus
@@ -133,7 +159,7 @@ Partial Class FlowAlarmPanel
         Me.lblFAlarmStatus.Location = New System.Drawing.Point(295, 46)
         Me.lblFAlarmStatus.Name = "lblFAlarmStatus"
         Me.lblFAlarmStatus.Size = New System.Drawing.Size(38, 23)
-        Me.lblFAlarmStatus.TabIndex = 20
+        Me.lblFAlarmStatus.TabIndex = 22
         Me.lblFAlarmStatus.Text = "D"
         Me.lblFAlarmStatus.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '

@@ -47,6 +47,9 @@ Public Class FlowAlarmPanel
         MainForm.ProgressBar1.Maximum = 3
         MainForm.ProgressBar1.Value = 1
         MainForm.ProgressBar1.Step = 1
+        ' The limits are in the meter's volumetric flow units.
+        lblHFU.Text = allGiDevices(MainForm.CurDevInd).VolFlowUnits
+        lblLFU.Text = allGiDevices(MainForm.CurDevInd).VolFlowUnits
         ComPorts.SendComandToTxQueue("a,s")
         ComPorts.SendComandToTxQueue("a,r")
     End Sub

@@ -3,8 +3,7 @@ Public Class SEM_Panel
     Public Shared panelInstance As SEM_Panel
 
     ''' <summary>
-    ''' One box per event; bit i of the mask is chkMask(i). The dl reply fills bits 0..13, the
-    ''' sl,m reply bits 0..15.
+    ''' One box per event; bit i of the System Events Log mask (sl,m) is chkMask(i).
     ''' </summary>
     Friend chkMask(15) As CheckBox
     Friend SetUpCompleted As Boolean = False
@@ -60,7 +59,7 @@ Public Class SEM_Panel
         MainForm.ProgressBar1.Maximum = 2
         MainForm.ProgressBar1.Value = 1
         MainForm.ProgressBar1.Step = 1
-        SendComandToTxQueue("dl")
+        SendComandToTxQueue("sl,m")
         MaskChanged = False
     End Sub
 
@@ -70,7 +69,7 @@ Public Class SEM_Panel
             For i As Integer = 0 To 15
                 If chkMask(i).Checked Then Mask = Mask Or (1 << i)
             Next
-            SendComandToTxQueue("dl," & Hex(Mask))
+            SendComandToTxQueue("sl,m," & Hex(Mask))
             MaskChanged = False
         End If
     End Sub

@@ -197,7 +197,7 @@ Public Class PanelTests
         Assert.Equal({"X", "O", "X"}, {r.Ulabels(0).Text, r.Ulabels(1).Text, r.Ulabels(2).Text})
         Dim p As SEL_Panel = Open(Of SEL_Panel)("System Events Log")
         Line.Answer("sl,l", "SLL:E")
-        Replies("sl,s", "SLS:3,1", "sl,r,2", "01/02/24 10:20:30 1:2:5")
+        Replies("sl,s", "SLS:3,1", "sl,r,2", "01/02/24 10:20:30 E:1:5")
         Assert.Equal(ComPorts.EventCodeDesc(5), p.lblEventDesc.Text)
         p.Button3.PerformClick()
         Replies("sl,r,3", "EMPTY")
@@ -211,11 +211,11 @@ Public Class PanelTests
     <Fact>
     Public Sub LoggedEventsAreChosen()
         Dim p As SEM_Panel = Open(Of SEM_Panel)("System Events Log Mask")
-        Replies("dl", "DL:5")
+        Replies("sl,m", "SLM:5")
         Assert.True(p.chkMask(0).Checked And p.chkMask(2).Checked And Not p.chkMask(1).Checked)
         Assert.Empty(Apply(p))
         User(p.chkMask(1), "OnClick")
-        Assert.Equal({"dl,7"}, Apply(p))
+        Assert.Equal({"sl,m,7"}, Apply(p))
     End Sub
 
     <Fact>
