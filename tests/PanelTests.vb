@@ -5,12 +5,16 @@
 ''' </summary>
 Public Class PanelTests
 
-    ''' <summary>Opens the dialog afresh, resets the line and selects the node; returns its panel.</summary>
-    Private Shared Function Open(Of T As Control)(ByVal node As String, Optional ByVal tp As String = "N") As T
-        ' A fresh dialog each time; the shown panel is taken out first, as it lives on.
+    ''' <summary>A fresh dialog; the panel it shows is taken out first, as panels live on.</summary>
+    Private Shared Function Fresh() As MeterSettingsDialog
         Global.TalvaTo.My.MyProject.Forms.MeterSettingsDialog.SplitContainer1.Panel2.Controls.Clear()
         Global.TalvaTo.My.MyProject.Forms.MeterSettingsDialog = Nothing
-        Dim d As MeterSettingsDialog = Global.TalvaTo.My.MyProject.Forms.MeterSettingsDialog
+        Return Global.TalvaTo.My.MyProject.Forms.MeterSettingsDialog
+    End Function
+
+    ''' <summary>Opens the dialog afresh, resets the line and selects the node; returns its panel.</summary>
+    Private Shared Function Open(Of T As Control)(ByVal node As String, Optional ByVal tp As String = "N") As T
+        Dim d As MeterSettingsDialog = Fresh()
         d.Show()
         Line.Reset()
         ComPorts.allGiDevices(0).TPoption = tp
@@ -51,7 +55,7 @@ Public Class PanelTests
 
     <Fact>
     Public Sub TreeIsRebuiltOnEachOpeningAndShowsEachPanelUnderItsNode()
-        Dim d As MeterSettingsDialog = Global.TalvaTo.My.MyProject.Forms.MeterSettingsDialog
+        Dim d As MeterSettingsDialog = Fresh()
         Dim seen As New List(Of String)
         Dim tick As New Timer With {.Interval = 50}
         AddHandler tick.Tick, Sub()
