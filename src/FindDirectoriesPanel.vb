@@ -60,18 +60,17 @@ Public Class FindDirectoriesPanel
     End Sub
 
     ''' <summary>
-    ''' k,s goes last: mr,21 also stores the K-factor mode, and the k,s reply must be the one that
-    ''' stays.
+    ''' The K-factor mode comes from k,s; mr,21 (the same mode) is not read, as its reply would land
+    ''' in txtUDKfactor.
     ''' </summary>
     Private Sub UpdateParameters()
         MainForm.ProgressBar1.Visible = True
         MainForm.ProgressBar1.Minimum = 1
-        MainForm.ProgressBar1.Maximum = 8
+        MainForm.ProgressBar1.Maximum = 7
         MainForm.ProgressBar1.Value = 1
         MainForm.ProgressBar1.Step = 1
         SendComandToTxQueue("u,s")
         SendComandToTxQueue("mr,20")
-        SendComandToTxQueue("mr,21")
         SendComandToTxQueue("mr,22")
         SendComandToTxQueue("mr,23")
         SendComandToTxQueue("mr,24")

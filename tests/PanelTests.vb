@@ -4,6 +4,16 @@
 ''' ExececuteMethodButton queue the set commands.
 ''' </summary>
 Public Class PanelTests
+    Implements IDisposable
+
+    ''' <summary>Leaves no panel behind for the next test, of this class or another.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Fresh()
+        For Each t As Type In GetType(TaskPanelBase).Assembly.GetTypes()
+            Dim field As Reflection.FieldInfo = t.GetField("panelInstance")
+            If t.IsSubclassOf(GetType(TaskPanelBase)) And field IsNot Nothing Then field.SetValue(Nothing, Nothing)
+        Next
+    End Sub
 
     ''' <summary>A fresh dialog; the panel it shows is taken out first, as panels live on.</summary>
     Private Shared Function Fresh() As MeterSettingsDialog
@@ -98,7 +108,7 @@ Public Class PanelTests
     <Fact>
     Public Sub UnitsAndKFactorAreSetAndReadBack()
         Dim p As FindDirectoriesPanel = Open(Of FindDirectoriesPanel)("Measuring Units & K-Factors")
-        Replies("u,s", "UL/min", "mr,20", "3", "mr,21", "I", "mr,22", "1.0", "mr,23", "60", "mr,24", "N", "k,s", "KI,[03]Ammonia")
+        Replies("u,s", "UL/min", "mr,20", "3", "mr,22", "1.0", "mr,23", "60", "mr,24", "N", "k,s", "KI,[03]Ammonia")
         Assert.Equal("L/min", p.cmbVolUnits.SelectedItem)
         Assert.Equal("Internal", p.cmbKFMode.SelectedItem)
         Assert.Equal("Ammonia", p.lblKFIIName.Text)
