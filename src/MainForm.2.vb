@@ -22,12 +22,12 @@ Partial Public Class MainForm
     Friend AllPI_TM2_RawIndex As Integer
     Friend AllPI_Alm_RawIndex As Integer
     Friend EU_All_PI_Command As String
-    Friend TAlmOnOff() As Button
-    Friend TAlmPanel() As Panel
-    Friend PAlmOnOff() As Button
-    Friend PAlmPanel() As Panel
-    Friend TempAlarm() As Label
-    Friend PressAlarm() As Label
+    Friend TAlmOnOff(64) As Button
+    Friend TAlmPanel(64) As Panel
+    Friend PAlmOnOff(64) As Button
+    Friend PAlmPanel(64) As Panel
+    Friend TempAlarm(64) As Label
+    Friend PressAlarm(64) As Label
     Friend MixtureActive As Boolean
 
     Friend WithEvents Label11 As System.Windows.Forms.Label
@@ -358,7 +358,7 @@ Partial Public Class MainForm
             TableLayoutPanel1.Controls.Add(PAlmPanel(0), 10, 0)
         End If
 
-
+        AddSetPointColumn(AddressOf SetPText_KeyPressCurrent)
         TableLayoutPanel1.ResumeLayout()
     End Sub
 
@@ -395,12 +395,12 @@ Partial Public Class MainForm
     Private Sub cboEngUnit_All_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
         Dim i As Integer
         Dim RawIndex As Integer
-        Dim myctrl As Control = FindFocussedControl(Me)
+        Dim myctrl As Control = sender
 
 
-        ' Controls with a TabIndex below 50 are ignored, so focus elsewhere queues nothing.
+        ' Controls with a TabIndex below 50 are ignored, so they queue nothing.
         If myctrl.TabIndex >= 50 Then
-            ' The row comes from the TabIndex of the focused control, not from sender. Unit combos
+            ' The row comes from the TabIndex of the sender, the row's own combo. Unit combos
             ' sit at 53 + 4 × row, so TabIndex 61 gives (61 - 53) / 4 = 2. CInt rounds a
             ' fractional quotient, so 1.5 becomes 2 and picks a neighbouring row.
             RawIndex = CInt((myctrl.TabIndex - 53) / 4)
@@ -448,7 +448,7 @@ Partial Public Class MainForm
     Private Sub Tot1_OnOff_All_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim i As Integer
         Dim RawIndex As Integer
-        Dim myctrl As Control = FindFocussedControl(Me)
+        Dim myctrl As Control = sender
 
         If myctrl.TabIndex >= 50 Then
             ' Same scheme with offset 51 for the totalizer buttons: TabIndex 55 gives row 1. The
@@ -476,7 +476,7 @@ Partial Public Class MainForm
     Private Sub Alm_OnOff_All_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim i As Integer
         Dim RawIndex As Integer
-        Dim myctrl As Control = FindFocussedControl(Me)
+        Dim myctrl As Control = sender
         If myctrl.TabIndex >= 50 Then
             ' Offset 52 for the alarm buttons: TabIndex 60 gives (60 - 52) / 4 = row 2.
             RawIndex = CInt((myctrl.TabIndex - 52) / 4)

@@ -6,7 +6,7 @@ Partial Public Class MainForm
     Public strCurrentAddress As String
     Public strAllPI_SP_Address As String
     Public CurDevInd As Integer
-    Public myDeviceName() As String
+    Public myDeviceName(64) As String
 
     Friend TotalPIDev As Integer
     Friend NumOfControllers As Integer
@@ -14,22 +14,22 @@ Partial Public Class MainForm
     Friend AllPI_SP_Index As Integer
     Friend AllPI_SP_Value As String
 
-    Friend DeviceNum() As System.Windows.Forms.Label
-    Friend TagName() As System.Windows.Forms.Label
-    Friend SetPoint() As System.Windows.Forms.TextBox
-    Friend FlowRate() As System.Windows.Forms.Label
-    Friend Totalizer() As System.Windows.Forms.Label
-    Friend FlowAlarm() As System.Windows.Forms.Label
-    Friend Tot1OnOff() As System.Windows.Forms.Button
-    Friend AlmOnOff() As System.Windows.Forms.Button
-    Friend Tot1Panel() As Panel
-    Friend AlmPanel() As Panel
-    Friend cboEngUnit() As ComboBox
-    Friend EUCondition() As Label
-    Friend TempReading() As Label
-    Friend PressReading() As Label
+    Friend DeviceNum(64) As System.Windows.Forms.Label
+    Friend TagName(64) As System.Windows.Forms.Label
+    Friend SetPoint(64) As System.Windows.Forms.TextBox
+    Friend FlowRate(64) As System.Windows.Forms.Label
+    Friend Totalizer(64) As System.Windows.Forms.Label
+    Friend FlowAlarm(64) As System.Windows.Forms.Label
+    Friend Tot1OnOff(64) As System.Windows.Forms.Button
+    Friend AlmOnOff(64) As System.Windows.Forms.Button
+    Friend Tot1Panel(64) As Panel
+    Friend AlmPanel(64) As Panel
+    Friend cboEngUnit(64) As ComboBox
+    Friend EUCondition(64) As Label
+    Friend TempReading(64) As Label
+    Friend PressReading(64) As Label
     Private toolTip1 As ToolTip
-    Friend Shared AllPIDevIndexes() As Integer
+    Friend Shared AllPIDevIndexes(64) As Integer
 
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
@@ -320,6 +320,7 @@ Partial Public Class MainForm
                 TableLayoutPanel1.Controls.Add(PressReading(intPos), 8, intPos)
             Next
         End If
+        AddSetPointColumn(AddressOf SetPText_KeyPress)
         TableLayoutPanel1.ResumeLayout()
         Refresh()
     End Sub
@@ -335,9 +336,9 @@ Partial Public Class MainForm
         ' Enter is acted on; anything else is cancelled.
         If Not IsNumeric(Chr(KeyAscii)) And KeyAscii <> 8 And KeyAscii <> 46 Then
             If KeyAscii = 13 Then
-                lastControl = FindFocussedControl(Me)
+                lastControl = sender
                 If lastControl.TabIndex >= 50 Then
-                    ' The row comes from the focused control's TabIndex, taking each row's
+                    ' The row comes from the sender's TabIndex, taking each row's
                     ' controls to start at 50 + 4 * row. For example, 58 gives (58 - 50) / 4 = 2.
                     ' "/" yields a Double that is rounded when stored in the Integer.
                     book = (lastControl.TabIndex - 50) / 4
@@ -404,5 +405,664 @@ Partial Public Class MainForm
         End While
         Return ctr
     End Function
+
+
+    Friend RS232 As Boolean
+    Friend RunPIupdateActive As Boolean
+    Friend RunAllPIupdateActive As Boolean
+    Friend SyncAllActive As Boolean
+    Friend SyncCurrentActive As Boolean
+    Friend AllDevSynchronized As Boolean
+    Friend AllPIallRead As Boolean
+    Friend CurDevIndexTmp As Integer
+    Friend AllDev As Integer
+    Friend PI_Current_TimerTimeOut As Integer
+    Friend FAlarmStatusHold As String
+    Friend EventCodeHold As Integer
+    Friend EU_Hold As String
+    Friend RS485BusTable As New DataTable
+    Friend TableExsist As Boolean
+    Friend PITable As DataTable
+
+    ' The commands of one synchronisation of a meter. The reply to the last, t,s, ends it.
+    Private Shared ReadOnly SyncQueries() As String = {"mr,1", "mr,2", "mi", "g,s", "u,s", "fc,s", "tr", "a,s", "t,s"}
+    Private ReceiveBuffer As String = ""
+    Private SyncAllPos As Integer
+    Private AllPIRequestSent As Integer
+    Private PILogActive As Boolean
+    Friend PILogFile As String = IO.Path.Combine(Application.StartupPath, "PILog.csv")
+
+    Private Sub MainForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        ComPorts.FindComPorts()
+        If Not ComPorts.comPortExists Then MessageBox.Show(ComPorts.noComPortsMessage)
+        UserPort1 = New ComPorts
+        AddHandler ComPorts.UserInterfaceData, AddressOf AccessForm
+
+        ' The saved choice of port and interface, or the first port found.
+        UserPort1.SavedPortName = My.Settings.PortName
+        If UserPort1.SavedPortName = "" And ComPorts.comPortExists Then UserPort1.SavedPortName = ComPorts.myPortNames(0)
+        If ComPorts.comPortExists Then cboPortName.Items.AddRange(ComPorts.myPortNames)
+        If UserPort1.SavedPortName <> "" And Not cboPortName.Items.Contains(UserPort1.SavedPortName) Then cboPortName.Items.Add(UserPort1.SavedPortName)
+        cboPortName.SelectedItem = UserPort1.SavedPortName
+        If My.Settings.RS232 Then cboInterface.SelectedIndex = 1 Else cboInterface.SelectedIndex = 0
+        SetSelectedPort()
+        LoadBusTable()
+
+        tmrTxQueue.Start()
+        ' Mono's SerialPort never raises DataReceived, so the port is polled instead.
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then tmrRxPoll.Start()
+    End Sub
+
+    ''' <summary>
+    ''' Loads the RS-485 bus list from My.Settings into the meters, as BusSettingsDialog saves it.
+    ''' </summary>
+    Friend Sub LoadBusTable()
+        Dim intPos As Integer
+        Dim intActive As Integer = 0
+        Dim row As DataRow
+        If My.Settings.RS485Bus IsNot Nothing AndAlso My.Settings.RS485Bus.Count > 0 Then
+            RS485BusTable = BusSettingsDialog.GetBusTable()
+        End If
+        If TableExsist Then
+            For intPos = 0 To RS485BusTable.Rows.Count - 1
+                row = RS485BusTable.Rows(intPos)
+                allGiDevices(intPos).RS845Address = row("Address").ToString
+                allGiDevices(intPos).PresentOnBus = (row("Active").ToString = "1")
+                If allGiDevices(intPos).PresentOnBus Then intActive = intActive + 1
+            Next
+            DisplayDeviceAddresses()
+            ToolStripStatusLabel8.Text = "Total Devices: " & RS485BusTable.Rows.Count & "/" & intActive
+        End If
+    End Sub
+
+    Private Sub MainForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        tmrTxQueue.Stop()
+        tmrRxTimeOut.Stop()
+        tmrPIRead.Stop()
+        tmrAllPIRead.Stop()
+        tmrSincAll.Stop()
+        tmrRxPoll.Stop()
+        If UserPort1 IsNot Nothing Then
+            UserPort1.CloseComPort(UserPort1.SelectedPort)
+            RemoveHandler ComPorts.UserInterfaceData, AddressOf AccessForm
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Gives the port the saved name, bit rate and handshake. A fresh SerialPort replaces the old
+    ''' one, which OpenComPort closes as PreviousPort, so DataReceived is never attached twice.
+    ''' </summary>
+    Private Sub SetSelectedPort()
+        UserPort1.PreviousPort = UserPort1.SelectedPort
+        UserPort1.SelectedPort = New System.IO.Ports.SerialPort
+        If UserPort1.SavedPortName <> "" Then UserPort1.SelectedPort.PortName = UserPort1.SavedPortName
+        UserPort1.SelectedPort.BaudRate = UserPort1.SavedBitRate
+        UserPort1.SelectedPort.Handshake = UserPort1.SavedHandshake
+        UserPort1.PortChanged = True
+        UserPort1.PortOpen = False
+        AccessForm("DisplayCurrentSettings", "", Color.Black)
+    End Sub
+
+    Private Sub cboPortName_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboPortName.SelectedIndexChanged
+        If UserPort1 Is Nothing Or cboPortName.SelectedIndex < 0 Then Return
+        UserPort1.SavedPortName = cboPortName.SelectedItem.ToString
+        My.Settings.PortName = UserPort1.SavedPortName
+        SetSelectedPort()
+    End Sub
+
+    Private Sub cboInterface_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboInterface.SelectedIndexChanged
+        RS232 = (cboInterface.SelectedIndex = 1)
+        My.Settings.RS232 = RS232
+        If UserPort1 IsNot Nothing Then UserPort1.SavedInterface = RS232
+        ' RS-232 reaches one meter, number 1 (index 0).
+        ToolStripComboBox1.Enabled = Not RS232
+        If RS232 Then
+            CurDevInd = 0
+        ElseIf ToolStripComboBox1.SelectedIndex >= 0 Then
+            CurDevInd = ToolStripComboBox1.SelectedIndex
+        End If
+        strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+        If UserPort1 IsNot Nothing Then AccessForm("DisplayCurrentSettings", "", Color.Black)
+    End Sub
+
+    Private Sub ToolStripComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripComboBox1.SelectedIndexChanged
+        If ToolStripComboBox1.SelectedIndex >= 0 Then
+            CurDevInd = ToolStripComboBox1.SelectedIndex
+            strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Lists the bus table's meters in ToolStripComboBox1; item i is meter index i.
+    ''' </summary>
+    Friend Sub DisplayDeviceAddresses()
+        Dim intPos As Integer
+        Dim row As DataRow
+        ToolStripComboBox1.Items.Clear()
+        For intPos = 0 To RS485BusTable.Rows.Count - 1
+            row = RS485BusTable.Rows(intPos)
+            myDeviceName(intPos) = row("Description").ToString
+            ToolStripComboBox1.Items.Add(row("Number").ToString & ": " & row("Address").ToString & " " & myDeviceName(intPos))
+        Next
+        If CurDevInd < ToolStripComboBox1.Items.Count Then ToolStripComboBox1.SelectedIndex = CurDevInd
+    End Sub
+
+    ''' <summary>
+    ''' Runs every ComPorts.UserInterfaceData action on the UI thread, where the parsers' default
+    ''' form instances live.
+    ''' </summary>
+    Friend Sub AccessForm(ByVal action As String, ByVal textToAdd As String, ByVal textColor As Color)
+        Dim intPos As Integer
+        Dim reply As String
+        If InvokeRequired Then
+            BeginInvoke(New AccessFormMarshalDelegate(AddressOf AccessForm), action, textToAdd, textColor)
+            Return
+        End If
+        Select Case action
+            Case "AppendToReceiveCommandBufer"
+                ' A reply ends at CR; LF and empty pieces are dropped. Each piece leaves the buffer
+                ' before it is parsed, and the queue is freed only after the parser has used
+                ' myCommandInfo.
+                ReceiveBuffer = ReceiveBuffer & textToAdd
+                intPos = InStr(ReceiveBuffer, vbCr)
+                Do While intPos > 0
+                    reply = Replace(Strings.Left(ReceiveBuffer, intPos - 1), vbLf, "")
+                    ReceiveBuffer = Mid(ReceiveBuffer, intPos + 1)
+                    If Len(reply) > 0 Then
+                        tmrRxTimeOut.Stop()
+                        UserPort1.ProcessRxMessage(reply)
+                        UserPort1.ReadyToTransmit = True
+                    End If
+                    intPos = InStr(ReceiveBuffer, vbCr)
+                Loop
+            Case "AppendToMonitorTextBox"
+                AppendToMonitor(Replace(Replace(textToAdd, vbLf, ""), vbCr, vbLf), textColor)
+            Case "DisplayTransmitedDataInTr"
+                AppendToMonitor(textToAdd & vbLf, textColor)
+            Case "DisplayStatus"
+                If Len(textToAdd) > 0 Then
+                    ToolStripStatusLabel2.Text = textToAdd
+                ElseIf UserPort1.SelectedPort.IsOpen Then
+                    ToolStripStatusLabel2.Text = "Port open"
+                Else
+                    ToolStripStatusLabel2.Text = "Port closed"
+                End If
+                ToolStripStatusLabel2.ForeColor = textColor
+            Case "DisplayCurrentSettings"
+                ToolStripStatusLabel1.Text = UserPort1.SelectedPort.PortName & " " & UserPort1.SelectedPort.BaudRate & " " & UserPort1.SelectedPort.Handshake.ToString & IIf(RS232, " RS-232", " RS-485") & IIf(UserPort1.SelectedPort.IsOpen, " open", " closed")
+            Case "UpdateStatusLabel"
+                ' A command has gone out: its reply is due within tmrRxTimeOut.Interval.
+                tmrRxTimeOut.Stop()
+                tmrRxTimeOut.Start()
+                ToolStripStatus_TQ.Text = "TQ:" & ComPorts.TxQueueTailIndex
+                If ComPorts.TxQueueTailIndex = 0 Then ToolStripStatus_TQ.BackColor = SystemColors.Control
+        End Select
+    End Sub
+
+    Private Sub AppendToMonitor(ByVal text As String, ByVal textColor As Color)
+        If rtbMonitor.TextLength > 20000 Then rtbMonitor.Clear()
+        rtbMonitor.SelectionStart = rtbMonitor.TextLength
+        rtbMonitor.SelectionColor = textColor
+        rtbMonitor.AppendText(text)
+        rtbMonitor.ScrollToCaret()
+    End Sub
+
+    Private Sub tmrTxQueue_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrTxQueue.Tick
+        UserPort1.ProcessTxQueue()
+    End Sub
+
+    Private Sub tmrRxPoll_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrRxPoll.Tick
+        If UserPort1.SelectedPort.IsOpen AndAlso UserPort1.SelectedPort.BytesToRead > 0 Then UserPort1.DataReceived(Nothing, Nothing)
+    End Sub
+
+    ''' <summary>
+    ''' No reply came: frees the queue and drops the partial reply. A sync of all meters skips the
+    ''' silent meter, the all-meter run moves to the next one, and the current-meter run reads again.
+    ''' </summary>
+    Friend Sub tmrRxTimeOut_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrRxTimeOut.Tick
+        tmrRxTimeOut.Stop()
+        ' Already free: the reply came before the transmission was reported.
+        If UserPort1.ReadyToTransmit Then Return
+        UserPort1.ReadyToTransmit = True
+        ReceiveBuffer = ""
+        If Not HW_RS485Find.SearchAddress_Active Then AccessForm("DisplayStatus", ComPorts.Rx_TimeOutComPortsMessage, Color.Red)
+        If SyncAllActive Then
+            ComPorts.TxQueueTailIndex = 0
+            tmrSincAll.Start()
+        ElseIf RunAllPIupdateActive And AllDevSynchronized Then
+            ComPorts.TxQueueTailIndex = 0
+            allPiDevices(CurDevInd).AllPIErrorCounter = allPiDevices(CurDevInd).AllPIErrorCounter + 1
+            If AllDev < TotalPIDev - 1 Then
+                AllDev = AllDev + 1
+            Else
+                AllDev = 0
+                AllPIallRead = True
+            End If
+            CurDevInd = AllPIDevIndexes(AllDev)
+            strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+            tmrAllPIRead.Start()
+        ElseIf RunPIupdateActive And ComPorts.TxQueueTailIndex = 0 Then
+            PI_Current_TimerTimeOut = PI_Current_TimerTimeOut + 1
+            tmrPIRead.Start()
+        End If
+    End Sub
+
+    ' Opens the port as the menu handlers do before they queue commands.
+    Private Sub OpenPort()
+        If Not UserPort1.PortOpen Then
+            UserPort1.PortOpen = UserPort1.OpenComPort()
+            UserPort1.ReadyToTransmit = True
+            AccessForm("DisplayCurrentSettings", "", Color.Black)
+            AccessForm("DisplayStatus", "", Color.Black)
+        End If
+    End Sub
+
+    ' Shows the progress of count commands; the menus come back when the last one is sent.
+    Private Sub StartProgress(ByVal count As Integer)
+        ProgressBar1.Minimum = 0
+        ProgressBar1.Maximum = count
+        ProgressBar1.Value = 0
+        ProgressBar1.Step = 1
+        ProgressBar1.Visible = True
+        MenuStrip1.Enabled = False
+        ToolStrip1.Enabled = False
+    End Sub
+
+    ' Ends the runs; the all-meter run hands the current meter back.
+    Private Sub StopRuns()
+        tmrPIRead.Stop()
+        tmrAllPIRead.Stop()
+        If RunAllPIupdateActive Then
+            CurDevInd = CurDevIndexTmp
+            strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+        End If
+        RunPIupdateActive = False
+        RunAllPIupdateActive = False
+        PILogActive = False
+        btnPILogControl.Text = "Start PI Log"
+    End Sub
+
+    ''' <summary>
+    ''' Synchronises the current meter; with live, its grid row is then read by tmrPIRead.
+    ''' </summary>
+    Private Sub SyncCurrent(ByVal live As Boolean)
+        StopRuns()
+        OpenPort()
+        strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+        RunPIupdateActive = live
+        SyncCurrentActive = True
+        If live Then
+            EventCodeHold = 0
+            txtEvRegister.Text = "0"
+            lblDEventsList.Text = ""
+            lblPIData.Visible = True
+            txtEvRegister.Visible = True
+            lblDEventsList.Visible = True
+            cmdResetDER.Visible = True
+        End If
+        StartProgress(SyncQueries.Length)
+        For Each query As String In SyncQueries
+            ComPorts.SendComandToTxQueue(query)
+        Next
+    End Sub
+
+    Private Sub SynchronizeToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SynchronizeToolStripMenuItem.Click
+        SyncCurrent(False)
+    End Sub
+
+    Private Sub ReadLiveToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ReadLiveToolStripMenuItem.Click
+        SyncCurrent(True)
+    End Sub
+
+    ''' <summary>
+    ''' The next t,r reply, with no run on, hides the live controls.
+    ''' </summary>
+    Private Sub StopToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles StopToolStripMenuItem.Click
+        StopRuns()
+        ComPorts.SendComandToTxQueue("t,r")
+    End Sub
+
+    ''' <summary>
+    ''' Shows the last readings in row 0, then queues the next read cycle, which ends with t,r:
+    ''' its reply starts this timer again.
+    ''' </summary>
+    Friend Sub tmrPIRead_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrPIRead.Tick
+        Dim intCode As Integer
+        Dim strEvents As String = ""
+        Dim i As Integer
+        tmrPIRead.Stop()
+        If Not RunPIupdateActive Then Return
+        FlowRate(0).Text = allPiDevices(CurDevInd).VolFlow & " " & allGiDevices(CurDevInd).VolFlowUnits
+        Totalizer(0).Text = allPiDevices(CurDevInd).Total1Reading & " " & GetTotalUnitsAllPI(CurDevInd)
+        FlowAlarm(0).Text = allPiDevices(CurDevInd).FlowAlarmReading
+        If allPiDevices(CurDevInd).FlowAlarmReading <> FAlarmStatusHold Then
+            FAlarmStatusHold = allPiDevices(CurDevInd).FlowAlarmReading
+            If FAlarmStatusHold = "H" Or FAlarmStatusHold = "L" Then FlowAlarm(0).ForeColor = Color.Red Else FlowAlarm(0).ForeColor = Color.Black
+        End If
+        If allGiDevices(CurDevInd).TPoption = "Y" Then
+            TempReading(0).Text = allPiDevices(CurDevInd).TempReading
+            PressReading(0).Text = allPiDevices(CurDevInd).PressReading
+            TempAlarm(0).Text = allPiDevices(CurDevInd).TempAlarmReading
+            PressAlarm(0).Text = allPiDevices(CurDevInd).PressAlarmReading
+        End If
+        intCode = CInt(Val("&H" & allPiDevices(CurDevInd).DiagnosticEventReg))
+        If intCode <> EventCodeHold Then
+            EventCodeHold = intCode
+            txtEvRegister.Text = Hex(intCode)
+            For i = 0 To ComPorts.EventCodeDesc.Length - 1
+                If (intCode And (1 << i)) <> 0 Then strEvents = strEvents & IIf(strEvents = "", "", ", ") & ComPorts.EventCodeDesc(i)
+            Next
+            lblDEventsList.Text = strEvents
+        End If
+
+        strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+        ComPorts.SendComandToTxQueue("f")
+        ComPorts.SendComandToTxQueue("e")
+        ComPorts.SendComandToTxQueue("a,r")
+        If allGiDevices(CurDevInd).TPoption = "Y" Then
+            ComPorts.SendComandToTxQueue("tr")
+            ComPorts.SendComandToTxQueue("ta,r")
+            ComPorts.SendComandToTxQueue("pr")
+            ComPorts.SendComandToTxQueue("pa,r")
+        End If
+        ComPorts.SendComandToTxQueue("t,r")
+    End Sub
+
+    Private Sub cmdResetDER_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdResetDER.Click
+        ComPorts.SendComandToTxQueue("e,c")
+    End Sub
+
+    ''' <summary>
+    ''' Lists the meters present on the bus (on RS-232 meter 0 only) in AllPIDevIndexes and starts
+    ''' synchronising them one by one with tmrSincAll.
+    ''' </summary>
+    Friend Sub SyncAllActiveDev()
+        Dim i As Integer
+        Dim n As Integer = 0
+        OpenPort()
+        For i = 0 To 64
+            If (RS232 And i = 0) Or (Not RS232 And allGiDevices(i).PresentOnBus) Then
+                AllPIDevIndexes(n) = i
+                n = n + 1
+            End If
+        Next
+        For i = n To 64
+            AllPIDevIndexes(i) = -1
+        Next
+        TotalPIDev = n
+        If n = 0 Then
+            RunAllPIupdateActive = False
+            MessageBox.Show("No meter is marked present on the bus. Check the Bus Settings.")
+            Return
+        End If
+        CurDevIndexTmp = CurDevInd
+        SyncAllActive = True
+        AllDevSynchronized = False
+        SyncAllPos = -1
+        StartProgress(n * SyncQueries.Length + 1)
+        tmrSincAll.Start()
+    End Sub
+
+    Private Sub SynchronizeAllToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SynchronizeAllToolStripMenuItem.Click
+        StopRuns()
+        SyncAllActiveDev()
+    End Sub
+
+    Private Sub ReadAllToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ReadAllToolStripMenuItem.Click
+        StopRuns()
+        RunAllPIupdateActive = True
+        SyncAllActiveDev()
+    End Sub
+
+    ''' <summary>
+    ''' Synchronises the next listed meter; after the last one builds the all-meter grid and starts
+    ''' the all-meter run or the gas mixture.
+    ''' </summary>
+    Friend Sub tmrSincAll_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrSincAll.Tick
+        Dim i As Integer
+        tmrSincAll.Stop()
+        If Not SyncAllActive Then Return
+        SyncAllPos = SyncAllPos + 1
+        If SyncAllPos < TotalPIDev Then
+            CurDevInd = AllPIDevIndexes(SyncAllPos)
+            strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+            For Each query As String In SyncQueries
+                ComPorts.SendComandToTxQueue(query)
+            Next
+            Return
+        End If
+        SyncAllActive = False
+        AllDevSynchronized = True
+        CurDevInd = CurDevIndexTmp
+        strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+        NumOfControllers = 0
+        For i = 0 To TotalPIDev - 1
+            If allGiDevices(AllPIDevIndexes(i)).TPoption = "Y" Then NumOfControllers = NumOfControllers + 1
+        Next
+        GroupBox1.Text = "Bus PI Data"
+        InitializeTableLayout()
+        ProgressBar1.Visible = False
+        MenuStrip1.Enabled = True
+        ToolStrip1.Enabled = True
+        If RunAllPIupdateActive Then
+            btnPILogControl.Enabled = True
+            AllDev = 0
+            AllPIallRead = False
+            AllPIRequestSent = 0
+            CurDevInd = AllPIDevIndexes(0)
+            strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+            tmrAllPIRead.Start()
+        End If
+        If MixtureActive Then
+            Mixture.ShowDialog()
+            MixtureActive = False
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Turns one pending grid request into its command, then queues the read cycle of the meter in
+    ''' row AllDev, ending with t,r: its reply moves to the next row and starts this timer again.
+    ''' A request sent in the last cycle has had its reply, or its time-out, by now.
+    ''' </summary>
+    Friend Sub tmrAllPIRead_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrAllPIRead.Tick
+        Dim strKfactor As String
+        Dim strUDTimeBase As String
+        Dim strUDDensity As String
+        tmrAllPIRead.Stop()
+        If Not RunAllPIupdateActive Then Return
+        Select Case AllPIRequestSent
+            Case 1
+                AllPI_TM1_Request = False
+            Case 2
+                AllPI_TM2_Request = False
+            Case 3
+                AllPI_Alm_Request = False
+            Case 4
+                AllPISPRequest = False
+        End Select
+        AllPIRequestSent = 0
+        If AllPIallRead Then
+            AllPIallRead = False
+            If PILogActive Then WritePILog()
+        End If
+
+        If AllPI_TM1_Request Then
+            ComPorts.SendComandToTxQueue("t," & AllPI_TM1_Value)
+            AllPIRequestSent = 1
+        ElseIf AllPI_TM2_Request Then
+            If EU_All_PI_Command = "UD" Then
+                ' The full UD command, built as cboEngUnit_SelectedIndexChanged builds it.
+                strUDTimeBase = allGiDevices(AllPI_TM2_Index).UDUnitTimeBase
+                If strUDTimeBase <> "S" And strUDTimeBase <> "M" And strUDTimeBase <> "H" Then strUDTimeBase = "M"
+                strUDDensity = allGiDevices(AllPI_TM2_Index).UDUnitUseDensity
+                If strUDDensity <> "Y" And strUDDensity <> "N" Then strUDDensity = "N"
+                If Val(allGiDevices(AllPI_TM2_Index).UDUnitKfactor) > 0 Then strKfactor = allGiDevices(AllPI_TM2_Index).UDUnitKfactor Else strKfactor = "1.0"
+                ComPorts.SendComandToTxQueue("u,UD," & strKfactor & "," & strUDTimeBase & "," & strUDDensity)
+            Else
+                ComPorts.SendComandToTxQueue("u," & AllPI_TM2_Value)
+            End If
+            AllPIRequestSent = 2
+        ElseIf AllPI_Alm_Request Then
+            ComPorts.SendComandToTxQueue("a," & AllPI_Alm_Value)
+            AllPIRequestSent = 3
+        ElseIf AllPISPRequest And CurDevInd = AllPI_SP_Index Then
+            ' Set points have no route of their own: this one waits for its meter's turn.
+            ComPorts.SendComandToTxQueue("s," & AllPI_SP_Value)
+            AllPIRequestSent = 4
+        End If
+
+        ComPorts.SendComandToTxQueue("f")
+        ComPorts.SendComandToTxQueue("a,r")
+        If allGiDevices(CurDevInd).TPoption = "Y" Then
+            ComPorts.SendComandToTxQueue("tr")
+            ComPorts.SendComandToTxQueue("pr")
+        End If
+        ComPorts.SendComandToTxQueue("t,r")
+    End Sub
+
+    ''' <summary>
+    ''' Shows the latest readings in the existing rows of the all-meter grid and returns them, one
+    ''' row per meter.
+    ''' </summary>
+    Friend Function GetAllPITable() As DataTable
+        Dim intPos As Integer
+        Dim i As Integer
+        Dim table As New DataTable("PITable")
+        table.Columns.Add("Number")
+        table.Columns.Add("Tag")
+        table.Columns.Add("Flow")
+        table.Columns.Add("Units")
+        table.Columns.Add("Totalizer")
+        table.Columns.Add("Alarm")
+        table.Columns.Add("Temperature")
+        table.Columns.Add("Pressure")
+        For intPos = 0 To TotalPIDev - 1
+            i = AllPIDevIndexes(intPos)
+            If i >= 0 Then
+                FlowRate(intPos).Text = allPiDevices(i).VolFlow & " " & allGiDevices(i).VolFlowUnits
+                Totalizer(intPos).Text = allPiDevices(i).Total1Reading & " " & GetTotalUnitsAllPI(i)
+                FlowAlarm(intPos).Text = allPiDevices(i).FlowAlarmReading
+                If NumOfControllers > 0 Then
+                    If allGiDevices(i).TPoption = "Y" Then
+                        TempReading(intPos).Text = allPiDevices(i).TempReading
+                        PressReading(intPos).Text = allPiDevices(i).PressReading
+                    Else
+                        TempReading(intPos).Text = ""
+                        PressReading(intPos).Text = ""
+                    End If
+                End If
+                table.Rows.Add(i + 1, myDeviceName(i), allPiDevices(i).VolFlow, allGiDevices(i).VolFlowUnits, allPiDevices(i).Total1Reading, allPiDevices(i).FlowAlarmReading, allPiDevices(i).TempReading, allPiDevices(i).PressReading)
+            End If
+        Next
+        Return table
+    End Function
+
+    Private Sub btnPILogControl_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnPILogControl.Click
+        PILogActive = Not PILogActive
+        If PILogActive Then btnPILogControl.Text = "Stop PI Log" Else btnPILogControl.Text = "Start PI Log"
+    End Sub
+
+    ' Appends PITable to the CSV log, one line per meter, after every full round of the grid.
+    Private Sub WritePILog()
+        Dim newFile As Boolean = Not IO.File.Exists(PILogFile)
+        If PITable Is Nothing Then Return
+        Using writer As New IO.StreamWriter(PILogFile, True)
+            If newFile Then writer.WriteLine("Time,Number,Tag,Flow,Units,Totalizer,Alarm,Temperature,Pressure")
+            For Each row As DataRow In PITable.Rows
+                writer.WriteLine(Now.ToString("yyyy-MM-dd HH:mm:ss") & "," & String.Join(",", row.ItemArray))
+            Next
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The totalizer unit of a meter: the volume before "/", or CF, Lb, UD and %*s for the flow
+    ''' units without one, as Total1Panel shows it.
+    ''' </summary>
+    Friend Function GetTotalUnitsAllPI(ByVal devIndex As Integer) As String
+        Dim strUnits As String = allGiDevices(devIndex).VolFlowUnits
+        Dim intPos As Integer = InStr(strUnits, "/")
+        If intPos > 0 Then Return Strings.Left(strUnits, intPos - 1)
+        Select Case strUnits
+            Case "CFH", "CFM"
+                Return "CF"
+            Case "LBPH", "LBPM"
+                Return "Lb"
+            Case "UD"
+                Return "UD"
+            Case "%"
+                Return "%*s"
+        End Select
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' Adds the set point column at the right of the grid, one box per row with TabIndex
+    ''' 50 + 4 * row, the row the set point handlers read.
+    ''' </summary>
+    Private Sub AddSetPointColumn(ByVal keyHandler As KeyPressEventHandler)
+        Dim intPos As Integer
+        Dim x As Single = TableLayoutPanel1.Left + 3
+        For Each style As ColumnStyle In TableLayoutPanel1.ColumnStyles
+            x = x + style.Width + 3
+        Next
+        lblSetPointHeader.Location = New Point(CInt(x), 13)
+        TableLayoutPanel1.ColumnCount = TableLayoutPanel1.ColumnCount + 1
+        TableLayoutPanel1.ColumnStyles.Add(New ColumnStyle(SizeType.Absolute, 60))
+        TableLayoutPanel1.MaximumSize = New Size(TableLayoutPanel1.MaximumSize.Width + 63, TableLayoutPanel1.MaximumSize.Height)
+        For intPos = 0 To TableLayoutPanel1.RowCount - 1
+            SetPoint(intPos) = New TextBox
+            SetPoint(intPos).Size = New Size(55, 20)
+            SetPoint(intPos).Margin = New Padding(2, 0, 0, 0)
+            SetPoint(intPos).TabIndex = intPos * 4 + 50
+            AddHandler SetPoint(intPos).KeyPress, keyHandler
+            toolTip1.SetToolTip(SetPoint(intPos), "Set point: type the value and press Enter")
+            TableLayoutPanel1.Controls.Add(SetPoint(intPos), TableLayoutPanel1.ColumnCount - 1, intPos)
+        Next
+    End Sub
+
+    ' Widens the window to the grid during a run.
+    Private Sub GroupBox1_SizeChanged(ByVal sender As Object, ByVal e As EventArgs) Handles GroupBox1.SizeChanged
+        If GroupBox1.Visible And GroupBox1.Right + 24 > ClientSize.Width Then Width = Width + GroupBox1.Right + 24 - ClientSize.Width
+    End Sub
+
+    Private Sub MeterSettingsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MeterSettingsToolStripMenuItem.Click
+        OpenPort()
+        MeterSettingsDialog.ShowDialog()
+    End Sub
+
+    Private Sub BusSettingsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BusSettingsToolStripMenuItem.Click
+        BusSettingsDialog.ShowDialog()
+    End Sub
+
+    Private Sub ExportConfigToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ExportConfigToolStripMenuItem.Click
+        OpenPort()
+        CF_Export.ShowDialog()
+    End Sub
+
+    Private Sub ImportConfigToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ImportConfigToolStripMenuItem.Click
+        OpenPort()
+        CF_Import.ShowDialog()
+    End Sub
+
+    Private Sub DiagnosticToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles DiagnosticToolStripMenuItem.Click
+        OpenPort()
+        Diagnostic.ShowDialog()
+    End Sub
+
+    Private Sub EditConfigToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles EditConfigToolStripMenuItem.Click
+        OpenPort()
+        EditConfig.ShowDialog()
+    End Sub
+
+    Private Sub EventsLogFromFileToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles EventsLogFromFileToolStripMenuItem.Click
+        EL_FromFile.ShowDialog()
+    End Sub
+
+    ' LTCalibration's Cancel sends EU_Hold back if the calibration changed the units.
+    Private Sub LTCalibrationToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles LTCalibrationToolStripMenuItem.Click
+        OpenPort()
+        EU_Hold = allGiDevices(CurDevInd).VolFlowUnits
+        LTCalibration.ShowDialog()
+    End Sub
 
 End Class

@@ -45,6 +45,28 @@ Namespace My
                 Me("RS485Bus") = value
             End Set
         End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("")> _
+        Public Property PortName() As String
+            Get
+                Return CType(Me("PortName"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("PortName") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("False")> _
+        Public Property RS232() As Boolean
+            Get
+                Return CType(Me("RS232"), Boolean)
+            End Get
+            Set(ByVal value As Boolean)
+                Me("RS232") = value
+            End Set
+        End Property
     End Class
 
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _
