@@ -456,12 +456,10 @@ Partial Class MainForm
         '
         'lblDEventsList
         '
-        Me.lblDEventsList.AutoSize = True
         Me.lblDEventsList.ForeColor = System.Drawing.Color.Red
         Me.lblDEventsList.Location = New System.Drawing.Point(156, 58)
-        Me.lblDEventsList.MaximumSize = New System.Drawing.Size(390, 0)
         Me.lblDEventsList.Name = "lblDEventsList"
-        Me.lblDEventsList.Size = New System.Drawing.Size(0, 13)
+        Me.lblDEventsList.Size = New System.Drawing.Size(390, 39)
         Me.lblDEventsList.TabIndex = 4
         Me.lblDEventsList.Visible = False
         '
@@ -493,7 +491,7 @@ Partial Class MainForm
         Me.GroupBox1.Controls.Add(Me.Label7)
         Me.GroupBox1.Controls.Add(Me.Label12)
         Me.GroupBox1.Controls.Add(Me.lblSetPointHeader)
-        Me.GroupBox1.Location = New System.Drawing.Point(12, 82)
+        Me.GroupBox1.Location = New System.Drawing.Point(12, 100)
         Me.GroupBox1.Name = "GroupBox1"
         Me.GroupBox1.Size = New System.Drawing.Size(640, 100)
         Me.GroupBox1.TabIndex = 6

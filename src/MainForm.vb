@@ -724,12 +724,9 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' Shows the last readings in row 0, then queues the next read cycle, which ends with t,r:
-    ''' its reply starts this timer again.
+    ''' its reply starts this timer again. The e reply shows the events register itself.
     ''' </summary>
     Friend Sub tmrPIRead_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrPIRead.Tick
-        Dim intCode As Integer
-        Dim strEvents As String = ""
-        Dim i As Integer
         tmrPIRead.Stop()
         If Not RunPIupdateActive Then Return
         FlowRate(0).Text = allPiDevices(CurDevInd).VolFlow & " " & allGiDevices(CurDevInd).VolFlowUnits
@@ -744,15 +741,6 @@ Partial Public Class MainForm
             PressReading(0).Text = allPiDevices(CurDevInd).PressReading
             TempAlarm(0).Text = allPiDevices(CurDevInd).TempAlarmReading
             PressAlarm(0).Text = allPiDevices(CurDevInd).PressAlarmReading
-        End If
-        intCode = CInt(Val("&H" & allPiDevices(CurDevInd).DiagnosticEventReg))
-        If intCode <> EventCodeHold Then
-            EventCodeHold = intCode
-            txtEvRegister.Text = Hex(intCode)
-            For i = 0 To ComPorts.EventCodeDesc.Length - 1
-                If (intCode And (1 << i)) <> 0 Then strEvents = strEvents & IIf(strEvents = "", "", ", ") & ComPorts.EventCodeDesc(i)
-            Next
-            lblDEventsList.Text = strEvents
         End If
 
         strCurrentAddress = allGiDevices(CurDevInd).RS845Address

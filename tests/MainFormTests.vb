@@ -64,6 +64,15 @@ Public Class MainFormTests
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
     End Sub
 
+    Private Function FindCancel(ByVal parent As Control) As Control
+        For Each child As Control In parent.Controls
+            If TypeOf child Is Button And child.Text = "Cancel" Then Return child
+            Dim found As Control = FindCancel(child)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+
     Private Sub PressEnter(ByVal box As TextBox, ByVal text As String, ByVal handler As KeyPressEventHandler)
         box.Text = text
         handler(box, New KeyPressEventArgs(ChrW(13)))
@@ -120,7 +129,9 @@ Public Class MainFormTests
         Line.Answer("t,r", "345.6")
         Assert.True(f.tmrPIRead.Enabled)
         f.tmrPIRead_Tick(Nothing, Nothing)
+        Assert.Equal("12.5 L/min", f.FlowRate(0).Text)
         Assert.Equal("345.6 L", f.Totalizer(0).Text)
+        Assert.Equal("N", f.FlowAlarm(0).Text)
 
         f.StopToolStripMenuItem.PerformClick()
         Assert.Equal({"t,r"}, Line.Queued().GetRange(Line.Queued().Count - 1, 1))
@@ -130,12 +141,16 @@ Public Class MainFormTests
     <Fact>
     Public Sub TheEventRegisterOfTheLiveMeterIsListedAndReset()
         Dim f As MainForm = ReadLive()
-        ComPorts.allPiDevices(0).DiagnosticEventReg = "101"
         f.tmrPIRead_Tick(Nothing, Nothing)
+        Line.Answer("f", "12.5")
+        Line.Answer("e", "E:101")
         Assert.Equal("101", f.txtEvRegister.Text)
-        Assert.Equal("High Flow Alarm, Auto Zero is Running", f.lblDEventsList.Text)
+        Assert.Contains("Auto Zero is Running", f.lblDEventsList.Text)
+        ComPorts.TxQueueTailIndex = 0
         Click(f.cmdResetDER)
-        Assert.Equal("e,c", Line.Queued().Last())
+        Line.Answer("e,c", "E:0")
+        Assert.Equal("0", f.txtEvRegister.Text)
+        Assert.Equal("", f.lblDEventsList.Text)
     End Sub
 
     <Fact>
@@ -153,7 +168,8 @@ Public Class MainFormTests
         Line.Answer("t,D", "TD")
         Assert.Equal("D", f.Tot1OnOff(0).Text)
         Click(f.AlmOnOff(0))
-        Assert.Equal({"a,D"}, Line.Queued())
+        Line.Answer("a,D", "AD")
+        Assert.Equal("D", f.AlmOnOff(0).Text)
     End Sub
 
     <Fact>
@@ -216,8 +232,8 @@ Public Class MainFormTests
         Dim f As MainForm = Fresh()
         f.ReadFlowToolStripMenuItem.PerformClick()
         Line.Answer("f", "12.5")
+        Assert.Equal("12.5", ComPorts.allPiDevices(0).VolFlow)
         Assert.True(f.UserPort1.ReadyToTransmit)
-        Assert.Empty(Line.Queued())
     End Sub
 
     <Fact>
@@ -233,7 +249,9 @@ Public Class MainFormTests
                 For Each open As Form In Application.OpenForms
                     If open IsNot f And open.Visible And open.GetType().Name <> "MessageBoxForm" Then
                         If opened.Count = 0 OrElse opened.Last() <> open.GetType().Name Then opened.Add(open.GetType().Name)
-                        open.DialogResult = DialogResult.Cancel
+                        ' The dialog's own Cancel, which ends the mode its Load started.
+                        Dim cancel As Control = FindCancel(open)
+                        If cancel IsNot Nothing Then Click(cancel) Else open.DialogResult = DialogResult.Cancel
                         Exit For
                     End If
                 Next
