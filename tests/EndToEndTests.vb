@@ -39,7 +39,14 @@ Public Class EndToEndTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If Line.MainForm().UserPort1 IsNot Nothing Then Line.MainForm().UserPort1.CloseComPort(Line.MainForm().UserPort1.SelectedPort)
+        Dim f As MainForm = Line.MainForm()
+        f.StopToolStripMenuItem.PerformClick()
+        f.tmrTxQueue.Stop()
+        f.tmrRxPoll.Stop()
+        f.tmrRxTimeOut.Stop()
+        f.UserPort1.CloseComPort(f.UserPort1.SelectedPort)
+        f.Hide()
+        Global.TalvaTo.My.Settings.RS485Bus.Clear()
         Started.Reverse()
         For Each p As Process In Started
             If Not p.HasExited Then p.Kill()
@@ -48,30 +55,30 @@ Public Class EndToEndTests
     End Sub
 
     <Fact>
-    Public Sub MeterOnTheBusAnswersThroughThePty()
+    Public Sub AMeterReadLiveFollowsItsSetPoint()
+        Dim f As MainForm = Line.MainForm()
+        Using boxes As New MessageBoxes()
+            f.Show()
+        End Using
         Line.Reset()
-        Dim port As ComPorts = Line.Port()
-        Dim handle As IntPtr = Line.MainForm().Handle
-        AddHandler ComPorts.UserInterfaceData, AddressOf Line.MainForm().AccessForm
-        ComPorts.comPortExists = True
-        port.SelectedPort.PortName = Folder & "/program"
-        For Each command As String In {"u,s", "s,50", "t,s"}
-            ComPorts.SendComandToTxQueue(command)
-        Next
-        WaitFor(Function()
-                    port.ProcessTxQueue()
-                    If port.SelectedPort.IsOpen AndAlso port.SelectedPort.BytesToRead > 0 Then port.DataReceived(Nothing, Nothing)
-                    Return ComPorts.TxQueueTailIndex = 0 AndAlso port.ReadyToTransmit
-                End Function)
-        Thread.Sleep(1500)
-        ComPorts.SendComandToTxQueue("f")
-        WaitFor(Function()
-                    port.ProcessTxQueue()
-                    If port.SelectedPort.IsOpen AndAlso port.SelectedPort.BytesToRead > 0 Then port.DataReceived(Nothing, Nothing)
-                    Return ComPorts.TxQueueTailIndex = 0 AndAlso port.ReadyToTransmit
-                End Function)
-        Assert.Equal("L/min", ComPorts.allGiDevices(0).VolFlowUnits)
-        Assert.InRange(Val(ComPorts.allPiDevices(0).VolFlow), 45, 50)
+        f.tmrTxQueue.Start()
+        f.tmrRxPoll.Start()
+        f.cboPortName.Items.Add(Folder & "/program")
+        f.cboPortName.SelectedItem = Folder & "/program"
+        f.cboInterface.SelectedIndex = 0
+        Global.TalvaTo.My.Settings.RS485Bus = New Specialized.StringCollection From {"1,01,Inlet,1", "2,02,Outlet,1"}
+        f.LoadBusTable()
+        f.ToolStripComboBox1.SelectedIndex = 0
+
+        f.ReadLiveToolStripMenuItem.PerformClick()
+        WaitFor(Function() f.FlowRate(0) IsNot Nothing AndAlso f.FlowRate(0).Text = "0 L/min")
+        Assert.Equal("S/N: TF020001", f.ToolStripStatusLabel6.Text)
+        Assert.Equal("21.1", f.TempReading(0).Text)
+
+        f.SetPoint(0).Text = "40"
+        f.SetPText_KeyPressCurrent(f.SetPoint(0), New KeyPressEventArgs(ChrW(13)))
+        WaitFor(Function() Math.Abs(Val(f.FlowRate(0).Text) - 40) < 0.5)
+        Assert.EndsWith(" L/min", f.FlowRate(0).Text)
     End Sub
 
 End Class
