@@ -19,7 +19,10 @@ Public Class Diagnostic
     Public AZ_Hold As String = "N"
 
 #Region "Initialize Diagnostic form"
-    Private Sub Diagnostic_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Diagnostic_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Call InitializeUserControls()
+        ' Timer2 puts the flow units into row 0 once the form is up.
+        Timer2.Start()
         ComNum = 0
         For i As Byte = 0 To 11
             If chkMask(i).Checked Then
@@ -50,7 +53,21 @@ Public Class Diagnostic
     End Sub
 
     Private Sub InitializeUserControls()
+        Dim names() As String = {"Flow Rate", "Temperature", "Reading 2", "Sensor Zero", "DAC Update", "Reading 5", _
+                                 "Reading 6", "Sensor Comp. Avg.", "Reading 8", "Reading 9", "Pressure", "Reading 11"}
 
+        ' Built once, as in AER_Panel: row i is the mask box naming reading i, its value (lblDescr)
+        ' and its units (labels). The form is hidden, not closed, so the rows stay.
+        If (FormCompLoaded = False) Then
+            Me.TableLayoutPanel1.CellBorderStyle = Windows.Forms.TableLayoutPanelCellBorderStyle.Single
+            For i As Integer = 0 To 11
+                chkMask(i) = New CheckBox : chkMask(i).Size = New Size(125, 20) : chkMask(i).Text = names(i) : TableLayoutPanel1.Controls.Add(chkMask(i), 0, i)
+                AddHandler chkMask(i).Click, AddressOf CheckBox_Click
+                lblDescr(i) = New Label : lblDescr(i).Size = New Size(130, 20) : lblDescr(i).TextAlign = ContentAlignment.MiddleLeft : lblDescr(i).Text = "" : TableLayoutPanel1.Controls.Add(lblDescr(i), 1, i)
+                labels(i) = New Label : labels(i).Size = New Size(50, 20) : labels(i).TextAlign = ContentAlignment.MiddleLeft : labels(i).Text = If(i = 4, "", "Cnt") : TableLayoutPanel1.Controls.Add(labels(i), 2, i)
+            Next
+            FormCompLoaded = True
+        End If
     End Sub
 
 #End Region

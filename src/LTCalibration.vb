@@ -161,6 +161,7 @@ Public Class LTCalibration
         toolTip1.SetToolTip(chbAutoAdj, "Automatically Adjust Linearizer Counts when Error within +/-2.5 %FS")
         toolTip1.SetToolTip(TextBox1, "TORVEDOR Measured Flow Rate")
         toolTip1.SetToolTip(lblSensorCounts, "Sensor Compensated Average Reading")
+        InitializeUserControls()
         GetLinTable()
 
         If cmbVolUnits.Items.Count = 0 Then
@@ -181,6 +182,26 @@ Public Class LTCalibration
         End If
 
 
+    End Sub
+
+    ''' <summary>
+    ''' Builds the eleven table rows once: the row's radio button, its PFS box (%F.S.), its counts
+    ''' box (Lin. Counts) and the EE addresses of the two, PFS/counts. The boxes stay disabled
+    ''' until their row is selected.
+    ''' </summary>
+    Private Sub InitializeUserControls()
+        If Not LTFormCompLoaded Then
+            For i As Integer = 0 To 10
+                rdButton(i) = New RadioButton : rdButton(i).Size = New Size(20, 20) : TableLayoutPanel1.Controls.Add(rdButton(i), 0, i)
+                AddHandler rdButton(i).Click, AddressOf RadioButton_Click
+                txtPFS(i) = New TextBox : txtPFS(i).Size = New Size(60, 20) : txtPFS(i).Enabled = False : TableLayoutPanel1.Controls.Add(txtPFS(i), 1, i)
+                AddHandler txtPFS(i).KeyPress, AddressOf PFSTextBox_KeyPress
+                txtFreqVal(i) = New TextBox : txtFreqVal(i).Size = New Size(80, 20) : txtFreqVal(i).Enabled = False : TableLayoutPanel1.Controls.Add(txtFreqVal(i), 2, i)
+                AddHandler txtFreqVal(i).KeyPress, AddressOf FreqTextBox_KeyPress
+                labels(i) = New Label : labels(i).Size = New Size(58, 20) : labels(i).TextAlign = ContentAlignment.MiddleLeft : labels(i).Text = CStr(134 - 2 * i) & "/" & CStr(133 - 2 * i) : TableLayoutPanel1.Controls.Add(labels(i), 3, i)
+            Next
+            LTFormCompLoaded = True
+        End If
     End Sub
 
     Friend Function GetLinTable() As Integer
