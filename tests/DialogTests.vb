@@ -274,6 +274,11 @@ Public Class DialogTests
             PressKey(d.txtFreqVal(5), ChrW(13))
             d.txtPFS(5).Text = "51"
             PressKey(d.txtPFS(5), ChrW(13))
+            Using boxes As New MessageBoxes()
+                d.txtPFS(5).Text = "150"
+                PressKey(d.txtPFS(5), ChrW(13))
+                Assert.StartsWith("PFS Value is out of the range [0-100.0] %F.S.: 150", boxes.Texts.Last())
+            End Using
             Assert.Equal({"mw,123,1650", "mw,124,0.51"}, Line.Queued())
 
             d.PrintForm1.PrintAction = PrintAction.PrintToFile
@@ -481,12 +486,17 @@ Public Class DialogTests
         Try
             d.Show()
             Assert.Equal("1", d.lblActiveDev.Text)
-            d.DataGridView1.Rows(1).Cells("PresentOnBus").Value = True
-            d.DataGridView1.Rows(1).Cells("Description").Value = "Meter C"
+            Dim grid As DataGridView = d.DataGridView1
+            grid.CurrentCell = grid.Rows(1).Cells("Address")
+            grid.BeginEdit(True)
+            grid.EditingControl.Text = "1C"
+            grid.EndEdit()
+            grid.Rows(1).Cells("PresentOnBus").Value = True
+            grid.Rows(1).Cells("Description").Value = "Meter C"
             d.btnSave.PerformClick()
-            Assert.Equal({"1,01,Meter A,1", "2,02,Meter C,1"}, bus.Cast(Of String)().ToArray())
+            Assert.Equal({"1,01,Meter A,1", "2,1C,Meter C,1"}, bus.Cast(Of String)().ToArray())
             Assert.True(ComPorts.allGiDevices(1).PresentOnBus)
-            Assert.Equal("02", ComPorts.allGiDevices(1).RS845Address)
+            Assert.Equal("1C", ComPorts.allGiDevices(1).RS845Address)
             Assert.Equal("Total Devices: 2/2", Line.MainForm().ToolStripStatusLabel8.Text)
         Finally
             d.Dispose()
@@ -501,6 +511,7 @@ Public Class DialogTests
         Dim ee As EE_Access = Forms().EE_Access
         Dim m As Mixture = Forms().Mixture
         Dim dg As Diagnostic = Forms().Diagnostic
+        Dim bs As BusSettingsDialog = Forms().BusSettingsDialog
         Try
             Using boxes As New MessageBoxes(DialogResult.OK)
                 ee.Show()
@@ -523,12 +534,28 @@ Public Class DialogTests
                 dg.txtDAC2Reg.Text = "5000"
                 PressKey(dg.txtDAC2Reg, ChrW(13))
                 Assert.StartsWith("Flow Analog Output [DAC1] Value is out of the range [0-4095] counts: 5000", boxes.Texts.Last())
+
+                Dim bus As Specialized.StringCollection = Global.TalvaTo.My.MySettings.Default.RS485Bus
+                bus.Clear()
+                bus.Add("1,01,Meter A,1")
+                bus.Add("2,02,Meter B,1")
+                bs.Show()
+                Dim grid As DataGridView = bs.DataGridView1
+                grid.CurrentCell = grid.Rows(1).Cells("Address")
+                grid.BeginEdit(True)
+                grid.EditingControl.Text = "01"
+                grid.EndEdit()
+                grid.BindingContext(grid.DataSource).EndCurrentEdit()
+                bus.Clear()
+                Assert.StartsWith("Duplicated value in the Address Field", boxes.Texts.Last())
+                Assert.Equal("02", grid.Rows(1).Cells("Address").Value)
             End Using
             Assert.Empty(Line.Queued())
         Finally
             ee.Dispose()
             m.Dispose()
             dg.Dispose()
+            bs.Dispose()
         End Try
     End Sub
 
