@@ -31,11 +31,6 @@ Public Class DialogTests
         GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {New KeyPressEventArgs(key)})
     End Sub
 
-    ''' <summary>Calls a menu handler of the main window, as its menu item does.</summary>
-    Private Shared Sub Menu(ByVal handler As String)
-        Line.MainForm().GetType().GetMethod(handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Line.MainForm(), {Nothing, EventArgs.Empty})
-    End Sub
-
     ''' <summary>
     ''' Opens a modal dialog with opener and runs body inside its modal loop; a failure in body
     ''' hides the dialog and is thrown here.
@@ -59,6 +54,11 @@ Public Class DialogTests
         If failure IsNot Nothing Then failure.Throw()
     End Sub
 
+    ''' <summary>Opens the dialog from the main window's menu and runs body while it is up.</summary>
+    Private Shared Sub FromMenu(ByVal item As ToolStripMenuItem, ByVal dialog As Form, ByVal body As Action)
+        WhileModal(dialog, Sub() item.PerformClick(), body)
+    End Sub
+
     ''' <summary>Prints, or without any printer (as under Mono here) shows it got to the printer.</summary>
     Private Shared Sub Print(ByVal button As Button)
         If PrinterSettings.InstalledPrinters.Count = 0 Then
@@ -72,30 +72,28 @@ Public Class DialogTests
     Public Sub ZeroAdjust_ReadsWritesAndRunsZeroNow()
         Line.Reset()
         Dim f As EL_FromEE = Forms().EL_FromEE
-        Try
-            f.Show()
-            Line.Answer("z,v", "ZV,2000")
-            Assert.Equal(2000D, f.NumericUpDown1.Value)
-            f.NumericUpDown1.Value = 2100
-            f.Button4.PerformClick()
-            Line.Answer("z,v,2100", "ZV,2100")
-            Line.Answer("z,w", "ZW")
+        FromMenu(Line.MainForm().ZeroAdjustToolStripMenuItem, f,
+                 Sub()
+                     Line.Answer("z,v", "ZV,2000")
+                     Assert.Equal(2000D, f.NumericUpDown1.Value)
+                     f.NumericUpDown1.Value = 2100
+                     f.Button4.PerformClick()
+                     Line.Answer("z,v,2100", "ZV,2100")
+                     Line.Answer("z,w", "ZW")
 
-            f.Button5.PerformClick()
-            Assert.False(f.GroupBox1.Enabled Or f.Button2.Enabled Or f.Button5.Enabled)
-            Line.Answer("z,n", "ZN")
-            AnswerWhenQueued("z,s", "ZNI,1024")
-            Assert.Equal("1024", f.lblDacZeroCounts.Text)
-            Assert.Equal(1024, f.ProgressBar1.Value)
-            Assert.Equal("25.01 %", f.Label3.Text)
-            AnswerWhenQueued("z,s", "Error#6")
-            Assert.False(f.DoZeroNow_Active Or f.Timer1.Enabled)
-            Assert.True(f.GroupBox1.Enabled And f.Button2.Enabled And f.Button5.Enabled)
-            f.Button2.PerformClick()
-            Assert.False(f.Visible)
-        Finally
-            f.Dispose()
-        End Try
+                     f.Button5.PerformClick()
+                     Assert.False(f.GroupBox1.Enabled Or f.Button2.Enabled Or f.Button5.Enabled)
+                     Line.Answer("z,n", "ZN")
+                     AnswerWhenQueued("z,s", "ZNI,1024")
+                     Assert.Equal("1024", f.lblDacZeroCounts.Text)
+                     Assert.Equal(1024, f.ProgressBar1.Value)
+                     Assert.Equal("25.01 %", f.Label3.Text)
+                     AnswerWhenQueued("z,s", "Error#6")
+                     Assert.False(f.DoZeroNow_Active Or f.Timer1.Enabled)
+                     Assert.True(f.GroupBox1.Enabled And f.Button2.Enabled And f.Button5.Enabled)
+                     f.Button2.PerformClick()
+                 End Sub)
+        f.Dispose()
     End Sub
 
     <Fact>
@@ -105,35 +103,37 @@ Public Class DialogTests
         If IO.File.Exists(path) Then IO.File.Delete(path)
         Dim f As EL_FromEE = Forms().EL_FromEE
         Dim g As EL_FromFile = Forms().EL_FromFile
-        Try
-            f.Show()
-            Line.Answer("z,v", "ZV,0")
-            f.Button1.PerformClick()
-            Line.Answer("sl,s", "SLS:2,0")
-            AnswerWhenQueued("sl,r,0", "01/02/25 10:00:00 E:1:3")
-            AnswerWhenQueued("sl,r,1", "01/02/25 11:30:00 E:1:7")
-            Pump(Function() f.Button6.Enabled, "the log")
-            Dim first As String = "0" & vbTab & "01/02/25" & vbTab & "10:00:00" & vbTab & "3" & vbTab & ComPorts.EventCodeDesc(3)
-            Assert.StartsWith(first & vbNewLine & "1" & vbTab, f.TextBox1.Text)
-            Using boxes As New MessageBoxes(), dialogs As New FileDialogs(path)
-                f.Button6.PerformClick()
-                Assert.Contains("Alarm Events Log has been Saved." & vbCrLf & "Click [OK] to continue.", boxes.Texts)
-            End Using
-            Assert.Equal({first, "1" & vbTab & "01/02/25" & vbTab & "11:30:00" & vbTab & "7" & vbTab & ComPorts.EventCodeDesc(7)}, IO.File.ReadAllLines(path))
+        Dim first As String = "0" & vbTab & "01/02/25" & vbTab & "10:00:00" & vbTab & "3" & vbTab & ComPorts.EventCodeDesc(3)
+        FromMenu(Line.MainForm().ZeroAdjustToolStripMenuItem, f,
+                 Sub()
+                     Line.Answer("z,v", "ZV,0")
+                     f.Button1.PerformClick()
+                     Line.Answer("sl,s", "SLS:2,0")
+                     AnswerWhenQueued("sl,r,0", "01/02/25 10:00:00 E:1:3")
+                     AnswerWhenQueued("sl,r,1", "01/02/25 11:30:00 E:1:7")
+                     Pump(Function() f.Button6.Enabled, "the log")
+                     Assert.StartsWith(first & vbNewLine & "1" & vbTab, f.TextBox1.Text)
+                     Using boxes As New MessageBoxes(), dialogs As New FileDialogs(path)
+                         f.Button6.PerformClick()
+                         Assert.Contains("Alarm Events Log has been Saved." & vbCrLf & "Click [OK] to continue.", boxes.Texts)
+                     End Using
+                     f.Button2.PerformClick()
+                 End Sub)
+        Assert.Equal({first, "1" & vbTab & "01/02/25" & vbTab & "11:30:00" & vbTab & "7" & vbTab & ComPorts.EventCodeDesc(7)}, IO.File.ReadAllLines(path))
 
-            Array.Clear(f.allELRecords, 0, 512)
-            g.Show()
-            Using dialogs As New FileDialogs(path)
-                g.Button3.PerformClick()
-            End Using
-            Assert.Equal("2", g.Label3.Text)
-            Assert.Equal("1", f.allELRecords(1).EventIndex)
-            Assert.True(g.Button4.Enabled)
-            Print(g.Button4)
-        Finally
-            f.Dispose()
-            g.Dispose()
-        End Try
+        Array.Clear(f.allELRecords, 0, 512)
+        FromMenu(Line.MainForm().EventsLogFromFileToolStripMenuItem, g,
+                 Sub()
+                     Using dialogs As New FileDialogs(path)
+                         g.Button3.PerformClick()
+                     End Using
+                     Assert.Equal("2", g.Label3.Text)
+                     Assert.Equal("1", f.allELRecords(1).EventIndex)
+                     Print(g.Button4)
+                     g.Button2.PerformClick()
+                 End Sub)
+        f.Dispose()
+        g.Dispose()
     End Sub
 
     <Fact>
@@ -142,25 +142,25 @@ Public Class DialogTests
         Line.Port().PortOpen = True
         Dim d As AnalogOutCalDialog = Forms().AnalogOutCalDialog
         Using boxes As New MessageBoxes(DialogResult.OK)
-            WhileModal(d, Sub() Menu("AnalogOutCalibrationToolStripMenuItem1_Click"),
-                       Sub()
-                           Assert.Same(d.TabPage2, d.TabControl1.SelectedTab)
-                           Assert.False(d.TabControl1.TabPages(1).Enabled)
-                           Line.Answer("mw,1000,1", "MW,1000,1")
-                           Line.Answer("write,4,D", "OK")
-                           AnswerWhenQueued("write,1,0", "OK")
-                           d.NumericUpDown1.Value = 812
-                           AnswerWhenQueued("write,1,812", "OK")
-                           Assert.False(d.Button2.Enabled)
-                           d.RadioButton2.Checked = True
-                           AnswerWhenQueued("write,1,4095", "OK")
-                           d.NumericUpDown1.Value = 4010
-                           AnswerWhenQueued("write,1,4010", "OK")
-                           d.Button2.PerformClick()
-                           Line.Answer("mw,39,812", "MW,39,812")
-                           Line.Answer("mw,40,4010", "MW,40,4010")
-                           d.Button1.PerformClick()
-                       End Sub)
+            FromMenu(Line.MainForm().AnalogOutCalibrationToolStripMenuItem1, d,
+                     Sub()
+                         Assert.Same(d.TabPage2, d.TabControl1.SelectedTab)
+                         Assert.False(d.TabControl1.TabPages(1).Enabled)
+                         Line.Answer("mw,1000,1", "MW,1000,1")
+                         Line.Answer("write,4,D", "OK")
+                         AnswerWhenQueued("write,1,0", "OK")
+                         d.NumericUpDown1.Value = 812
+                         AnswerWhenQueued("write,1,812", "OK")
+                         Assert.False(d.Button2.Enabled)
+                         d.RadioButton2.Checked = True
+                         AnswerWhenQueued("write,1,4095", "OK")
+                         d.NumericUpDown1.Value = 4010
+                         AnswerWhenQueued("write,1,4010", "OK")
+                         d.Button2.PerformClick()
+                         Line.Answer("mw,39,812", "MW,39,812")
+                         Line.Answer("mw,40,4010", "MW,40,4010")
+                         d.Button1.PerformClick()
+                     End Sub)
             Assert.Contains("Flow Analog Output Calibration Parameters have been saved." & vbCrLf & "Click [OK] to continue.", boxes.Texts)
         End Using
         Assert.Equal({"write,4,N"}, Line.Queued())
@@ -174,18 +174,17 @@ Public Class DialogTests
         Line.Port().PortOpen = True
         Dim d As SetSpanForm = Forms().SetSpanForm
         Using boxes As New MessageBoxes(DialogResult.OK)
-            WhileModal(d, Sub() Menu("SetSpanToolStripMenuItem_Click"),
-                       Sub()
-                           Line.Answer("g,s", "GS2 Air")
-                           Line.Answer("mw,1000,1", "MW,1000,1")
-                           AnswerWhenQueued("f", "98.5")
-                           Pump(Function() d.lblGasTable.Text <> "", "the gas table")
-                           Assert.Equal("GT:03 Air", d.lblGasTable.Text)
-                           d.Button1.PerformClick()
-                           Assert.Equal({"write,10,2"}, Line.Queued())
-                           Line.Answer("write,10,2", "OK")
-                           d.Button2.PerformClick()
-                       End Sub)
+            FromMenu(Line.MainForm().SetSpanToolStripMenuItem, d,
+                     Sub()
+                         Line.Answer("g,s", "GS2 Air")
+                         Line.Answer("mw,1000,1", "MW,1000,1")
+                         AnswerWhenQueued("f", "98.5")
+                         Pump(Function() d.lblGasTable.Text <> "" And d.lblFlowRate.Text.StartsWith("98.5"), "the readings")
+                         Assert.Equal("GT:03 Air", d.lblGasTable.Text)
+                         d.Button1.PerformClick()
+                         Assert.Equal("write,10,2", Line.Queued().Last())
+                         d.Button2.PerformClick()
+                     End Sub)
         End Using
         Assert.False(d.Timer1.Enabled Or Line.MainForm().SetSpanActive)
         d.Dispose()
@@ -197,56 +196,54 @@ Public Class DialogTests
         ComPorts.allGiDevices(1).RS845Address = "02"
         Line.MainForm().MixtureActive = True
         Dim m As Mixture = Forms().Mixture
-        Try
-            m.Show()
-            m.numDevNum(0).Value = 1 : m.numShare(0).Value = 60
-            m.numDevNum(2).Value = 2 : m.numShare(2).Value = 40
-            m.txtTotalFlow.Text = "10"
-            m.Button1.PerformClick()
-            Pump(Function() Line.Queued().Count > 0, "the first set point")
-            Assert.Equal("01", Line.MainForm().strCurrentAddress)
-            Line.Answer("s,6.0", "S:6.0")
-            Pump(Function() Line.Queued().Count > 0, "the second set point")
-            Assert.Equal("02", Line.MainForm().strCurrentAddress)
-            Line.Answer("s,4.0", "S:4.0")
-            Pump(Function() m.Button1.Enabled, "the end of the mixture")
-            Assert.Equal("01", Line.MainForm().strCurrentAddress)
-            Assert.Equal("6.0", ComPorts.allPiDevices(0).SetPoint)
-            Assert.Equal("4.0", ComPorts.allPiDevices(1).SetPoint)
-            m.Button2.PerformClick()
-            Assert.False(Line.MainForm().MixtureActive Or m.MixtureConfLoaded)
-        Finally
-            m.Dispose()
-        End Try
+        WhileModal(m, Sub() m.ShowDialog(),
+                   Sub()
+                       m.numDevNum(0).Value = 1 : m.numShare(0).Value = 60
+                       m.numDevNum(2).Value = 2 : m.numShare(2).Value = 40
+                       m.txtTotalFlow.Text = "10"
+                       m.Button1.PerformClick()
+                       Pump(Function() Line.Queued().Count > 0, "the first set point")
+                       Assert.Equal("01", Line.MainForm().strCurrentAddress)
+                       Line.Answer("s,6.0", "S:6.0")
+                       Pump(Function() Line.Queued().Count > 0, "the second set point")
+                       Assert.Equal("02", Line.MainForm().strCurrentAddress)
+                       Line.Answer("s,4.0", "S:4.0")
+                       Pump(Function() m.Button1.Enabled, "the end of the mixture")
+                       Assert.Equal("01", Line.MainForm().strCurrentAddress)
+                       m.Button2.PerformClick()
+                   End Sub)
+        Assert.Equal("6.0", ComPorts.allPiDevices(0).SetPoint)
+        Assert.Equal("4.0", ComPorts.allPiDevices(1).SetPoint)
+        Assert.False(Line.MainForm().MixtureActive Or m.MixtureConfLoaded)
+        m.Dispose()
     End Sub
 
     <Fact>
     Public Sub Diagnostic_PollsReadingsAndWritesTheDACs()
         Line.Reset()
         Dim d As Diagnostic = Forms().Diagnostic
-        Try
-            d.Show()
-            Assert.True(d.FormCompLoaded)
-            d.chkMask(1).Checked = True
-            d.CheckBox_Click(d.chkMask(1), EventArgs.Empty)
-            AnswerWhenQueued("read,1", "2048")
-            Assert.Equal("2048", d.lblDescr(1).Text)
-            d.Button2.PerformClick()
+        FromMenu(Line.MainForm().DiagnosticToolStripMenuItem, d,
+                 Sub()
+                     Assert.True(d.FormCompLoaded)
+                     d.chkMask(1).Checked = True
+                     d.CheckBox_Click(d.chkMask(1), EventArgs.Empty)
+                     AnswerWhenQueued("read,1", "2048")
+                     Assert.Equal("2048", d.lblDescr(1).Text)
+                     d.Button2.PerformClick()
 
-            d.CheckBox3.Checked = True
-            Assert.True(d.GroupBox2.Enabled)
-            Line.Answer("write,4,D", "OK")
-            d.txtDAC2Reg.Text = "1000"
-            PressKey(d.txtDAC2Reg, ChrW(13))
-            Line.Answer("write,1,1000", "OK")
-            d.txtDAC1Reg.Text = "50"
-            PressKey(d.txtDAC1Reg, ChrW(13))
-            Line.Answer("write,5,0.5", "OK")
-            d.Button1.PerformClick()
-            Assert.Equal({"write,4,n", "write,4,N"}, Line.Queued())
-        Finally
-            d.Dispose()
-        End Try
+                     d.CheckBox3.Checked = True
+                     Assert.True(d.GroupBox2.Enabled)
+                     Line.Answer("write,4,D", "OK")
+                     d.txtDAC2Reg.Text = "1000"
+                     PressKey(d.txtDAC2Reg, ChrW(13))
+                     Line.Answer("write,1,1000", "OK")
+                     d.txtDAC1Reg.Text = "50"
+                     PressKey(d.txtDAC1Reg, ChrW(13))
+                     Line.Answer("write,5,0.5", "OK")
+                     d.Button1.PerformClick()
+                 End Sub)
+        Assert.Equal({"write,4,n", "write,4,N"}, Line.Queued())
+        d.Dispose()
     End Sub
 
     <Fact>
@@ -254,40 +251,41 @@ Public Class DialogTests
         Line.Reset()
         ComPorts.allGiDevices(0).VolFlowUnits = "%"
         Dim d As LTCalibration = Forms().LTCalibration
-        Try
-            d.Show()
-            For k As Integer = 0 To 10
-                Line.Answer("mr," & CStr(134 - 2 * k), Format(k / 10, "0.0"))
-            Next
-            For k As Integer = 0 To 10
-                AnswerWhenQueued("mr," & CStr(133 - 2 * k), CStr(120 + 300 * k))
-            Next
-            Assert.Equal("50.0", d.txtPFS(5).Text)
-            Assert.Equal("1620", d.txtFreqVal(5).Text)
-            Pump(Function() d.Button2.Enabled, "the flow reading")
-            d.cmdStartStop.PerformClick()
-            ComPorts.TxQueueTailIndex = 0
+        FromMenu(Line.MainForm().LTCalibrationToolStripMenuItem, d,
+                 Sub()
+                     For k As Integer = 0 To 10
+                         Line.Answer("mr," & CStr(134 - 2 * k), Format(k / 10, "0.0"))
+                     Next
+                     For k As Integer = 0 To 10
+                         AnswerWhenQueued("mr," & CStr(133 - 2 * k), CStr(120 + 300 * k))
+                     Next
+                     Assert.Equal("50.0", d.txtPFS(5).Text)
+                     Assert.Equal("1620", d.txtFreqVal(5).Text)
+                     AnswerWhenQueued("f", "50.5")
+                     Line.Answer("read,7", "1600")
+                     d.cmdStartStop.PerformClick()
+                     Assert.Equal("1600", d.lblSensorCounts.Text)
 
-            d.rdButton(5).PerformClick()
-            Assert.True(d.txtPFS(5).Enabled And d.txtFreqVal(5).Enabled And Not d.txtFreqVal(4).Enabled)
-            d.txtFreqVal(5).Text = "1650"
-            PressKey(d.txtFreqVal(5), ChrW(13))
-            d.txtPFS(5).Text = "51"
-            PressKey(d.txtPFS(5), ChrW(13))
-            Using boxes As New MessageBoxes()
-                d.txtPFS(5).Text = "150"
-                PressKey(d.txtPFS(5), ChrW(13))
-                Assert.StartsWith("PFS Value is out of the range [0-100.0] %F.S.: 150", boxes.Texts.Last())
-            End Using
-            Assert.Equal({"mw,123,1650", "mw,124,0.51"}, Line.Queued())
+                     d.rdButton(5).PerformClick()
+                     Assert.True(d.txtPFS(5).Enabled And d.txtFreqVal(5).Enabled And Not d.txtFreqVal(4).Enabled)
+                     d.txtFreqVal(5).Text = "1650"
+                     PressKey(d.txtFreqVal(5), ChrW(13))
+                     d.txtPFS(5).Text = "51"
+                     PressKey(d.txtPFS(5), ChrW(13))
+                     Using boxes As New MessageBoxes()
+                         d.txtPFS(5).Text = "150"
+                         PressKey(d.txtPFS(5), ChrW(13))
+                         Assert.StartsWith("PFS Value is out of the range [0-100.0] %F.S.: 150", boxes.Texts.Last())
+                     End Using
+                     Assert.Equal({"mw,123,1650", "mw,124,0.51"}, Line.Queued())
 
-            d.PrintForm1.PrintAction = PrintAction.PrintToFile
-            d.PrintForm1.PrintFileName = IO.Path.Combine(IO.Path.GetTempPath(), "talvato_table.ps")
-            Print(d.Button2)
-            Assert.StartsWith("Linearizer Table Device S/N:", d.GroupBox1.Text)
-        Finally
-            d.Dispose()
-        End Try
+                     d.PrintForm1.PrintAction = PrintAction.PrintToFile
+                     d.PrintForm1.PrintFileName = IO.Path.Combine(IO.Path.GetTempPath(), "talvato_table.ps")
+                     Print(d.Button2)
+                     Assert.StartsWith("Linearizer Table Device S/N:", d.GroupBox1.Text)
+                     d.Button1.PerformClick()
+                 End Sub)
+        d.Dispose()
     End Sub
 
     <Fact>
@@ -297,49 +295,50 @@ Public Class DialogTests
         If IO.File.Exists(path) Then IO.File.Delete(path)
         Dim ex As CF_Export = Forms().CF_Export
         Dim im As CF_Import = Forms().CF_Import
-        Try
-            ex.Show()
-            ex.Timer1.Interval = 10
-            Pump(Function()
-                     If Line.Queued().Count > 0 Then
-                         Dim command As String = Line.Send()
-                         Line.Receive("V" & Mid(command, 4))
-                     End If
-                     Return ex.EE_Loaded
-                 End Function, "the export")
-            Using boxes As New MessageBoxes(), dialogs As New FileDialogs(path)
-                ex.Button1.PerformClick()
-            End Using
-            Dim lines() As String = IO.File.ReadAllLines(path)
-            Assert.Equal(108, lines.Length)
-            Assert.Equal("100" & vbTab & "V100", lines(73))
+        FromMenu(Line.MainForm().ExportConfigToolStripMenuItem, ex,
+                 Sub()
+                     ex.Timer1.Interval = 10
+                     Pump(Function()
+                              If Line.Queued().Count > 0 Then
+                                  Dim command As String = Line.Send()
+                                  Line.Receive("V" & Mid(command, 4))
+                              End If
+                              Return ex.EE_Loaded
+                          End Function, "the export")
+                     Using boxes As New MessageBoxes(), dialogs As New FileDialogs(path)
+                         ex.Button1.PerformClick()
+                     End Using
+                 End Sub)
+        Dim lines() As String = IO.File.ReadAllLines(path)
+        Assert.Equal(108, lines.Length)
+        Assert.Equal("100" & vbTab & "V100", lines(73))
 
-            im.Show()
-            Using dialogs As New FileDialogs(path)
-                im.Button3.PerformClick()
-            End Using
-            Assert.False(im.lblError.Visible)
-            Dim sent As New List(Of String)
-            Using boxes As New MessageBoxes()
-                im.Button1.PerformClick()
-                im.Timer1.Interval = 10
-                Pump(Function()
-                         If Line.Queued().Count > 0 Then
-                             sent.Add(Line.Send())
-                             Line.Receive("MW" & Mid(sent(sent.Count - 1), 3))
-                         End If
-                         Return boxes.Texts.Count > 0
-                     End Function, "the import")
-                Assert.StartsWith("Device Configuration Parameters Table has been Up Loaded", boxes.Texts(0))
-            End Using
-            Assert.Equal(104, sent.Count)
-            Assert.Equal("mw,4,V4", sent(0))
-            Assert.Equal("mw,100,V100", sent(69))
-            Assert.Equal("V100", ComPorts.allGiDevices(0).FlowingFluid)
-        Finally
-            ex.Dispose()
-            im.Dispose()
-        End Try
+        Dim sent As New List(Of String)
+        Using boxes As New MessageBoxes()
+            FromMenu(Line.MainForm().ImportConfigToolStripMenuItem, im,
+                     Sub()
+                         Using dialogs As New FileDialogs(path)
+                             im.Button3.PerformClick()
+                         End Using
+                         Assert.False(im.lblError.Visible)
+                         im.Button1.PerformClick()
+                         im.Timer1.Interval = 10
+                         Pump(Function()
+                                  If Line.Queued().Count > 0 Then
+                                      sent.Add(Line.Send())
+                                      Line.Receive("MW" & Mid(sent(sent.Count - 1), 3))
+                                  End If
+                                  Return Not im.Visible
+                              End Function, "the import")
+                     End Sub)
+            Assert.StartsWith("Device Configuration Parameters Table has been Up Loaded", boxes.Texts(0))
+        End Using
+        Assert.Equal(104, sent.Count)
+        Assert.Equal("mw,4,V4", sent(0))
+        Assert.Equal("mw,100,V100", sent(69))
+        Assert.Equal("V100", ComPorts.allGiDevices(0).FlowingFluid)
+        ex.Dispose()
+        im.Dispose()
     End Sub
 
     <Fact>
@@ -347,132 +346,132 @@ Public Class DialogTests
         Line.Reset()
         ComPorts.allGiDevices(0).GasTableNumber = "0"
         Dim d As EditConfig = Forms().EditConfig
-        Try
-            d.Show()
-            For k As Integer = 0 To 9
-                Line.Answer("mr," & CStr(100 + k), "P" & CStr(k))
-            Next
-            Assert.Equal("P9", d.txtBoxes(9).Text)
-            d.txtBoxes(0).Text = "Argon"
-            Using boxes As New MessageBoxes()
-                d.Button2.PerformClick()
-                d.Timer1.Interval = 10
-                For k As Integer = 0 To 9
-                    Dim command As String = "mw," & CStr(100 + k) & "," & d.txtBoxes(k).Text
-                    AnswerWhenQueued(command, "MW" & Mid(command, 3))
-                Next
-                Pump(Function() boxes.Texts.Count > 0, "the end of the upload")
-            End Using
-            Assert.Equal("Argon", ComPorts.allGiDevices(0).FlowingFluid)
-            Assert.False(d.Visible Or d.ReadyToReadEE)
-        Finally
-            d.Dispose()
-        End Try
+        Using boxes As New MessageBoxes()
+            FromMenu(Line.MainForm().EditConfigToolStripMenuItem, d,
+                     Sub()
+                         For k As Integer = 0 To 9
+                             Line.Answer("mr," & CStr(100 + k), "P" & CStr(k))
+                         Next
+                         Assert.Equal("P9", d.txtBoxes(9).Text)
+                         d.txtBoxes(0).Text = "Argon"
+                         d.Button2.PerformClick()
+                         d.Timer1.Interval = 10
+                         For k As Integer = 0 To 9
+                             Dim command As String = "mw," & CStr(100 + k) & "," & d.txtBoxes(k).Text
+                             AnswerWhenQueued(command, "MW" & Mid(command, 3))
+                         Next
+                         Pump(Function() Not d.Visible, "the end of the upload")
+                     End Sub)
+            Assert.StartsWith("Gas Table Configuration Parameters have been Up Loaded", boxes.Texts(0))
+        End Using
+        Assert.Equal("Argon", ComPorts.allGiDevices(0).FlowingFluid)
+        Assert.False(d.ReadyToReadEE)
+        d.Dispose()
     End Sub
 
     <Fact>
     Public Sub EEPROM_OneAddressReadAndWritten()
         Line.Reset()
         Dim d As EE_Access = Forms().EE_Access
-        Try
-            d.EE_Access_Active = True
-            d.Show()
-            d.numAddress.Value = 50
-            d.btnRead.PerformClick()
-            Line.Answer("mr,50", "17")
-            Assert.Equal("17", d.lblMR_Reply.Text)
-            Using boxes As New MessageBoxes(DialogResult.OK)
-                d.CheckBox1.Checked = True
-            End Using
-            d.numAddWrite.Value = 50
-            d.txtWriteVal.Text = "18"
-            d.btnWrite.PerformClick()
-            Line.Answer("mw,50,18", "MW,50,18")
-            Assert.Equal("MW,50,18", d.Label5.Text)
-        Finally
-            d.Dispose()
-        End Try
+        FromMenu(Line.MainForm().EEMemoryAccessToolStripMenuItem, d,
+                 Sub()
+                     d.numAddress.Value = 50
+                     d.btnRead.PerformClick()
+                     Line.Answer("mr,50", "17")
+                     Assert.Equal("17", d.lblMR_Reply.Text)
+                     Using boxes As New MessageBoxes(DialogResult.OK)
+                         d.CheckBox1.Checked = True
+                     End Using
+                     d.numAddWrite.Value = 50
+                     d.txtWriteVal.Text = "18"
+                     d.btnWrite.PerformClick()
+                     Line.Answer("mw,50,18", "MW,50,18")
+                     Assert.Equal("MW,50,18", d.Label5.Text)
+                     d.btnCancel.PerformClick()
+                 End Sub)
+        Assert.False(d.EE_Access_Active)
+        d.Dispose()
     End Sub
 
     <Fact>
     Public Sub RS485Address_FoundAndChanged()
         Line.Reset()
         Dim d As HW_RS485Find = Forms().HW_RS485Find
-        Try
-            d.AddressHold = "01"
-            d.Show()
-            d.btnStartSearch.PerformClick()
-            Assert.Equal("01", Line.MainForm().strCurrentAddress)
-            Line.Send()
-            Line.Port().ReadyToTransmit = True
-            Pump(Function() Line.Queued().Count > 0, "the second probe")
-            Assert.Equal("02", Line.MainForm().strCurrentAddress)
-            Line.Answer("u,s", "U%")
-            Pump(Function() d.lblNotify.Visible, "the search result")
-            Assert.Equal("Success: TORVEDOR H/W Address is FOUND!", d.lblNotify.Text)
-            Assert.Equal("01", Line.MainForm().strCurrentAddress)
+        Using boxes As New MessageBoxes(DialogResult.OK)
+            FromMenu(Line.MainForm().HWRS485AddressToolStripMenuItem, d,
+                     Sub()
+                         d.btnStartSearch.PerformClick()
+                         Assert.Equal("01", Line.MainForm().strCurrentAddress)
+                         Line.Send()
+                         Line.Port().ReadyToTransmit = True
+                         Pump(Function() Line.Queued().Count > 0, "the second probe")
+                         Assert.Equal("02", Line.MainForm().strCurrentAddress)
+                         Line.Answer("u,s", "U%")
+                         Pump(Function() d.lblNotify.Visible, "the search result")
+                         Assert.Equal("Success: TORVEDOR H/W Address is FOUND!", d.lblNotify.Text)
+                         Assert.Equal("01", Line.MainForm().strCurrentAddress)
 
-            d.txtNewAddress.Text = "5"
-            d.btnChangeAddress.PerformClick()
-            Assert.Equal("00", Line.MainForm().strCurrentAddress)
-            Line.Send()
-            Line.Port().ReadyToTransmit = True
-            AnswerWhenQueued("u,s", "U%")
-            Assert.Equal("05", Line.MainForm().strCurrentAddress)
-            Assert.Equal("Success: new address is 05", d.lblNotify1.Text)
-            d.btnCancel.PerformClick()
-            Assert.Equal("01", Line.MainForm().strCurrentAddress)
-        Finally
-            d.Dispose()
-        End Try
+                         d.txtNewAddress.Text = "5"
+                         d.btnChangeAddress.PerformClick()
+                         Assert.Equal("00", Line.MainForm().strCurrentAddress)
+                         Line.Send()
+                         Line.Port().ReadyToTransmit = True
+                         AnswerWhenQueued("u,s", "U%")
+                         Assert.Equal("05", Line.MainForm().strCurrentAddress)
+                         Assert.Equal("Success: new address is 05", d.lblNotify1.Text)
+                         d.btnCancel.PerformClick()
+                     End Sub)
+        End Using
+        Assert.Equal("01", Line.MainForm().strCurrentAddress)
+        d.Dispose()
     End Sub
 
     <Fact>
     Public Sub TemperatureSensor_TwoPointCalibration()
         Line.Reset()
+        ComPorts.allGiDevices(0).TPoption = "Y"
         Dim d As TemperatureSensorCal = Forms().TemperatureSensorCal
-        Try
-            d.Show()
-            Using boxes As New MessageBoxes(DialogResult.OK)
-                d.btnStartCal1.PerformClick()
-                d.Timer1.Interval = 10
-                Line.Answer("mw,1000,1", "MW,1000,1")
-                Pump(Function() Line.Queued().Count > 0, "the first reading")
-                Do While Line.Queued()(0) = "read,1"
-                    Line.Answer("read,1", If(ComPorts.TempSensorCal = 1, "3000", "1500"))
-                    Pump(Function() Line.Queued().Count > 0, "the next reading")
-                Loop
-                Assert.Contains("Temperature Sensor Calibration Parameters have been saved." & vbCrLf & "Click [OK] to continue.", boxes.Texts)
-            End Using
-            Assert.Equal({"mw,35,0.000667", "mw,36,-1"}, Line.Queued())
-        Finally
-            d.Dispose()
-        End Try
+        Using boxes As New MessageBoxes(DialogResult.OK)
+            FromMenu(Line.MainForm().TempSensorCalibrationToolStripMenuItem, d,
+                     Sub()
+                         d.btnStartCal1.PerformClick()
+                         d.Timer1.Interval = 10
+                         Line.Answer("mw,1000,1", "MW,1000,1")
+                         Pump(Function() Line.Queued().Count > 0, "the first reading")
+                         Do While Line.Queued()(0) = "read,1"
+                             Line.Answer("read,1", If(ComPorts.TempSensorCal = 1, "3000", "1500"))
+                             Pump(Function() Line.Queued().Count > 0, "the next reading")
+                         Loop
+                         d.Button1.PerformClick()
+                     End Sub)
+            Assert.Contains("Temperature Sensor Calibration Parameters have been saved." & vbCrLf & "Click [OK] to continue.", boxes.Texts)
+        End Using
+        Assert.Equal({"mw,35,0.000667", "mw,36,-1"}, Line.Queued())
+        d.Dispose()
     End Sub
 
     <Fact>
     Public Sub PressureSensor_TwoPointCalibration()
         Line.Reset()
+        ComPorts.allGiDevices(0).TPoption = "Y"
         Dim d As PressureSensCal = Forms().PressureSensCal
-        Try
-            d.Show()
-            Using boxes As New MessageBoxes(DialogResult.OK)
-                d.btnStartCal1.PerformClick()
-                d.Timer1.Interval = 10
-                Line.Answer("mw,1000,1", "MW,1000,1")
-                Pump(Function() Line.Queued().Count > 0, "the first reading")
-                Do While Line.Queued()(0) = "read,10"
-                    Line.Answer("read,10", If(ComPorts.PresSensorCal = 1, "3600", "400"))
-                    Pump(Function() Line.Queued().Count > 0, "the next reading")
-                Loop
-                Assert.Contains("Pressuree Sensor Calibration has been completed." & vbCrLf & "Click [OK] to continue.", boxes.Texts)
-            End Using
-            Assert.Equal(2, Line.Queued().Count)
-            Assert.StartsWith("mw,37,", Line.Queued()(0))
-            Assert.StartsWith("mw,38,-", Line.Queued()(1))
-        Finally
-            d.Dispose()
-        End Try
+        Using boxes As New MessageBoxes(DialogResult.OK)
+            FromMenu(Line.MainForm().PressSensorCalibrationToolStripMenuItem, d,
+                     Sub()
+                         d.btnStartCal1.PerformClick()
+                         d.Timer1.Interval = 10
+                         Line.Answer("mw,1000,1", "MW,1000,1")
+                         Pump(Function() Line.Queued().Count > 0, "the first reading")
+                         Do While Line.Queued()(0) = "read,10"
+                             Line.Answer("read,10", If(ComPorts.PresSensorCal = 1, "3600", "400"))
+                             Pump(Function() Line.Queued().Count > 0, "the next reading")
+                         Loop
+                         d.Button1.PerformClick()
+                     End Sub)
+            Assert.Contains("Pressuree Sensor Calibration has been completed." & vbCrLf & "Click [OK] to continue.", boxes.Texts)
+        End Using
+        Assert.Equal({"mw,37,0.000313", "mw,38,-0.125"}, Line.Queued())
+        d.Dispose()
     End Sub
 
     <Fact>
@@ -483,25 +482,24 @@ Public Class DialogTests
         bus.Add("1,01,Meter A,1")
         bus.Add("2,02,Meter B,0")
         Dim d As BusSettingsDialog = Forms().BusSettingsDialog
-        Try
-            d.Show()
-            Assert.Equal("1", d.lblActiveDev.Text)
-            Dim grid As DataGridView = d.DataGridView1
-            grid.CurrentCell = grid.Rows(1).Cells("Address")
-            grid.BeginEdit(True)
-            grid.EditingControl.Text = "1C"
-            grid.EndEdit()
-            grid.Rows(1).Cells("PresentOnBus").Value = True
-            grid.Rows(1).Cells("Description").Value = "Meter C"
-            d.btnSave.PerformClick()
-            Assert.Equal({"1,01,Meter A,1", "2,1C,Meter C,1"}, bus.Cast(Of String)().ToArray())
-            Assert.True(ComPorts.allGiDevices(1).PresentOnBus)
-            Assert.Equal("1C", ComPorts.allGiDevices(1).RS845Address)
-            Assert.Equal("Total Devices: 2/2", Line.MainForm().ToolStripStatusLabel8.Text)
-        Finally
-            d.Dispose()
-            bus.Clear()
-        End Try
+        FromMenu(Line.MainForm().BusSettingsToolStripMenuItem, d,
+                 Sub()
+                     Assert.Equal("1", d.lblActiveDev.Text)
+                     Dim grid As DataGridView = d.DataGridView1
+                     grid.CurrentCell = grid.Rows(1).Cells("Address")
+                     grid.BeginEdit(True)
+                     grid.EditingControl.Text = "1C"
+                     grid.EndEdit()
+                     grid.Rows(1).Cells("PresentOnBus").Value = True
+                     grid.Rows(1).Cells("Description").Value = "Meter C"
+                     d.btnSave.PerformClick()
+                 End Sub)
+        Assert.Equal({"1,01,Meter A,1", "2,1C,Meter C,1"}, bus.Cast(Of String)().ToArray())
+        Assert.True(ComPorts.allGiDevices(1).PresentOnBus)
+        Assert.Equal("1C", ComPorts.allGiDevices(1).RS845Address)
+        Assert.Equal("Total Devices: 2/2", Line.MainForm().ToolStripStatusLabel8.Text)
+        d.Dispose()
+        bus.Clear()
     End Sub
 
     ''' <summary>The mistakes the dialogs refuse: each shows its message and sends nothing.</summary>
