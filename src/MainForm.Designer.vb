@@ -291,7 +291,7 @@ Partial Class MainForm
         '
         Me.cboPortName.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboPortName.Name = "cboPortName"
-        Me.cboPortName.Size = New System.Drawing.Size(110, 25)
+        Me.cboPortName.Size = New System.Drawing.Size(130, 25)
         Me.cboPortName.ToolTipText = "Serial port"
         '
         'ToolStripLabel2
@@ -647,8 +647,7 @@ Partial Class MainForm
         '
         'MainForm
         '
-        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.ClientSize = New System.Drawing.Size(664, 601)
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.cmdResetDER)

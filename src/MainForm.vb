@@ -827,7 +827,11 @@ Partial Public Class MainForm
         For i = 0 To TotalPIDev - 1
             If allGiDevices(AllPIDevIndexes(i)).TPoption = "Y" Then NumOfControllers = NumOfControllers + 1
         Next
+        ' The single-meter grid's temperature and pressure alarm headers have no column here.
         GroupBox1.Text = "Bus PI Data"
+        Label11.Visible = False
+        Label12.Visible = False
+        Label7.Location = New Point(693, 13)
         InitializeTableLayout()
         ProgressBar1.Visible = False
         MenuStrip1.Enabled = True
