@@ -5,9 +5,9 @@
 Public Class MainFormTests
 
     ' Meter 0 at Line.Address, no run on, no timer left running from another test.
-    Private Function Fresh() As MainForm
+    Private Function Fresh(Optional ByVal rs232 As Boolean = False) As MainForm
         Dim f As MainForm = Line.MainForm()
-        Line.Reset()
+        Line.Reset(rs232)
         f.tmrPIRead.Stop()
         f.tmrAllPIRead.Stop()
         f.tmrSincAll.Stop()
@@ -228,8 +228,28 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
-    Public Sub ReadFlowQueuesOneFlowRead()
-        Dim f As MainForm = Fresh()
+    Public Sub ThePILogGetsTheGridAfterEveryRound()
+        Dim f As MainForm = ReadAll()
+        f.PILogFile = IO.Path.GetTempFileName()
+        IO.File.Delete(f.PILogFile)
+        Click(f.btnPILogControl)
+        For Each meter As String In {"01", "02"}
+            f.tmrAllPIRead_Tick(Nothing, Nothing)
+            Line.Answer("f", "1.5")
+            Line.Answer("a,r", "N")
+            Line.Answer("t,r", "77")
+        Next
+        f.tmrAllPIRead_Tick(Nothing, Nothing)
+        Dim lines As String() = IO.File.ReadAllLines(f.PILogFile)
+        IO.File.Delete(f.PILogFile)
+        Assert.Equal(3, lines.Length)
+        Assert.Contains(",1.5,L/min,77,N,", lines(1))
+        f.StopToolStripMenuItem.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub ReadFlowReadsTheRs232MeterOnce()
+        Dim f As MainForm = Fresh(True)
         f.ReadFlowToolStripMenuItem.PerformClick()
         Line.Answer("f", "12.5")
         Assert.Equal("12.5", ComPorts.allPiDevices(0).VolFlow)
