@@ -156,8 +156,10 @@ Public Class MainFormTests
     <Fact>
     Public Sub EnterInTheSetPointBoxSendsTheLiveMeterItsSetPoint()
         Dim f As MainForm = ReadLive()
+        f.ActiveControl = f.SetPoint(0)
         PressEnter(f.SetPoint(0), "25.5", AddressOf f.SetPText_KeyPressCurrent)
-        Assert.Equal({"s,25.5"}, Line.Queued())
+        Line.Answer("s,25.5", "S:25.5")
+        Assert.Equal("25.5", ComPorts.allGiDevices(0).SavedSetPoint)
     End Sub
 
     <Fact>
@@ -279,7 +281,7 @@ Public Class MainFormTests
         Dim items As ToolStripMenuItem() = {f.BusSettingsToolStripMenuItem, f.MeterSettingsToolStripMenuItem, f.ExportConfigToolStripMenuItem,
             f.ImportConfigToolStripMenuItem, f.DiagnosticToolStripMenuItem, f.EditConfigToolStripMenuItem, f.EventsLogFromFileToolStripMenuItem,
             f.LTCalibrationToolStripMenuItem, f.EEMemoryAccessToolStripMenuItem, f.HWRS485AddressToolStripMenuItem,
-            f.TempSensorCalibrationToolStripMenuItem, f.PressSensorCalibrationToolStripMenuItem}
+            f.ZeroAdjustToolStripMenuItem, f.TempSensorCalibrationToolStripMenuItem, f.PressSensorCalibrationToolStripMenuItem}
         Using boxes As New MessageBoxes(DialogResult.OK)
             closer.Start()
             For Each item As ToolStripMenuItem In items
@@ -288,7 +290,7 @@ Public Class MainFormTests
             closer.Stop()
         End Using
         Assert.Equal({"BusSettingsDialog", "MeterSettingsDialog", "CF_Export", "CF_Import", "Diagnostic", "EditConfig", "EL_FromFile",
-                      "LTCalibration", "EE_Access", "HW_RS485Find", "TemperatureSensorCal", "PressureSensCal"}, opened)
+                      "LTCalibration", "EE_Access", "HW_RS485Find", "EL_FromEE", "TemperatureSensorCal", "PressureSensCal"}, opened)
         Assert.Equal("L/min", f.EU_Hold)
     End Sub
 
