@@ -69,6 +69,7 @@ Public Class PanelTests
         Dim seen As New List(Of String)
         Dim tick As New Timer With {.Interval = 50}
         AddHandler tick.Tick, Sub()
+                                  If Not d.Visible Then Return
                                   tick.Stop()
                                   seen.Add(d.TreeView1.Nodes(0).Nodes(3).Text & d.TreeView1.Nodes(0).Nodes.Count)
                                   d.btnCancel.PerformClick()
