@@ -5,9 +5,9 @@
 Public Class MainFormTests
 
     ' Meter 0 at Line.Address, no run on, no timer left running from another test.
-    Private Function Fresh() As MainForm
+    Private Function Fresh(Optional ByVal rs232 As Boolean = False) As MainForm
         Dim f As MainForm = Line.MainForm()
-        Line.Reset()
+        Line.Reset(rs232)
         f.tmrPIRead.Stop()
         f.tmrAllPIRead.Stop()
         f.tmrSincAll.Stop()
@@ -156,8 +156,10 @@ Public Class MainFormTests
     <Fact>
     Public Sub EnterInTheSetPointBoxSendsTheLiveMeterItsSetPoint()
         Dim f As MainForm = ReadLive()
+        f.ActiveControl = f.SetPoint(0)
         PressEnter(f.SetPoint(0), "25.5", AddressOf f.SetPText_KeyPressCurrent)
-        Assert.Equal({"s,25.5"}, Line.Queued())
+        Line.Answer("s,25.5", "S:25.5")
+        Assert.Equal("25.5", ComPorts.allGiDevices(0).SavedSetPoint)
     End Sub
 
     <Fact>
@@ -228,8 +230,28 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
-    Public Sub ReadFlowQueuesOneFlowRead()
-        Dim f As MainForm = Fresh()
+    Public Sub ThePILogGetsTheGridAfterEveryRound()
+        Dim f As MainForm = ReadAll()
+        f.PILogFile = IO.Path.GetTempFileName()
+        IO.File.Delete(f.PILogFile)
+        Click(f.btnPILogControl)
+        For Each meter As String In {"01", "02"}
+            f.tmrAllPIRead_Tick(Nothing, Nothing)
+            Line.Answer("f", "1.5")
+            Line.Answer("a,r", "N")
+            Line.Answer("t,r", "77")
+        Next
+        f.tmrAllPIRead_Tick(Nothing, Nothing)
+        Dim lines As String() = IO.File.ReadAllLines(f.PILogFile)
+        IO.File.Delete(f.PILogFile)
+        Assert.Equal(3, lines.Length)
+        Assert.Contains(",1.5,L/min,77,N,", lines(1))
+        f.StopToolStripMenuItem.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub ReadFlowReadsTheRs232MeterOnce()
+        Dim f As MainForm = Fresh(True)
         f.ReadFlowToolStripMenuItem.PerformClick()
         Line.Answer("f", "12.5")
         Assert.Equal("12.5", ComPorts.allPiDevices(0).VolFlow)
@@ -259,7 +281,7 @@ Public Class MainFormTests
         Dim items As ToolStripMenuItem() = {f.BusSettingsToolStripMenuItem, f.MeterSettingsToolStripMenuItem, f.ExportConfigToolStripMenuItem,
             f.ImportConfigToolStripMenuItem, f.DiagnosticToolStripMenuItem, f.EditConfigToolStripMenuItem, f.EventsLogFromFileToolStripMenuItem,
             f.LTCalibrationToolStripMenuItem, f.EEMemoryAccessToolStripMenuItem, f.HWRS485AddressToolStripMenuItem,
-            f.TempSensorCalibrationToolStripMenuItem, f.PressSensorCalibrationToolStripMenuItem}
+            f.ZeroAdjustToolStripMenuItem, f.TempSensorCalibrationToolStripMenuItem, f.PressSensorCalibrationToolStripMenuItem}
         Using boxes As New MessageBoxes(DialogResult.OK)
             closer.Start()
             For Each item As ToolStripMenuItem In items
@@ -268,7 +290,7 @@ Public Class MainFormTests
             closer.Stop()
         End Using
         Assert.Equal({"BusSettingsDialog", "MeterSettingsDialog", "CF_Export", "CF_Import", "Diagnostic", "EditConfig", "EL_FromFile",
-                      "LTCalibration", "EE_Access", "HW_RS485Find", "TemperatureSensorCal", "PressureSensCal"}, opened)
+                      "LTCalibration", "EE_Access", "HW_RS485Find", "EL_FromEE", "TemperatureSensorCal", "PressureSensCal"}, opened)
         Assert.Equal("L/min", f.EU_Hold)
     End Sub
 
