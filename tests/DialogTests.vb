@@ -129,6 +129,8 @@ Public Class DialogTests
                      End Using
                      Assert.Equal("2", g.Label3.Text)
                      Assert.Equal("1", f.allELRecords(1).EventIndex)
+                     g.PrintDocument1.PrinterSettings.PrintToFile = True
+                     g.PrintDocument1.PrinterSettings.PrintFileName = IO.Path.Combine(IO.Path.GetTempPath(), "talvato_events.ps")
                      Print(g.Button4)
                      g.Button2.PerformClick()
                  End Sub)
