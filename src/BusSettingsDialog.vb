@@ -79,6 +79,8 @@ Public Class BusSettingsDialog
         DataGridView1.Columns.Clear()
 
 
+        ' The one-shot refresh of the check boxes must not run on the cleared grid.
+        Timer1.Stop()
         ' Hide keeps this instance, and Form.Load fires only the first time a form is shown.
         Me.Hide()
     End Sub
@@ -319,6 +321,7 @@ Public Class BusSettingsDialog
         DataGridView1.Columns.Remove("PresentOnBus")
         DataGridView1.Columns.Clear()
 
+        Timer1.Stop()
         ' Close the setting form
         Me.Hide()
     End Sub

@@ -431,7 +431,9 @@ Public Class DialogTests
     <Fact>
     Public Sub TemperatureSensor_TwoPointCalibration()
         Line.Reset()
-        ComPorts.allGiDevices(0).TPoption = "Y"
+        ' A meter with T/P, as its synchronisation reports it; this enables the calibration menus.
+        ComPorts.SendComandToTxQueue("fc,s")
+        Line.Answer("fc,s", "FC STD")
         Dim d As TemperatureSensorCal = Forms().TemperatureSensorCal
         Using boxes As New MessageBoxes(DialogResult.OK)
             FromMenu(Line.MainForm().TempSensorCalibrationToolStripMenuItem, d,
@@ -455,7 +457,9 @@ Public Class DialogTests
     <Fact>
     Public Sub PressureSensor_TwoPointCalibration()
         Line.Reset()
-        ComPorts.allGiDevices(0).TPoption = "Y"
+        ' A meter with T/P, as its synchronisation reports it; this enables the calibration menus.
+        ComPorts.SendComandToTxQueue("fc,s")
+        Line.Answer("fc,s", "FC STD")
         Dim d As PressureSensCal = Forms().PressureSensCal
         Using boxes As New MessageBoxes(DialogResult.OK)
             FromMenu(Line.MainForm().PressSensorCalibrationToolStripMenuItem, d,
