@@ -59,12 +59,17 @@ Public Class DialogTests
         WhileModal(dialog, Sub() item.PerformClick(), body)
     End Sub
 
-    ''' <summary>Prints, or without any printer (as under Mono here) shows it got to the printer.</summary>
-    Private Shared Sub Print(ByVal button As Button)
+    ''' <summary>
+    ''' Prints to the file; without any printer installed (CI installs the CUPS-PDF printer) shows
+    ''' it got as far as the printer.
+    ''' </summary>
+    Private Shared Sub Print(ByVal button As Button, ByVal file As String)
+        If IO.File.Exists(file) Then IO.File.Delete(file)
         If PrinterSettings.InstalledPrinters.Count = 0 Then
             Assert.Throws(Of InvalidPrinterException)(Sub() button.PerformClick())
         Else
             button.PerformClick()
+            Assert.True(IO.File.Exists(file), file & " not printed")
         End If
     End Sub
 
@@ -131,7 +136,7 @@ Public Class DialogTests
                      Assert.Equal("1", f.allELRecords(1).EventIndex)
                      g.PrintDocument1.PrinterSettings.PrintToFile = True
                      g.PrintDocument1.PrinterSettings.PrintFileName = IO.Path.Combine(IO.Path.GetTempPath(), "talvato_events.ps")
-                     Print(g.Button4)
+                     Print(g.Button4, g.PrintDocument1.PrinterSettings.PrintFileName)
                      g.Button2.PerformClick()
                  End Sub)
         f.Dispose()
@@ -283,7 +288,7 @@ Public Class DialogTests
 
                      d.PrintForm1.PrintAction = PrintAction.PrintToFile
                      d.PrintForm1.PrintFileName = IO.Path.Combine(IO.Path.GetTempPath(), "talvato_table.ps")
-                     Print(d.Button2)
+                     Print(d.Button2, d.PrintForm1.PrintFileName)
                      Assert.StartsWith("Linearizer Table Device S/N:", d.GroupBox1.Text)
                      d.Button1.PerformClick()
                  End Sub)
