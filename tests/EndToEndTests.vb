@@ -39,14 +39,10 @@ Public Class EndToEndTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Dim f As MainForm = Line.MainForm()
-        f.StopToolStripMenuItem.PerformClick()
-        f.tmrTxQueue.Stop()
-        f.tmrRxPoll.Stop()
-        f.tmrRxTimeOut.Stop()
-        f.UserPort1.CloseComPort(f.UserPort1.SelectedPort)
-        f.Hide()
+        ' Closing stops the main window's timers, closes the port and lets go of ComPorts' events.
+        Line.MainForm().Close()
         Global.TalvaTo.My.Settings.RS485Bus.Clear()
+        Global.TalvaTo.My.Settings.PortName = ""
         Started.Reverse()
         For Each p As Process In Started
             If Not p.HasExited Then p.Kill()
