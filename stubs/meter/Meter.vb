@@ -119,6 +119,11 @@ Public Class Meter
     Private Shared ReadOnly Gases() As String = {"Air", "Nitrogen", "Oxygen", "Argon", "Helium", "Hydrogen", "Methane", "Carbon Dioxide", "Propane", "Other Gas"}
     ''' <summary>Gas densities, g/l at 70 F and 14.7 PSIA, in the order of Gases.</summary>
     Private Shared ReadOnly Densities() As Double = {1.204, 1.165, 1.331, 1.661, 0.1664, 0.0838, 0.668, 1.842, 1.882, 1.0}
+    ''' <summary>The internal K-factor table, by index (0 none).</summary>
+    Private Shared ReadOnly KFactors() As String = {"", "Acetylene", "Air", "Ammonia", "Argon", "Arsine", "Boron Trichloride", "Bromine", "Butane",
+        "Carbon Dioxide", "Carbon Monoxide", "Chlorine", "Ethane", "Ethylene", "Helium", "Hydrogen", "Hydrogen Chloride", "Hydrogen Sulfide",
+        "Krypton", "Methane", "Neon", "Nitric Oxide", "Nitrogen", "Nitrous Oxide", "Oxygen", "Propane", "Silane", "Sulfur Dioxide",
+        "Sulfur Hexafluoride", "Xenon"}
     Private Shared ReadOnly Units() As String = {"%", "L/min", "L/h", "mL/min", "mL/h", "CFH", "CFM", "LBPH", "LBPM", "UD"}
 
     Friend ReadOnly Tag As String
@@ -237,7 +242,7 @@ Public Class Meter
                     Return "UUD," & EE(22) & "," & If(EE(23) = "1", "S", If(EE(23) = "3600", "H", "M")) & "," & EE(24)
                 Case "g"
                     If n > 0 AndAlso s <> "s" Then
-                        GasIndex = Gas(s)
+                        GasIndex = Index(s, Gases)
                         EE(100) = Gases(GasIndex)
                         EE(104) = Fmt(Densities(GasIndex))
                     End If
@@ -250,11 +255,11 @@ Public Class Meter
                             EE(21) = "U"
                             If n > 1 Then KUser = a(2)
                         Case "I"
+                            If n > 1 Then EE(20) = CStr(Index(a(2), KFactors))
                             EE(21) = "I"
-                            If n > 1 Then EE(20) = CStr(Gas(a(2)))
-                            Return "KI," & EE(20) & "," & Gases(Gas(EE(20)))
+                            Return "KI," & EE(20) & "," & KFactors(Index(EE(20), KFactors))
                         Case "S"
-                            If EE(21) = "I" Then Return "KI,[" & EE(20) & "]" & Gases(Gas(EE(20)))
+                            If EE(21) = "I" Then Return "KI,[" & EE(20) & "]" & KFactors(Index(EE(20), KFactors))
                         Case Else
                             Return "Error#1"
                     End Select
@@ -552,9 +557,10 @@ Public Class Meter
         Return Val(Fields(key)(field))
     End Function
 
-    Private Shared Function Gas(ByVal index As String) As Integer
-        If CInt(index) < 0 OrElse CInt(index) >= Gases.Length Then Throw New ArgumentOutOfRangeException(NameOf(index))
-        Return CInt(index)
+    ''' <summary>The number in text as an index of table; out of its range it throws (Error#1).</summary>
+    Private Shared Function Index(ByVal text As String, ByVal table() As String) As Integer
+        If CInt(text) < 0 OrElse CInt(text) >= table.Length Then Throw New ArgumentOutOfRangeException(NameOf(text))
+        Return CInt(text)
     End Function
 
     Private Shared Function Fmt(ByVal value As Double) As String
