@@ -178,7 +178,7 @@ Public Class Meter
         EE(108) = Date.Today.AddDays(-30).ToString("dd/MM/yyyy", Inv)
         EE(109) = Date.Today.AddDays(335).ToString("dd/MM/yyyy", Inv)
         Linearize()
-        For Each s As String In {"s=0", "t=S,0,0", "t,2=D,0,0,0,0,0,0,N", "a=S,10,90", "ta=D,0,50", "pa=D,0,100",
+        For Each s As String In {"t=S,0,0", "t,2=D,0,0,0,0,0,0,N", "a=S,10,90", "ta=D,0,50", "pa=D,0,100",
                                  "p=D,1,100,0", "c,p=5", "c,l=0", "ao,1=1,0,1", "ao,2=3,0,50", "r=1,2", "n=D",
                                  "sc,m=N", "sc,d=100", "sc,f=8,50,2", "sc,l=E", "ft,m=E", "ft,t=10", "ft,s=2", "ft,d=E", "ft,n=5", "ft,a=A,2048",
                                  "ff=1,0", "fd=0.0012", "og,m=0", "og,g=1.2", "og,r=0.075", "og,c=16.04,28.01", "og,z=28.96", "og,w=28.96",
