@@ -227,6 +227,13 @@ Partial Public Class ComPorts
                                 allGiDevices(MainForm.AllPI_TM2_Index).VolFlowUnits = Strings.Mid(Reply, 2)
                                 MainForm.ToolStripStatusLabel13.Text = "EU:" & Strings.Mid(Reply, 2)
                             End If
+                            ' In the all-meter run this is the reply of the meter whose row asked for the
+                            ' unit change; as in the UD branch above, the request is then done.
+                            If (MainForm.RunAllPIupdateActive And MainForm.AllPI_TM2_Request) Then
+                                allGiDevices(MainForm.AllPI_TM2_Index).VolFlowUnits = Strings.Mid(Reply, 2)
+                                MainForm.EU_All_PI_Command = ""
+                                MainForm.AllPI_TM2_Request = False
+                            End If
                         End If
                     End If
                 Else

@@ -216,16 +216,22 @@ Public Class MainFormTests
         Line.Answer("a,r", "N")
         Line.Answer("t,r", "77")
 
-        Click(f.AlmOnOff(1))
         f.cboEngUnit(1).SelectedItem = "L/h"
+        f.tmrAllPIRead_Tick(Nothing, Nothing)
+        Line.Answer("u,L/h", "UL/h")
+        Assert.Equal("L/h", ComPorts.allGiDevices(1).VolFlowUnits)
+        Assert.False(f.AllPI_TM2_Request)
+        ComPorts.TxQueueTailIndex = 0
+
+        Click(f.AlmOnOff(1))
         PressEnter(f.SetPoint(1), "40", AddressOf f.SetPText_KeyPress)
         Dim sent As New List(Of String)
-        For i As Integer = 1 To 3
+        For i As Integer = 1 To 2
             f.tmrAllPIRead_Tick(Nothing, Nothing)
             sent.Add(Line.Queued()(0))
             ComPorts.TxQueueTailIndex = 0
         Next
-        Assert.Equal({"u,L/h", "a,D", "s,40"}, sent)
+        Assert.Equal({"a,D", "s,40"}, sent)
         Assert.Equal(1, f.AllPI_SP_Index)
     End Sub
 
