@@ -425,7 +425,7 @@ Partial Public Class MainForm
     Friend PITable As DataTable
 
     ' The commands of one synchronisation of a meter. The reply to the last, t,s, ends it.
-    Private Shared ReadOnly SyncQueries() As String = {"mr,1", "mr,2", "mi", "g,s", "u,s", "fc,s", "tr", "a,s", "t,s"}
+    Private Shared ReadOnly SyncQueries() As String = {"mr,1", "mr,2", "mi", "g,s", "u,s", "fc,s", "tr", "a,s", "ta,s", "pa,s", "t,s"}
     Private ReceiveBuffer As String = ""
     Private SyncAllPos As Integer
     Private AllPIRequestSent As Integer

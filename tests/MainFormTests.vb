@@ -34,6 +34,8 @@ Public Class MainFormTests
         Line.Answer("fc,s", "Error#3")
         Line.Answer("tr", "Error#3")
         Line.Answer("a,s", "AS:R,10,90")
+        Line.Answer("ta,s", "Error#3")
+        Line.Answer("pa,s", "Error#3")
         Line.Answer("t,s", "TS:R,10,500")
     End Sub
 
@@ -110,11 +112,24 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub ReadLiveShowsTheTemperatureAndPressureAlarmModesOfAMeterWithTP()
+        Dim f As MainForm = Fresh()
+        f.ReadLiveToolStripMenuItem.PerformClick()
+        For Each reply As String() In {({"mr,1", "SN0012345"}), ({"mr,2", "TV-100"}), ({"mi", "DI:100,F,N,O,1.0,5"}),
+                                       ({"g,s", "GS0 Air"}), ({"u,s", "UL/min"}), ({"fc,s", "FC STD"}), ({"tr", "21.1"}),
+                                       ({"a,s", "AS:R,10,90"}), ({"ta,s", "TAS:D,0,50"}), ({"pa,s", "PAS:R,10,90"}), ({"t,s", "TS:R,10,500"})}
+            Line.Answer(reply(0), reply(1))
+        Next
+        Assert.Equal("D", f.TAlmOnOff(0).Text)
+        Assert.Equal("E", f.PAlmOnOff(0).Text)
+    End Sub
+
+    <Fact>
     Public Sub ReadLiveSynchronisesTheMeterAndReadsItIntoTheGrid()
         Dim f As MainForm = Fresh()
         f.ReadLiveToolStripMenuItem.PerformClick()
         Assert.False(f.MenuStrip1.Enabled)
-        Assert.Equal({"mr,1", "mr,2", "mi", "g,s", "u,s", "fc,s", "tr", "a,s", "t,s"}, Line.Queued())
+        Assert.Equal({"mr,1", "mr,2", "mi", "g,s", "u,s", "fc,s", "tr", "a,s", "ta,s", "pa,s", "t,s"}, Line.Queued())
         AnswerSync("SN0012345")
         Assert.True(f.MenuStrip1.Enabled)
         Assert.Equal("S/N: SN0012345", f.ToolStripStatusLabel6.Text)
