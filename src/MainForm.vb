@@ -613,6 +613,14 @@ Partial Public Class MainForm
 
     Private Sub tmrRxPoll_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrRxPoll.Tick
         If UserPort1.SelectedPort.IsOpen AndAlso UserPort1.SelectedPort.BytesToRead > 0 Then UserPort1.DataReceived(Nothing, Nothing)
+        ' Mono ends a modal dialog that hides itself (the dialogs' Cancel) without enabling this
+        ' window again.
+        If Not Enabled Then
+            For Each open As Form In Application.OpenForms
+                If open.Modal AndAlso open.Visible Then Return
+            Next
+            Enabled = True
+        End If
     End Sub
 
     ''' <summary>

@@ -428,4 +428,29 @@ Public Class MainFormTests
         f.StopToolStripMenuItem.PerformClick()
     End Sub
 
+    <Fact>
+    Public Sub ADialogClosedByItsCancelGivesTheMainWindowBack()
+        Dim f As MainForm = Fresh()
+        Dim d As Form = Global.TalvaTo.My.MyProject.Forms.EL_FromFile
+        Dim closer As New Timer With {.Interval = 50}
+        AddHandler closer.Tick, Sub()
+                                    If Not d.Visible Then Return
+                                    closer.Stop()
+                                    Click(FindCancel(d))
+                                End Sub
+        Using boxes As New MessageBoxes()
+            f.Show()
+            f.tmrRxPoll.Start()
+            closer.Start()
+            f.EventsLogFromFileToolStripMenuItem.PerformClick()
+            Dim limit As DateTime = DateTime.Now.AddSeconds(5)
+            Do Until f.Enabled Or DateTime.Now > limit
+                Application.DoEvents()
+                Threading.Thread.Sleep(10)
+            Loop
+            Assert.True(f.Enabled)
+            f.Close()
+        End Using
+    End Sub
+
 End Class
