@@ -481,6 +481,7 @@ Partial Public Class ComPorts
                                                 End If
                                                 If EL_FromEE.EL_Active Then
                                                     dataString = EL_FromEE.allELRecords(RecordIndex).EventIndex & vbTab & EL_FromEE.allELRecords(RecordIndex).EL_Date & vbTab & EL_FromEE.allELRecords(RecordIndex).EL_Time & vbTab & EL_FromEE.allELRecords(RecordIndex).EventCode & vbTab & EL_FromEE.allELRecords(RecordIndex).EventDescription & vbNewLine
+                                                    EL_FromEE.TextBox1.AppendText(dataString)
                                                 End If
                                                 Index += 1
                                             End If

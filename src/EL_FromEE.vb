@@ -139,13 +139,11 @@ Public Class EL_FromEE
                     ELStage = 2
                 End If
             Case 2
-                ' The last record is in once the queue is empty and the line is free again.
+                ' The last record is in once the queue is empty and the line is free again. The SL
+                ' parser has listed each record in TextBox1 as it came.
                 If ComPorts.TxQueueTailIndex = 0 And MainForm.UserPort1.ReadyToTransmit Then
                     EL_Active = False
                     ProgressBar2.Visible = False
-                    For i As Integer = 0 To ELCount - 1
-                        If Len(allELRecords(i).EventIndex) > 0 Then TextBox1.AppendText(ELRecordLine(i) & vbNewLine)
-                    Next
                     Button1.Enabled = True
                     Button6.Enabled = True
                     Exit Sub
@@ -153,13 +151,6 @@ Public Class EL_FromEE
         End Select
         Timer2.Start()
     End Sub
-
-    ''' <summary>
-    ''' The record as one tab-separated line: index, date, time, code, description.
-    ''' </summary>
-    Friend Function ELRecordLine(ByVal i As Integer) As String
-        Return allELRecords(i).EventIndex & vbTab & allELRecords(i).EL_Date & vbTab & allELRecords(i).EL_Time & vbTab & allELRecords(i).EventCode & vbTab & allELRecords(i).EventDescription
-    End Function
 
     Private Sub Button6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button6.Click
         Dim SaveFileDialog1 As New SaveFileDialog
@@ -172,8 +163,8 @@ Public Class EL_FromEE
         Try
             If SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Using sw As New StreamWriter(SaveFileDialog1.OpenFile())
-                    For i As Integer = 0 To ELCount - 1
-                        If Len(allELRecords(i).EventIndex) > 0 Then sw.WriteLine(ELRecordLine(i))
+                    For Each recordLine As String In TextBox1.Lines
+                        If Len(recordLine) > 0 Then sw.WriteLine(recordLine)
                     Next
                 End Using
                 MessageBox.Show("Alarm Events Log has been Saved." & vbCrLf & _
