@@ -54,22 +54,10 @@ Public Class FlowAlarmPanel
         ComPorts.SendComandToTxQueue("a,r")
     End Sub
 
-    Private Sub txtAlarmHFL_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtAlarmHFL.KeyPress
+    Private Sub txtAlarm_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtAlarmHFL.KeyPress, txtAlarmLFL.KeyPress
         Dim KeyAscii As Integer = Asc(e.KeyChar)
 
         ' Lets through digits, backspace (8) and '.' (46).
-        If (Not IsNumeric(Chr(KeyAscii))) And (KeyAscii <> 8) And (KeyAscii <> 46) Then
-            KeyAscii = 0
-        End If
-
-        If KeyAscii = 0 Then
-            e.Handled = True
-        End If
-    End Sub
-
-    Private Sub txtAlarmLFL_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtAlarmLFL.KeyPress
-        Dim KeyAscii As Integer = Asc(e.KeyChar)
-
         If (Not IsNumeric(Chr(KeyAscii))) And (KeyAscii <> 8) And (KeyAscii <> 46) Then
             KeyAscii = 0
         End If

@@ -363,9 +363,6 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub cboEngUnit_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
-        Dim strKfactor As String
-        Dim strUDTimeBase As String
-        Dim strUDDensity As String
         If cboEngUnit(0).SelectedIndex >= 0 Then
             ' Indexes 0 to 8 are the fixed units and 9 is "UD", which also carries K-factor, time
             ' base and density. A fixed unit is sent only when it differs from VolFlowUnits.
@@ -374,24 +371,34 @@ Partial Public Class MainForm
                     ComPorts.SendComandToTxQueue("u," & cboEngUnit(0).SelectedItem.ToString)
                 End If
             Else
-                strUDTimeBase = ComPorts.allGiDevices(CurDevInd).UDUnitTimeBase
-                ' Settings outside the allowed letters fall back to defaults so the UD command
-                ' always carries every field. With nothing stored it reads "u,UD,1.0,M,N".
-                If strUDTimeBase <> "S" And strUDTimeBase <> "M" And strUDTimeBase <> "H" Then strUDTimeBase = "M"
-                strUDDensity = ComPorts.allGiDevices(CurDevInd).UDUnitUseDensity
-                If strUDDensity <> "Y" And strUDDensity <> "N" Then strUDDensity = "N"
-                ' Val reads only a leading number, so a blank or non-numeric K-factor gives 0 and
-                ' becomes "1.0". When positive, the stored string is sent as it is, including any
-                ' trailing text.
-                If Val(ComPorts.allGiDevices(CurDevInd).UDUnitKfactor) > 0 Then
-                    strKfactor = ComPorts.allGiDevices(CurDevInd).UDUnitKfactor
-                Else
-                    strKfactor = "1.0"
-                End If
-                ComPorts.SendComandToTxQueue("u," & cboEngUnit(0).SelectedItem.ToString & "," & strKfactor & "," & strUDTimeBase & "," & strUDDensity)
+                ComPorts.SendComandToTxQueue(UDUnitsCommand(CurDevInd))
             End If
         End If
     End Sub
+
+    ''' <summary>
+    ''' The "u,UD,..." command for meter devIndex, with its stored K-factor, time base and density.
+    ''' </summary>
+    Private Function UDUnitsCommand(ByVal devIndex As Integer) As String
+        Dim strKfactor As String
+        Dim strUDTimeBase As String
+        Dim strUDDensity As String
+        strUDTimeBase = ComPorts.allGiDevices(devIndex).UDUnitTimeBase
+        ' Settings outside the allowed letters fall back to defaults so the UD command
+        ' always carries every field. With nothing stored it reads "u,UD,1.0,M,N".
+        If strUDTimeBase <> "S" And strUDTimeBase <> "M" And strUDTimeBase <> "H" Then strUDTimeBase = "M"
+        strUDDensity = ComPorts.allGiDevices(devIndex).UDUnitUseDensity
+        If strUDDensity <> "Y" And strUDDensity <> "N" Then strUDDensity = "N"
+        ' Val reads only a leading number, so a blank or non-numeric K-factor gives 0 and
+        ' becomes "1.0". When positive, the stored string is sent as it is, including any
+        ' trailing text.
+        If Val(ComPorts.allGiDevices(devIndex).UDUnitKfactor) > 0 Then
+            strKfactor = ComPorts.allGiDevices(devIndex).UDUnitKfactor
+        Else
+            strKfactor = "1.0"
+        End If
+        Return "u,UD," & strKfactor & "," & strUDTimeBase & "," & strUDDensity
+    End Function
     Private Sub cboEngUnit_All_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
         Dim i As Integer
         Dim RawIndex As Integer

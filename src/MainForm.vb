@@ -865,9 +865,6 @@ Partial Public Class MainForm
     ''' A request sent in the last cycle has had its reply, or its time-out, by now.
     ''' </summary>
     Friend Sub tmrAllPIRead_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrAllPIRead.Tick
-        Dim strKfactor As String
-        Dim strUDTimeBase As String
-        Dim strUDDensity As String
         tmrAllPIRead.Stop()
         If Not RunAllPIupdateActive Then Return
         Select Case AllPIRequestSent
@@ -891,13 +888,7 @@ Partial Public Class MainForm
             AllPIRequestSent = 1
         ElseIf AllPI_TM2_Request Then
             If EU_All_PI_Command = "UD" Then
-                ' The full UD command, built as cboEngUnit_SelectedIndexChanged builds it.
-                strUDTimeBase = allGiDevices(AllPI_TM2_Index).UDUnitTimeBase
-                If strUDTimeBase <> "S" And strUDTimeBase <> "M" And strUDTimeBase <> "H" Then strUDTimeBase = "M"
-                strUDDensity = allGiDevices(AllPI_TM2_Index).UDUnitUseDensity
-                If strUDDensity <> "Y" And strUDDensity <> "N" Then strUDDensity = "N"
-                If Val(allGiDevices(AllPI_TM2_Index).UDUnitKfactor) > 0 Then strKfactor = allGiDevices(AllPI_TM2_Index).UDUnitKfactor Else strKfactor = "1.0"
-                ComPorts.SendComandToTxQueue("u,UD," & strKfactor & "," & strUDTimeBase & "," & strUDDensity)
+                ComPorts.SendComandToTxQueue(UDUnitsCommand(AllPI_TM2_Index))
             Else
                 ComPorts.SendComandToTxQueue("u," & AllPI_TM2_Value)
             End If
