@@ -866,14 +866,14 @@ Partial Public Class ComPorts
     End Function
 
     ''' <summary>
-    ''' Nothing sends DF; the reply "DF:&lt;value&gt;" is only checked, since no field is its own.
+    ''' The reply "DF:&lt;value&gt;" is only checked, since no field is its own.
     ''' </summary>
     Friend Function Process_DF_Message(ByVal Reply As String) As Boolean
         Return Len(GetReplyData(Reply, "DF")) > 0
     End Function
 
     ''' <summary>
-    ''' Parses the programmed set point steps (nothing sends PS yet). "ps" gives
+    ''' Parses the programmed set point steps. "ps" gives
     ''' "PSP:&lt;loop&gt;,&lt;run Y|N&gt;,&lt;step mask hex&gt;"; "ps,&lt;n&gt;" gives step n (0..MaxSteps) as
     ''' "PSP:&lt;n&gt;,&lt;set point&gt;,&lt;time&gt;,&lt;E|D&gt;".
     ''' </summary>
@@ -909,7 +909,7 @@ Partial Public Class ComPorts
     End Function
 
     ''' <summary>
-    ''' Nothing sends FP; the reply "FP:&lt;value&gt;" is only checked, since no field is its own.
+    ''' The reply "FP:&lt;value&gt;" is only checked, since no field is its own.
     ''' </summary>
     Friend Function Process_FP_Message(ByVal Reply As String) As Boolean
         Return Len(GetReplyData(Reply, "FP")) > 0

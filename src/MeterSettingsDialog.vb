@@ -43,7 +43,6 @@ Public Class MeterSettingsDialog
         TreeView1.Nodes.Item(0).Nodes.Add("Flow Totalizer")
         TreeView1.Nodes.Item(0).Nodes.Add("Relays Assignment")
         TreeView1.Nodes.Item(0).Nodes.Add("General Settings")
-        ' Added after the nodes above, so "Alarms" keeps its index.
         With TreeView1.Nodes.Item(0).Nodes.Add("System Events")
             .Nodes.Add("System Events Register")
             .Nodes.Add("System Events Log")

@@ -179,11 +179,11 @@ Public Class Meter
         EE(109) = Date.Today.AddDays(335).ToString("dd/MM/yyyy", Inv)
         Linearize()
         For Each s As String In {"t=S,0,0", "t,2=D,0,0,0,0,0,0,N", "a=S,10,90", "ta=D,0,50", "pa=D,0,100",
-                                 "p=D,1,100,0", "c,p=5", "c,l=0", "ao,1=1,0,1", "ao,2=3,0,50", "r=1,2", "n=D",
+                                 "p=D,1,100,0", "c,p=5", "c,l=0", "ao,1=1,0,1", "ao,2=3,0,50", "r=1,2",
                                  "sc,m=N", "sc,d=100", "sc,f=8,50,2", "sc,l=E", "ft,m=E", "ft,t=10", "ft,s=2", "ft,d=E", "ft,n=5", "ft,a=A,2048",
                                  "ff=1,0", "fd=0.0012", "og,m=0", "og,g=1.2", "og,r=0.075", "og,c=16.04,28.01", "og,z=28.96", "og,w=28.96",
                                  "ng,m=0", "ng,d=0.717", "ng,g=0.6", "ng,f=95,5", "ng,r=0,0", "l,m=S", "l,t=30", "l,c=8", "l,b=5",
-                                 "dm=1FF", "dl=1FF", "sl,m=1FF", "sl,l=E"}
+                                 "sl,m=1FF", "sl,l=E"}
             Fields(s.Split("="c)(0)) = s.Split("="c)(1).Split(","c)
         Next
         MaintStart = Born
@@ -321,8 +321,6 @@ Public Class Meter
                 Case "e"
                     If s = "c" Then Latched = 0
                     Return "E:" & Hex(Latched)
-                Case "de"
-                    Return "DE:" & Hex(Latched)
                 Case "d"
                     If n > 0 Then
                         ' Any argument but E or D is the fluid density (g/l) the calibration page sends.
