@@ -19,6 +19,7 @@ Public Class BusSettingsDialog
         MainForm.RS485BusTable = GetBusTable()
 
         DataGridView1.DataSource = MainForm.RS485BusTable
+        AddHandler MainForm.RS485BusTable.TableNewRow, AddressOf BusTable_TableNewRow
 
         DataGridView1.Columns.Remove("Active")
 
@@ -160,6 +161,27 @@ Public Class BusSettingsDialog
 
     End Function
 
+    ''' <summary>
+    ''' A row the grid adds gets the next number and the first free two-digit hex address, since
+    ''' the Address key refuses an empty address.
+    ''' </summary>
+    Private Sub BusTable_TableNewRow(sender As Object, e As DataTableNewRowEventArgs)
+        Dim address As Integer = 1
+        Do While e.Row.Table.Rows.Find(address.ToString("X2")) IsNot Nothing
+            address = address + 1
+        Loop
+        e.Row("Number") = (e.Row.Table.Rows.Count + 1).ToString
+        e.Row("Address") = address.ToString("X2")
+    End Sub
+
+    ''' <summary>
+    ''' Commits the row the grid has just added to the bus table. Mono's grid, left with it pending,
+    ''' ends the program when the row's edit ends.
+    ''' </summary>
+    Private Sub DataGridView1_UserAddedRow(sender As Object, e As DataGridViewRowEventArgs) Handles DataGridView1.UserAddedRow
+        DataGridView1.BindingContext(DataGridView1.DataSource).EndCurrentEdit()
+    End Sub
+
     Private Sub DataGridView1_CellEndEdit(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellEndEdit
     End Sub
 
@@ -235,6 +257,8 @@ Public Class BusSettingsDialog
         For count = 0 To RowSize - 2
             Datarow = t.NewRow
             CurrentRow = DataGridView1.Rows(count)
+            ' A grid row not tied to a bus table row holds no meter.
+            If CurrentRow.DataBoundItem Is Nothing Then Continue For
             Datarow("Number") = CurrentRow.Cells("Number").Value.ToString
             Datarow("Address") = CurrentRow.Cells("Address").Value.ToString
             Datarow("Description") = CurrentRow.Cells("Description").Value.ToString
@@ -307,6 +331,8 @@ Public Class BusSettingsDialog
                 ' One entry is written per table row, which replaces the whole stored list.
                 My.Settings.RS485Bus.Add(CSFStringArray(i))
             Next
+            ' Assigned, so that the settings are saved even when the list was the default one.
+            My.Settings.RS485Bus = My.Settings.RS485Bus
             MainForm.ToolStripComboBox1.Items.Clear()
             MainForm.DisplayDeviceAddresses()
         Catch evt As Exception

@@ -1023,6 +1023,8 @@ Partial Public Class MainForm
 
     Private Sub BusSettingsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BusSettingsToolStripMenuItem.Click
         BusSettingsDialog.ShowDialog()
+        ' Mono's grid keeps the state of a row added before, so each opening gets a new dialog.
+        BusSettingsDialog.Dispose()
     End Sub
 
     Private Sub ExportConfigToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ExportConfigToolStripMenuItem.Click

@@ -513,6 +513,26 @@ Public Class DialogTests
         bus.Clear()
     End Sub
 
+    ''' <summary>Entering the grid's blank new row adds a meter at a free address.</summary>
+    <Fact>
+    Public Sub BusList_AMeterAddedIsSavedAndOffered()
+        Line.Reset()
+        Dim bus As Specialized.StringCollection = Global.TalvaTo.My.MySettings.Default.RS485Bus
+        bus.Clear()
+        bus.Add("1,01,Meter A,1")
+        FromMenu(Line.MainForm().BusSettingsToolStripMenuItem, Forms().BusSettingsDialog,
+                 Sub()
+                     Dim grid As DataGridView = Forms().BusSettingsDialog.DataGridView1
+                     grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells("Description")
+                     grid.Rows(1).Cells("Description").Value = "Outlet"
+                     grid.Rows(1).Cells("PresentOnBus").Value = True
+                     Forms().BusSettingsDialog.btnSave.PerformClick()
+                 End Sub)
+        Assert.Contains("<string>2,02,Outlet,1</string>", CStr(Global.TalvaTo.My.MySettings.Default.PropertyValues("RS485Bus").SerializedValue))
+        Assert.Contains("2: 02 Outlet", Line.MainForm().ToolStripComboBox1.Items.Cast(Of String)())
+        bus.Clear()
+    End Sub
+
     ''' <summary>The mistakes the dialogs refuse: each shows its message and sends nothing.</summary>
     <Fact>
     Public Sub Mistakes_AreRefusedWithAMessage()
