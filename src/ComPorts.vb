@@ -688,6 +688,12 @@ Partial Public Class ComPorts
             ' Stored outside both update modes and during the all-device update, never during
             ' sync-all.
             If Not MainForm.SyncAllActive Then allPiDevices(MainForm.CurDevInd).VolFlow = Reply
+            ' Outside the runs, whose timers show it, the current meter's row of the grid shows it.
+            If Not (MainForm.RunPIupdateActive Or MainForm.RunAllPIupdateActive Or MainForm.SyncAllActive) Then
+                For row As Integer = 0 To MainForm.TotalPIDev - 1
+                    If MainForm.DeviceNum(row) IsNot Nothing AndAlso MainForm.DeviceNum(row).Text = CStr(MainForm.CurDevInd + 1) Then MainForm.FlowRate(row).Text = Reply & " " & allGiDevices(MainForm.CurDevInd).VolFlowUnits
+                Next
+            End If
             If Diagnostic.FormCompLoaded Then Diagnostic.lblDescr(0).Text = Reply
             Process_F_Message = True
         Else

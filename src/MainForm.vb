@@ -792,6 +792,12 @@ Partial Public Class MainForm
             Return
         End If
         CurDevIndexTmp = CurDevInd
+        ' The requests of the earlier grid go with it, so every command of this synchronisation
+        ' goes to the meter being synchronised.
+        AllPI_TM1_Request = False
+        AllPI_TM2_Request = False
+        AllPI_Alm_Request = False
+        AllPISPRequest = False
         SyncAllActive = True
         AllDevSynchronized = False
         SyncAllPos = -1

@@ -46,13 +46,13 @@ Public Class MainFormTests
         Return f
     End Function
 
-    ' Two bus meters, 01 and 02, read live in the all-meter grid.
-    Private Function ReadAll() As MainForm
+    ' Two bus meters, 01 and 02, in the all-meter grid, read live unless only synchronised.
+    Private Function ReadAll(Optional ByVal live As Boolean = True) As MainForm
         Dim f As MainForm = Fresh()
         ComPorts.allGiDevices(0).PresentOnBus = True
         ComPorts.allGiDevices(1).PresentOnBus = True
         ComPorts.allGiDevices(1).RS845Address = "02"
-        f.ReadAllToolStripMenuItem.PerformClick()
+        If live Then f.ReadAllToolStripMenuItem.PerformClick() Else f.SynchronizeAllToolStripMenuItem.PerformClick()
         f.tmrSincAll_Tick(Nothing, Nothing)
         AnswerSync("SN0000001")
         f.tmrSincAll_Tick(Nothing, Nothing)
@@ -251,6 +251,16 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub ANewSynchronisationDropsTheRequestsOfTheEarlierGrid()
+        ' Meter 02 keeps no unit from a synchronisation that is not live, so the grid sets its
+        ' row's unit box, which asks for a unit change.
+        Dim f As MainForm = ReadAll(False)
+        Assert.True(f.AllPI_TM2_Request)
+        f.ReadAllToolStripMenuItem.PerformClick()
+        Assert.False(f.AllPI_TM2_Request)
+    End Sub
+
+    <Fact>
     Public Sub ThePILogGetsTheGridAfterEveryRound()
         Dim f As MainForm = ReadAll()
         f.PILogFile = IO.Path.GetTempFileName()
@@ -277,6 +287,20 @@ Public Class MainFormTests
         Line.Answer("f", "12.5")
         Assert.Equal("12.5", ComPorts.allPiDevices(0).VolFlow)
         Assert.True(f.UserPort1.ReadyToTransmit)
+    End Sub
+
+    <Fact>
+    Public Sub ReadFlowShowsTheFlowInTheMetersRow()
+        Dim f As MainForm = ReadLive()
+        f.StopToolStripMenuItem.PerformClick()
+        Line.Answer("t,r", "0")
+        f.SynchronizeToolStripMenuItem.PerformClick()
+        AnswerSync("SN0012345")
+        PressEnter(f.SetPoint(0), "40", AddressOf f.SetPText_KeyPressCurrent)
+        Line.Answer("s,40", "S:40")
+        f.ReadFlowToolStripMenuItem.PerformClick()
+        Line.Answer("f", "39.8")
+        Assert.Equal("39.8 L/min", f.FlowRate(0).Text)
     End Sub
 
     <Fact>
