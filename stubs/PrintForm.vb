@@ -1,6 +1,7 @@
 ' Stand-in for Microsoft.VisualBasic.PowerPacks.Printing.PrintForm, which can't be had here.
-' Only the members the program calls: it draws the form with Control.DrawToBitmap and prints the
-' picture through System.Drawing.Printing, to PrintFileName when PrintAction asks for a file.
+' Only the members the program calls: it copies the form's window from the screen, as it shows
+' there, and prints the picture through System.Drawing.Printing, to PrintFileName when PrintAction
+' asks for a file.
 Imports System.ComponentModel
 Imports System.Drawing.Printing
 
@@ -28,7 +29,12 @@ Namespace Global.Microsoft.VisualBasic.PowerPacks.Printing
 
         Public Sub Print(ByVal printForm As Form, ByVal printFormOption As PrintOption)
             m_Image = New Bitmap(printForm.Width, printForm.Height)
-            printForm.DrawToBitmap(m_Image, New Rectangle(Point.Empty, printForm.Size))
+            ' Mono's DrawToBitmap paints only the form's background. Painted first, the picture holds
+            ' what the caller has just changed.
+            printForm.Refresh()
+            Using screen As Graphics = Graphics.FromImage(m_Image)
+                screen.CopyFromScreen(printForm.Location, Point.Empty, printForm.Size)
+            End Using
             Using document As New PrintDocument()
                 document.DocumentName = DocumentName
                 If PrinterSettings IsNot Nothing Then document.PrinterSettings = PrinterSettings

@@ -73,6 +73,22 @@ Public Class DialogTests
         End If
     End Sub
 
+    ''' <summary>How many colours the printed page shows, rendered by Ghostscript (CUPS-PDF's own).</summary>
+    Private Shared Function PrintedColours(ByVal file As String) As Integer
+        Dim png As String = file & ".png"
+        Process.Start("gs", "-q -dSAFER -dBATCH -dNOPAUSE -sDEVICE=png16m -r50 -sOutputFile=" & png & " " & file).WaitForExit()
+        Dim colours As New HashSet(Of Integer)
+        Using page As New Bitmap(png)
+            For x As Integer = 0 To page.Width - 1
+                For y As Integer = 0 To page.Height - 1
+                    colours.Add(page.GetPixel(x, y).ToArgb())
+                Next
+            Next
+        End Using
+        IO.File.Delete(png)
+        Return colours.Count
+    End Function
+
     <Fact>
     Public Sub ZeroAdjust_ReadsWritesAndRunsZeroNow()
         Line.Reset()
@@ -289,6 +305,8 @@ Public Class DialogTests
                      d.PrintForm1.PrintAction = PrintAction.PrintToFile
                      d.PrintForm1.PrintFileName = IO.Path.Combine(IO.Path.GetTempPath(), "talvato_table.ps")
                      Print(d.Button2, d.PrintForm1.PrintFileName)
+                     ' The dialog as it shows, not one flat colour.
+                     If PrinterSettings.InstalledPrinters.Count > 0 Then Assert.True(PrintedColours(d.PrintForm1.PrintFileName) > 20)
                      Assert.StartsWith("Linearizer Table Device S/N:", d.GroupBox1.Text)
                      d.Button1.PerformClick()
                  End Sub)
