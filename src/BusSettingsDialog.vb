@@ -174,15 +174,10 @@ Public Class BusSettingsDialog
         e.Row("Address") = address.ToString("X2")
     End Sub
 
-    ''' <summary>
-    ''' Commits the row the grid has just added to the bus table. Mono's grid, left with it pending,
-    ''' ends the program when the row's edit ends.
-    ''' </summary>
-    Private Sub DataGridView1_UserAddedRow(sender As Object, e As DataGridViewRowEventArgs) Handles DataGridView1.UserAddedRow
-        DataGridView1.BindingContext(DataGridView1.DataSource).EndCurrentEdit()
-    End Sub
-
     Private Sub DataGridView1_CellEndEdit(sender As System.Object, e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridView1.CellEndEdit
+        ' The edited row goes into the bus table at once. Mono's grid cancels a row edit still
+        ' pending when it then adds a row, and ends the program when a new row's edit ends pending.
+        DataGridView1.BindingContext(DataGridView1.DataSource).EndCurrentEdit()
     End Sub
 
     Private Sub PrintColumns(ByVal reader As DataTableReader)

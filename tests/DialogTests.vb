@@ -538,16 +538,19 @@ Public Class DialogTests
         Dim bus As Specialized.StringCollection = Global.TalvaTo.My.MySettings.Default.RS485Bus
         bus.Clear()
         bus.Add("1,01,Meter A,1")
+        bus.Add("2,02,Meter B,1")
         FromMenu(Line.MainForm().BusSettingsToolStripMenuItem, Forms().BusSettingsDialog,
                  Sub()
                      Dim grid As DataGridView = Forms().BusSettingsDialog.DataGridView1
                      grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells("Description")
-                     grid.Rows(1).Cells("Description").Value = "Outlet"
-                     grid.Rows(1).Cells("PresentOnBus").Value = True
+                     grid.BeginEdit(True)
+                     grid.EditingControl.Text = "Burner"
+                     grid.EndEdit()
+                     grid.Rows(2).Cells("PresentOnBus").Value = True
                      Forms().BusSettingsDialog.btnSave.PerformClick()
                  End Sub)
-        Assert.Contains("<string>2,02,Outlet,1</string>", CStr(Global.TalvaTo.My.MySettings.Default.PropertyValues("RS485Bus").SerializedValue))
-        Assert.Contains("2: 02 Outlet", Line.MainForm().ToolStripComboBox1.Items.Cast(Of String)())
+        Assert.Contains("<string>3,03,Burner,1</string>", CStr(Global.TalvaTo.My.MySettings.Default.PropertyValues("RS485Bus").SerializedValue))
+        Assert.Contains("3: 03 Burner", Line.MainForm().ToolStripComboBox1.Items.Cast(Of String)())
         bus.Clear()
     End Sub
 
