@@ -105,8 +105,8 @@ Partial Public Class AOut1Panel
                 If cmbFlowAlarmPV.SelectedIndex = 1 Then
                     ' Flow values are sent as a fraction of full scale, e.g. 0.123456 becomes
                     ' "0.1235"; other PVs go as typed.
-                    Dim strAlarmHFL As String = Format(ENGtoPFS(txtAlarmHFL.Text), "#0.0###")
-                    Dim strAlarmLFL As String = Format(ENGtoPFS(txtAlarmLFL.Text), "#0.0###")
+                    Dim strAlarmHFL As String = ENGtoPFS(txtAlarmHFL.Text).ToString("#0.0###", Globalization.CultureInfo.InvariantCulture)
+                    Dim strAlarmLFL As String = ENGtoPFS(txtAlarmLFL.Text).ToString("#0.0###", Globalization.CultureInfo.InvariantCulture)
                     ' Field order is PV, 4 mA value (txtAlarmHFL), 20 mA value (txtAlarmLFL).
                     SendComandToTxQueue("ao,1," & PV & "," & strAlarmHFL & "," & strAlarmLFL)
                 Else

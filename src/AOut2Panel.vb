@@ -92,8 +92,8 @@ Public Class AOut2Panel
                 If cmbFlowAlarmPV.SelectedIndex = 1 Then        ' = Volumetric Flow
                     ' "#0.0###" keeps at least one decimal and at most four, e.g. 0.25 -> "0.25",
                     ' 1 -> "1.0".
-                    alarmHFLtemp = Format(ENGtoPFS(txtAlarmHFL.Text), "#0.0###")
-                    alarmLFLtemp = Format(ENGtoPFS(txtAlarmLFL.Text), "#0.0###")
+                    alarmHFLtemp = ENGtoPFS(txtAlarmHFL.Text).ToString("#0.0###", Globalization.CultureInfo.InvariantCulture)
+                    alarmLFLtemp = ENGtoPFS(txtAlarmLFL.Text).ToString("#0.0###", Globalization.CultureInfo.InvariantCulture)
                     ComPorts.SendComandToTxQueue("ao,2," & alarmPV & "," & alarmHFLtemp & "," & alarmLFLtemp)    ' for one command
                 Else
                     ' Non-flow values are sent exactly as typed, in engineering units.

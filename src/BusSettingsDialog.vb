@@ -7,8 +7,8 @@ Imports System.ComponentModel
 
 Public Class BusSettingsDialog
     ''' <summary>
-    ''' Holds slots 0 to 64, and PrintColumns fills one slot per table row, so a table with more
-    ''' than 65 rows throws IndexOutOfRangeException.
+    ''' Holds slots 0 to 64, and PrintColumns fills one slot per table row, so Save refuses a table
+    ''' with more than 65 rows.
     ''' </summary>
     Private CSFStringArray(64) As String
     Private dRow As DataRow
@@ -117,14 +117,16 @@ Public Class BusSettingsDialog
 
 
             Dim RowSize As Integer = My.Settings.RS485Bus.Count
-            ' The field count comes from the first entry. A later entry with fewer fields throws,
-            ' and the Catch shows the message. A comma inside a description shifts the later
-            ' fields along.
-            Dim Rowlength As Integer = My.Settings.RS485Bus.Item(0).Split(",").Length() - 1
+            ' Each entry holds Number, Address, Description and Active. An entry with fewer fields
+            ' throws, and the Catch shows the message.
+            Dim Rowlength As Integer = 3
             ReDim PrimaryKeys(RowSize, Rowlength)
             For NumberLoc = 0 To RowSize - 1
 
+                ' A description may hold commas: everything between the address and the last
+                ' field, Active, is the description, e.g. "3,1A,Pump, north,1".
                 StringBreakOut = (My.Settings.RS485Bus.Item(NumberLoc).Split(","))
+                StringBreakOut = {StringBreakOut(0), StringBreakOut(1), String.Join(",", StringBreakOut, 2, StringBreakOut.Length - 3), StringBreakOut(StringBreakOut.Length - 1)}
 
                 For i = 0 To Rowlength
                     PrimaryKeys(NumberLoc, i) = StringBreakOut(i)
@@ -200,7 +202,6 @@ Public Class BusSettingsDialog
     Private Sub DataGridView1_DataError(sender As Object, e As DataGridViewDataErrorEventArgs) Handles DataGridView1.DataError
         MessageBox.Show("Duplicated value in the Address Field: " & e.ToString)
     End Sub
-    ' MAKE SURE THAT DESCRIPTION VALUES DO NOT HAVE COMMAS, THIS WILL GREATLY EFFECT THING
     Private Sub btnSave_Click(sender As System.Object, e As System.EventArgs) Handles btnSave.Click
         Dim i As Integer
         Dim DeviceCount As Integer = 0
@@ -225,7 +226,7 @@ Public Class BusSettingsDialog
 
         ' PrintColumns appends to these strings, so each slot must start empty or a second save
         ' would add onto the previous text.
-        For i = 0 To 63
+        For i = 0 To 64
             CSFStringArray(i) = ""
         Next
 
@@ -233,6 +234,12 @@ Public Class BusSettingsDialog
         CurrentRowSize = MainForm.RS485BusTable.Rows.Count
 
         RowSize = DataGridView1.Rows.Count
+        ' The meters, their grids and this list hold 65 meters at most; the blank new-row line
+        ' is not a meter.
+        If RowSize - 1 > CSFStringArray.Length Then
+            MessageBox.Show("The bus list holds at most " & CSFStringArray.Length & " meters: " & (RowSize - 1) & vbCrLf & "Please delete the meters not wanted and try again!")
+            Exit Sub
+        End If
 
         'Updates MainForm.RS485BusTable based on new changes 
         t.Columns.Add("Number", Type.GetType("System.String"))

@@ -14,7 +14,8 @@ Partial Public Class CF_Export
 
     ''' <summary>
     ''' Load runs only the first time this form instance is shown, so showing a hidden instance
-    ''' again keeps the earlier list and does not rescan.
+    ''' again keeps the earlier list and does not rescan. An instance whose read was left
+    ''' unfinished is disposed by the main window, so the next opening reads again.
     ''' </summary>
     Private Sub CF_Export_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
         EE_Export_Active = True

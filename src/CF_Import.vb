@@ -48,6 +48,7 @@ Public Class CF_Import
 
         EE_Address = 0
         FileReadError = 0
+        lblError.Visible = False
         openFileDialog1.InitialDirectory = "c:\"
         openFileDialog1.Filter = "EEPROM Files (*.EPR)|*.epr|All Files (*.*)|*.*"
         openFileDialog1.FilterIndex = 1
@@ -60,8 +61,8 @@ Public Class CF_Import
                     Using objSR As StreamReader = New StreamReader(myStream)
                         Do
                             ReadFromFile = objSR.ReadLine()
-                            ' At end of file ReadLine returns Nothing and InStr gives 0, so that
-                            ' last pass counts as a bad line unless 108 lines were already read.
+                            ' At end of file ReadLine returns Nothing and InStr gives 0, so each
+                            ' slot of the 108 that a short file leaves unread counts as a bad line.
                             Dim i As Integer = InStr(ReadFromFile, firstDataSeparator)
                             If i = 0 Then
                                 ' The switch is permanent: after the first line without a tab,
@@ -104,10 +105,10 @@ Public Class CF_Import
                                     CF_Export.myValue(ind) = value
                                 End If
                             Else
-                                ' Only the first 108 slots count as errors, and index 73 is
-                                ' exempt, matching the line skipped in comma files.
+                                ' Only the first 108 slots count as errors, and a line read at
+                                ' index 73 is exempt, matching the line skipped in comma files.
                                 If (ind < 108) Then
-                                    If (Not ind = 73) Then
+                                    If (Not ind = 73) Or ReadFromFile Is Nothing Then
                                         ' EE_Address equals ind here, since both are always
                                         ' stepped back together.
                                         CF_Export.myValue(EE_Address) = "ERROR"
@@ -117,7 +118,7 @@ Public Class CF_Import
                             End If
                             EE_Address += 1
                             ind += 1
-                        Loop Until ReadFromFile Is Nothing
+                        Loop Until ReadFromFile Is Nothing And ind >= 108
                     End Using
                     TextBox1.Text = ""
                     EE_Address = 0
@@ -138,10 +139,10 @@ Public Class CF_Import
                         lblError.Visible = True
                         lblError.Text = "Read Errors: " + FileReadError.ToString
                     End If
-                    ' Upload and Print are enabled only after a full read; a failed read leaves
-                    ' them as they were.
+                    ' Print is enabled after a full read, Upload only when no line was
+                    ' unreadable; a failed read leaves them as they were.
                     Array_Loaded = True
-                    Button1.Enabled = True
+                    Button1.Enabled = (FileReadError = 0)
                     Button4.Enabled = True
                 End If
             Catch Ex As Exception

@@ -278,6 +278,7 @@ Partial Public Class ComPorts
             End If
         End If
         If pCounter = pNumOfArguments Then pComma_exists = True
+        Return pComma_exists
     End Function
 #End Region
 #Region "part 2 Z message response"
@@ -588,6 +589,7 @@ Partial Public Class ComPorts
             Return pComma_exists
         End If
         If pCounter = pNumOfArguments Then pComma_exists = True
+        Return pComma_exists
     End Function
 
     Friend Function Process_PR_Message(ByVal Reply As String) As Boolean
@@ -610,6 +612,7 @@ Partial Public Class ComPorts
             Return pComma_exists
         End If
         If pCounter = pNumOfArguments Then pComma_exists = True
+        Return pComma_exists
     End Function
 #End Region
 End Class

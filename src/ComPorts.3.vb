@@ -448,6 +448,7 @@ Partial Public Class ComPorts
                 N2_ProgRollBack = Mid(Reply, InsDelimiterPosition + 1)
 
                 If Len(N2_ProgRollBack) > 0 Then
+                    iRB = iRB + 1
                     ' During an address search, only "D" or "E" marks the address as found, and
                     ' the device record is not updated.
                     If HW_RS485Find.SearchAddress_Active Then

@@ -196,8 +196,10 @@ Partial Public Class ComPorts
                                         End If
                                         If (MainForm.RunAllPIupdateActive) Then
                                             If (MainForm.AllPI_TM2_Request) Then
+                                                ' As in the plain-unit branch, the unit is stored
+                                                ' for the requesting meter in any case.
+                                                allGiDevices(MainForm.AllPI_TM2_Index).VolFlowUnits = UdynUnitsInText
                                                 If (MainForm.CurDevIndexTmp = MainForm.AllPI_TM2_Index) Then
-                                                    allGiDevices(MainForm.AllPI_TM2_Index).VolFlowUnits = UdynUnitsInText
                                                     MainForm.ToolStripStatusLabel13.Text = "EU:" & UdynUnitsInText
                                                 End If
                                                 MainForm.EU_All_PI_Command = ""

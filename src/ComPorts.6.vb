@@ -66,6 +66,7 @@ Partial Public Class ComPorts
                                     If Microsoft.VisualBasic.Len(replybuffer) > 0 Then
                                         allGiDevices(MainForm.CurDevInd).HighTempAlarmLimit = replybuffer
                                         If Not isLoading Then TempAlarmPanel.GetInstance.txtAlarmHTL.Text = replybuffer
+                                        replyIndx += 1
                                     Else
                                         Console.WriteLine("Argument#3 is missing")
                                         Return hasError
@@ -203,7 +204,7 @@ Partial Public Class ComPorts
             ' mode "D", low "1" and high "9".
             Case "s"
                 If myCommandInfo.NumOfArg = 1 Then
-                    nofArgs = 5
+                    nofArgs = 3
                     colonpos = InStr(Reply, delimiter) 'finds the position of colons
                     If colonpos > 0 Then
                         strLeft = Microsoft.VisualBasic.Left(Reply, colonpos - 1)
@@ -242,6 +243,7 @@ Partial Public Class ComPorts
                                     If Microsoft.VisualBasic.Len(replybuffer) > 0 Then
                                         allGiDevices(MainForm.CurDevInd).HighPresAlarmLimit = replybuffer
                                         If Not isLoading Then PresAlarmPanel.GetInstance.txtAlarmHPL.Text = replybuffer
+                                        replyIndx += 1
                                     Else
                                         Console.WriteLine("Argument#3 is missing")
                                         Return hasError

@@ -33,7 +33,7 @@ Partial Public Class ComPorts
         Select Case myCommandInfo.Arguments(0)
             Case "s"
                 If (myCommandInfo.NumOfArg = 1) Then             'we expect one argument only
-                    AllArgReadCondition = 4
+                    AllArgReadCondition = 3
                     ' Example: "TS:R,10,500" has ':' at 3, so the header is "TS" and the rest is
                     ' "R,10,500". Only the first ':' counts.
                     ReplyTruePosition = InStr(Reply, PositionedSymbol)
@@ -117,6 +117,7 @@ Partial Public Class ComPorts
                                     If Not IsPanelNull Then
                                         Total1Panel.GetInstance.txtAlarmHFL.Text = allGiDevices(MainForm.CurDevInd).StartTotal1atFlow    'put Total1HFL on panel limit
                                     End If
+                                    i = i + 1
 
                                     ' Everything after the second ',' is the limit. For "10,500"
                                     ' this is "500". Any further commas stay in the text shown on
@@ -402,10 +403,9 @@ Partial Public Class ComPorts
 
             Case "z"
                 If (myCommandInfo.NumOfArg = 1) Then             'we expect one arguments
-                    ' No fields are counted here. Once the subcommand is "z", the result is True
-                    ' even when the reply is not "TZ" or the argument count is wrong.
-                    AllArgReadCondition = 0
+                    AllArgReadCondition = 1
                     If Reply = "TZ" Then
+                        i = i + 1
                         ' The reading is set to "0.0" on the TZ reply itself, without reading the
                         ' meter back.
                         allPiDevices(MainForm.CurDevInd).Total1Reading = "0.0"
@@ -470,9 +470,9 @@ Partial Public Class ComPorts
 
         End Select
 
-        ' Both counts start at zero. A path that sets neither, including an unmatched subcommand,
-        ' also returns True.
-        If (i = AllArgReadCondition) Then
+        ' Both counts start at zero, so a path that sets neither, such as an unmatched subcommand
+        ' or a wrong argument count, returns False.
+        If (AllArgReadCondition > 0 And i = AllArgReadCondition) Then
             Process_T_Message = True
         End If
 

@@ -27,7 +27,7 @@ Partial Public Class ComPorts
             Case "s"
                 'myCommandInfo.NumOfArg is 1 or 2, since Index:Name is only present if KFactor mode is set to I. 1 is total minus the First data field which is variable period 
                 'NumOfMyDataField shows how many data fields we expect to receive 
-                NumOfMyDataField = 3
+                NumOfMyDataField = 1
                 'CurCommand is the next character after first command name.  Can be a s, S, m, M, g, r, c, C, z, or z
                 CurCommand = Mid$(Reply, 1, 1)
                 'Processing Message depends on what is after 'K' command.
@@ -62,6 +62,10 @@ Partial Public Class ComPorts
                                     ' This position is relative to KFIIName, not to Reply, so it
                                     ' is counted from the first character after "[".
                                     delimInd = InStr(KFIIName, "]")
+                                    If delimInd = 0 Then
+                                        Console.WriteLine("Delimiter ']' is missing")
+                                        Return success
+                                    End If
                                     'KFIndex is the text between "[" and "]"
                                     KFIndex = Mid$(KFIIName, 1, delimInd - 1)
                                     ' If the KF mode is internal, the value is hex and not decimal and can be long. We save it as value and not number 
@@ -119,6 +123,7 @@ Partial Public Class ComPorts
                             ' Unlike a "KD" reply read under "s", this sets only the mode. It
                             ' leaves KFUserDefindVal as it was and does not touch the panel.
                             allGiDevices(MainForm.CurDevInd).KfactorMode = "D"
+                            NumOfDataField = NumOfDataField + 1
                         Case Else
                             Console.WriteLine("Command is not: K,D")
                             Return success
@@ -195,6 +200,7 @@ Partial Public Class ComPorts
                                     ' record is updated here; the panel is not.
                                     allGiDevices(MainForm.CurDevInd).KfactorMode = "U"
                                     allGiDevices(MainForm.CurDevInd).KFUserDefindVal = KFValue
+                                    NumOfDataField = NumOfDataField + 1
                                 Else
                                     Console.WriteLine("Argument#1 is missing")
                                     Return success
@@ -216,7 +222,7 @@ Partial Public Class ComPorts
         If (NumOfDataField = NumOfMyDataField) Then
             success = True
         End If
-        Return errFlag
+        Return success
     End Function
 
     ''' <summary>
@@ -498,7 +504,7 @@ Partial Public Class ComPorts
         If (NumOfDataField = NumOfMyDataField) Then
             success = True
         End If
-        Return errFlag
+        Return success
     End Function
 
     ''' <summary>
@@ -754,7 +760,7 @@ Partial Public Class ComPorts
         If (NumOfDataField = NumOfMyDataField) Then
             success = True
         End If
-        Return errFlag
+        Return success
     End Function
 
     ''' <summary>
@@ -785,6 +791,7 @@ Partial Public Class ComPorts
                         allPiDevices(MainForm.CurDevInd).CalTimerReading = Reply
                         'update panel only if it is open
                         If panelNotOpen = False Then FUC_Panel.GetInstance.lblMaintTimer.Text = Reply
+                        success = True
                     Else
                         Console.WriteLine("Response missing on C,R command")
                         Return success
@@ -803,6 +810,7 @@ Partial Public Class ComPorts
                         allPiDevices(MainForm.CurDevInd).CalTimerReading = "0.0"
                         'update panel only if it is open
                         If panelNotOpen = False Then FUC_Panel.GetInstance.lblMaintTimer.Text = "0.0"
+                        success = True
                     Else
                         Console.WriteLine("Not a C,C command")
                         Return success
@@ -831,13 +839,14 @@ Partial Public Class ComPorts
                             allGiDevices(MainForm.CurDevInd).LowFlowCutOff = Data
                             If Not calPanelNotOpen Then CalibrationPanel.GetInstance.txtLowFlowCO.Text = Data
                     End Select
+                    success = True
                 Else
                     Console.WriteLine("C reply is not valid: " & Reply)
                 End If
             Case Else
                 ' not valid command
         End Select
-
+        Return success
     End Function
 
 End Class

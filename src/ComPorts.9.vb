@@ -123,6 +123,7 @@ Partial Public Class ComPorts
         If Index = IntRepresent Then
             TORVEDOR_Err = True
         End If
+        Return TORVEDOR_Err
     End Function
 
     ''' <summary>
@@ -186,6 +187,7 @@ Partial Public Class ComPorts
         If Index = IntRepresent Then
             TORVEDOR_Err = True
         End If
+        Return TORVEDOR_Err
     End Function
 
     ''' <summary>
@@ -250,6 +252,7 @@ Partial Public Class ComPorts
         If Index = IntRepresent Then
             TORVEDOR_Err = True
         End If
+        Return TORVEDOR_Err
     End Function
 
     ''' <summary>
@@ -557,6 +560,7 @@ Partial Public Class ComPorts
         If Index = IntRepresent Then
             TORVEDOR_Err = True
         End If
+        Return TORVEDOR_Err
     End Function
 
     ''' <summary>
@@ -719,6 +723,7 @@ Partial Public Class ComPorts
                             ' is open and the command had one argument, so otherwise a malformed
                             ' value is stored without error.
                             allGiDevices(MainForm.CurDevInd).LCD_Mask = Data
+                            Index += 1
                             If Not isOpened Then
                                 sa = "&H" & Data
                                 If myCommandInfo.NumOfArg = 1 Then
@@ -755,6 +760,7 @@ Partial Public Class ComPorts
 
 
         If Index = IntRepresent Then TORVEDOR_Err = True
+        Return TORVEDOR_Err
     End Function
 
 

@@ -294,6 +294,9 @@ Partial Public Class ComPorts
                         ' Milliseconds: blocking reads and writes give up after 5 s.
                         SelectedPort.ReadTimeout = 5000
                         SelectedPort.WriteTimeout = 5000
+                        ' Removed first, as a port opened again keeps the handlers added before.
+                        RemoveHandler SelectedPort.DataReceived, SerialDataReceivedEventHandler1
+                        RemoveHandler SelectedPort.ErrorReceived, SerialErrorReceivedEventHandler1
                         AddHandler SelectedPort.DataReceived, SerialDataReceivedEventHandler1
                         AddHandler SelectedPort.ErrorReceived, SerialErrorReceivedEventHandler1
                         RaiseEvent UserInterfaceData("DisplayCurrentSettings", "", Color.Black)
@@ -342,8 +345,8 @@ Partial Public Class ComPorts
                 If p Then
                     q = InStr(TxCommand, sKey)
                     ' An addressed command starts with "!" and the next two characters are the
-                    ' address, e.g. "!05,f" gives "05". For any address except "00" the head is
-                    ' dropped and further sends are held until ReadyToTransmit is set again.
+                    ' address, e.g. "!05,f" gives "05". The head is dropped; for any address
+                    ' except "00" further sends are held until ReadyToTransmit is set again.
                     If q = 1 Then
                         xs = Mid$(TxCommand, q + 1, 2)
                         If xs <> "00" Then
@@ -352,9 +355,12 @@ Partial Public Class ComPorts
                                 RecupTxQueue()
                             End If
                         Else
-                            ' For address "00" ReadyToTransmit stays True and the head command is
-                            ' not removed here.
+                            ' No meter answers a global command at address "00", so
+                            ' ReadyToTransmit stays True.
                             ReadyToTransmit = True
+                            If TxQueueTailIndex > 0 Then
+                                RecupTxQueue()
+                            End If
                         End If
                     Else
                         ' An unaddressed command (RS232 mode) is always dequeued and holds further

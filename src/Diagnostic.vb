@@ -75,6 +75,8 @@ Public Class Diagnostic
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Timer1.Stop()
         Timer1.Enabled = False
+        ' Polling is stopped, so the next reading checked after showing the form again starts it.
+        ComNumHold = 0
         ' Unchecking CheckBox3 raises CheckedChanged. That handler queues a second enable command
         ' and disables both write groups before the form is hidden.
         If CheckBox3.Checked Then
@@ -178,7 +180,8 @@ Public Class Diagnostic
 
         If IsNumeric(Chr(KeyAscii)) = False And KeyAscii <> 8 Then
             If KeyAscii = 13 Then
-                If CInt(txtDAC1.Text) >= 0 And CInt(txtDAC1.Text) <= 4095 Then
+                ' Empty or pasted text that is not a number is refused like a value out of range.
+                If IsNumeric(txtDAC1.Text) AndAlso CInt(txtDAC1.Text) >= 0 AndAlso CInt(txtDAC1.Text) <= 4095 Then
                     ComPorts.SendComandToTxQueue("write,0," & txtDAC1.Text)
                 Else
                     System.Windows.Forms.MessageBox.Show("Sensor Zero Control [DAC0] Value is out of the range [0-4095] counts: " & txtDAC1.Text & vbCrLf & "Please correct settings and try again!")
@@ -268,7 +271,7 @@ Public Class Diagnostic
                 If Val(txtDPch1.Text) >= 0.0 And Val(txtDPch1.Text) <= 105.0 Then
                     ' Same scaling as the flow percentage, sent on command 6, e.g. 40 becomes
                     ' "0.4".
-                    ComPorts.SendComandToTxQueue("write,6," & Format(Val(txtDPch1.Text) / 100.0, "#0.0##"))
+                    ComPorts.SendComandToTxQueue("write,6," & (Val(txtDPch1.Text) / 100.0).ToString("#0.0##", Globalization.CultureInfo.InvariantCulture))
                 Else
                     System.Windows.Forms.MessageBox.Show("Temperature Analog Output Value is out of the range [0-105.0] %FS: " & txtDPch1.Text & vbCrLf & "Please correct settings and try again!")
                 End If
@@ -358,7 +361,7 @@ Public Class Diagnostic
                     ' The percent value is sent as a fraction, e.g. 75 becomes "0.75" and 105
                     ' becomes "1.05". Val gives 0 for empty text, so Enter on an empty box sends
                     ' "0.0".
-                    ComPorts.SendComandToTxQueue("write,5," & Format(Val(txtDAC1Reg.Text) / 100.0, "#0.0##"))
+                    ComPorts.SendComandToTxQueue("write,5," & (Val(txtDAC1Reg.Text) / 100.0).ToString("#0.0##", Globalization.CultureInfo.InvariantCulture))
                 Else
                     System.Windows.Forms.MessageBox.Show("Flow Analog Output Value is out of the range [0-105.0] %FS: " & txtDAC1Reg.Text & vbCrLf & "Please correct settings and try again!")
                 End If
@@ -376,7 +379,7 @@ Public Class Diagnostic
             If KeyAscii = 13 Then
                 ' This box carries raw counts for DAC1 on command 1, limited to 0-4095. The
                 ' percentage box for the same output is txtDAC1Reg.
-                If CInt(txtDAC2Reg.Text) >= 0 And CInt(txtDAC2Reg.Text) <= 4095 Then
+                If IsNumeric(txtDAC2Reg.Text) AndAlso CInt(txtDAC2Reg.Text) >= 0 AndAlso CInt(txtDAC2Reg.Text) <= 4095 Then
                     ComPorts.SendComandToTxQueue("write,1," & txtDAC2Reg.Text)
                 Else
                     System.Windows.Forms.MessageBox.Show("Flow Analog Output [DAC1] Value is out of the range [0-4095] counts: " & txtDAC2Reg.Text & vbCrLf & "Please correct settings and try again!")
@@ -395,7 +398,7 @@ Public Class Diagnostic
             If KeyAscii = 13 Then
                 If Val(txtDAC3Reg.Text) >= 0.0 And Val(txtDAC3Reg.Text) <= 105.0 Then
                     ' Same scaling, sent on command 7, e.g. 105 becomes "1.05".
-                    ComPorts.SendComandToTxQueue("write,7," & Format(Val(txtDAC3Reg.Text) / 100.0, "#0.0##"))
+                    ComPorts.SendComandToTxQueue("write,7," & (Val(txtDAC3Reg.Text) / 100.0).ToString("#0.0##", Globalization.CultureInfo.InvariantCulture))
                 Else
                     System.Windows.Forms.MessageBox.Show("Pressure Analog Output Value is out of the range [0-105.0] %FS: " & txtDAC3Reg.Text & vbCrLf & "Please correct settings and try again!")
                 End If

@@ -67,6 +67,8 @@ Public Class EL_FromFile
                 End If
             Catch Ex As Exception
                 MessageBox.Show("Cannot read file from disk. Original error: " & Ex.Message)
+                ' A log read only in part is not marked loaded.
+                Exit Sub
             Finally
                 If (myStream IsNot Nothing) Then myStream.Close()
             End Try

@@ -402,6 +402,8 @@ Public Class EditConfig
             Timer1.Enabled = False
             ProgressBar1.Visible = False
             MessageBox.Show("Gas Table Configuration Parameters have been Up Loaded to the EEPROM." & vbCrLf & "Click [OK] to continue.", "System Monitor")
+            ' Puts the transmit queue back to 150 ms, as Cancel does.
+            MainForm.tmrTxQueue.Interval = 150
             ReadyToReadEE = False
             Me.Hide()
         End If

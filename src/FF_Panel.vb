@@ -88,8 +88,8 @@ Public Class FF_Panel
                 ' the leading number, so empty text counts as 0.
                 If Val(ComPorts.allGiDevices(MainForm.CurDevInd).FD_at_STD) <> CDbl(Val(Me.txtFDatSTD.Text)) Then
                     If (CDbl(Val(Me.txtFDatSTD.Text)) >= 0) And (CDbl(Val(Me.txtFDatSTD.Text)) < 100) Then
-                        ' The raw text is sent, not the parsed number.
-                        ComPorts.SendComandToTxQueue("fd" + "," + Me.txtFDatSTD.Text)
+                        ' The number checked is sent, not the text typed.
+                        ComPorts.SendComandToTxQueue("fd" + "," + Val(Me.txtFDatSTD.Text).ToString(Globalization.CultureInfo.InvariantCulture))
                     Else
                         MessageBox.Show("Fluid Density Value is out of the range [0-99.999] g/cm3: " + Me.txtFDatSTD.Text + vbCrLf + "Please correct settings and try again!")
                     End If

@@ -73,13 +73,14 @@ Public Class FlowAlarmPanel
             Dim strMode As String
             Dim strModeRead As String
 
-            ' Only limits that differ from the stored device values are sent, as typed.
+            ' Only limits that differ from the stored device values are sent, as the number
+            ' checked.
             If (Val(Me.txtAlarmHFL.Text) <> allGiDevices(MainForm.CurDevInd).HighFlowAlarmLimit) Then
-                ComPorts.SendComandToTxQueue("a,h," & Me.txtAlarmHFL.Text)
+                ComPorts.SendComandToTxQueue("a,h," & Val(Me.txtAlarmHFL.Text).ToString(Globalization.CultureInfo.InvariantCulture))
             End If
 
             If (Val(Me.txtAlarmLFL.Text) <> allGiDevices(MainForm.CurDevInd).LowFlowAlarmLimit) Then
-                ComPorts.SendComandToTxQueue("a,l," & Me.txtAlarmLFL.Text)
+                ComPorts.SendComandToTxQueue("a,l," & Val(Me.txtAlarmLFL.Text).ToString(Globalization.CultureInfo.InvariantCulture))
             End If
 
             ' The status reply stores the mode as R (enabled) or S (disabled), the a,E / a,D

@@ -44,6 +44,8 @@ Public Class HW_RS485Find
         MainForm.strCurrentAddress = AddressHold
         Timer1.Stop()
         Timer1.Enabled = False
+        ' A new address check still pending would probe the new address after closing.
+        Timer2.Stop()
         MainForm.tmrRxTimeOut.Interval = intRxTimeOutHold
         lblNotify.Visible = False
         lblNotify1.Visible = False

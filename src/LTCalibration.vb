@@ -95,7 +95,7 @@ Public Class LTCalibration
                     addr = 134 - (ActiveTBIndex * 2)
                     If addr >= 114 And addr <= 134 Then
                         ' The device stores PFS as a fraction, so 50 %FS is written as 0.5.
-                        SendComandToTxQueue("mw," & addr.ToString & "," & Format((Val(txtPFS(ActiveTBIndex).Text) / 100), "#0.0#####"))
+                        SendComandToTxQueue("mw," & addr.ToString & "," & (Val(txtPFS(ActiveTBIndex).Text) / 100).ToString("#0.0#####", Globalization.CultureInfo.InvariantCulture))
                     End If
                 Else
                     MessageBox.Show("PFS Value is out of the range [0-100.0] %F.S.: " & txtPFS(ActiveTBIndex).Text & vbCrLf & "Please correct settings and try again!")

@@ -49,6 +49,10 @@ Partial Public Class MainForm
         ' Layout stays suspended until ResumeLayout at the end, so every control added below is
         ' placed in one pass.
         TableLayoutPanel1.SuspendLayout()
+        ' The earlier grid's controls are disposed, not only removed, so their handles go too.
+        Do While TableLayoutPanel1.Controls.Count > 0
+            TableLayoutPanel1.Controls(0).Dispose()
+        Loop
         TableLayoutPanel1.Controls.Clear()
         ' ColumnCount must agree with the column styles added below and the highest cell column
         ' used. That is 7 columns (0 to 6), or 11 with the TP option, where columns 7 to 10 hold
@@ -365,9 +369,10 @@ Partial Public Class MainForm
     Private Sub cboEngUnit_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
         If cboEngUnit(0).SelectedIndex >= 0 Then
             ' Indexes 0 to 8 are the fixed units and 9 is "UD", which also carries K-factor, time
-            ' base and density. A fixed unit is sent only when it differs from VolFlowUnits.
+            ' base and density. A fixed unit is sent only when it differs from VolFlowUnits
+            ' without its spaces, as the list shows it.
             If cboEngUnit(0).SelectedIndex < 9 Then
-                If cboEngUnit(0).SelectedItem.ToString <> ComPorts.allGiDevices(CurDevInd).VolFlowUnits Then
+                If cboEngUnit(0).SelectedItem.ToString <> Replace(ComPorts.allGiDevices(CurDevInd).VolFlowUnits, " ", "") Then
                     ComPorts.SendComandToTxQueue("u," & cboEngUnit(0).SelectedItem.ToString)
                 End If
             Else
@@ -416,7 +421,7 @@ Partial Public Class MainForm
             AllPI_TM2_RawIndex = RawIndex
             strAllPI_TM2_Address = ComPorts.allGiDevices(i).RS845Address
             If cboEngUnit(RawIndex).SelectedIndex < 9 Then
-                If cboEngUnit(RawIndex).SelectedItem.ToString <> ComPorts.allGiDevices(i).VolFlowUnits Then
+                If cboEngUnit(RawIndex).SelectedItem.ToString <> Replace(ComPorts.allGiDevices(i).VolFlowUnits, " ", "") Then
                     AllPI_TM2_Value = cboEngUnit(RawIndex).SelectedItem.ToString
                     EU_All_PI_Command = ""
                     ' Nothing is sent from here. The row, device index, address and value are

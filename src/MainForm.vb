@@ -53,6 +53,10 @@ Partial Public Class MainForm
         ' Layout is suspended until every cell is added, so the grid is laid out once at
         ' ResumeLayout.
         TableLayoutPanel1.SuspendLayout()
+        ' The earlier grid's controls are disposed, not only removed, so their handles go too.
+        Do While TableLayoutPanel1.Controls.Count > 0
+            TableLayoutPanel1.Controls(0).Dispose()
+        Loop
         TableLayoutPanel1.Controls.Clear()
 
         TableLayoutPanel1.Size = New Size(737, 25)
@@ -214,8 +218,7 @@ Partial Public Class MainForm
             Tot1OnOff(intPos).Size = New System.Drawing.Size(20, 20)
             Tot1OnOff(intPos).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
             Tot1OnOff(intPos).Margin = New Padding(0, 0, 0, 0)
-            ' This lookup is outside the >= 0 check, so every row needs a valid device index here.
-            If allGiDevices(intAllPIGIIndex).Total1Mode = "S" Then
+            If intAllPIGIIndex >= 0 AndAlso allGiDevices(intAllPIGIIndex).Total1Mode = "S" Then
                 Tot1OnOff(intPos).BackColor = Color.Red
                 Tot1OnOff(intPos).Text = "D"
             Else
@@ -250,8 +253,7 @@ Partial Public Class MainForm
             AlmOnOff(intPos).Size = New System.Drawing.Size(20, 20)
             AlmOnOff(intPos).TextAlign = System.Drawing.ContentAlignment.MiddleCenter
             AlmOnOff(intPos).Margin = New Padding(0, 0, 0, 0)
-            ' This lookup is outside the >= 0 check, so every row needs a valid device index here.
-            If allGiDevices(intAllPIGIIndex).FlowAlarmMode = "S" Then
+            If intAllPIGIIndex >= 0 AndAlso allGiDevices(intAllPIGIIndex).FlowAlarmMode = "S" Then
                 AlmOnOff(intPos).BackColor = Color.Red
                 AlmOnOff(intPos).Text = "D"
             Else
@@ -348,8 +350,9 @@ Partial Public Class MainForm
                         AllPI_SP_Index = intAllPIGIIndex
                         strAllPI_SP_Address = allGiDevices(intAllPIGIIndex).RS845Address
                         ' Val reads up to the first character it cannot parse, so "12.5.3" gives
-                        ' 12.5. Its Double result is stored as text.
-                        AllPI_SP_Value = Val(SetPoint(book).Text)
+                        ' 12.5. Its Double result is stored as text, with a point whatever the
+                        ' regional settings.
+                        AllPI_SP_Value = Val(SetPoint(book).Text).ToString(Globalization.CultureInfo.InvariantCulture)
                         ' This only records the request and raises AllPISPRequest. No command is
                         ' queued here, unlike the single-device handler below.
                         AllPISPRequest = True
@@ -373,7 +376,7 @@ Partial Public Class MainForm
         If Not IsNumeric(Chr(KeyAscii)) And KeyAscii <> 8 And KeyAscii <> 46 Then
             If KeyAscii = 13 Then
                 If Len(SetPoint(0).Text.ToString) > 0 Then
-                    allPiDevices(CurDevInd).SetPoint = Val(SetPoint(0).Text)
+                    allPiDevices(CurDevInd).SetPoint = Val(SetPoint(0).Text).ToString(Globalization.CultureInfo.InvariantCulture)
                     ' The address is updated before the command goes on the queue, so it already
                     ' matches when the command is queued.
                     strCurrentAddress = allGiDevices(CurDevInd).RS845Address
@@ -1036,6 +1039,9 @@ Partial Public Class MainForm
     Private Sub ExportConfigToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ExportConfigToolStripMenuItem.Click
         OpenPort()
         CF_Export.ShowDialog()
+        ' A read left unfinished by Cancel starts again at the next opening, which Load runs only
+        ' for a new dialog.
+        If Not CF_Export.EE_Loaded Then CF_Export.Dispose()
     End Sub
 
     Private Sub ImportConfigToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ImportConfigToolStripMenuItem.Click

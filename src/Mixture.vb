@@ -42,7 +42,7 @@ Public Class Mixture
         End If
         For i As Integer = 0 To 3
             If numDevNum(i).Value > 0 Then
-                lblSetPoint(i).Text = Format(Val(txtTotalFlow.Text) * numShare(i).Value / 100, "#0.0##")
+                lblSetPoint(i).Text = (Val(txtTotalFlow.Text) * numShare(i).Value / 100).ToString("#0.0##", Globalization.CultureInfo.InvariantCulture)
             Else
                 lblSetPoint(i).Text = ""
             End If

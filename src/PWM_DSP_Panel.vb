@@ -69,7 +69,7 @@ Partial Public Class PWM_DSP_Panel
                 TimeOut = numNRF_TL.Value
                 commandsLeft = commandsLeft + 1
                 'Send command to the device to pass parameters
-                Call ComPorts.SendComandToTxQueue("sc,f," & SamplN & "," & TimeOut & "," & txtNRF_EL.Text)
+                Call ComPorts.SendComandToTxQueue("sc,f," & SamplN & "," & TimeOut & "," & Val(txtNRF_EL.Text).ToString(Globalization.CultureInfo.InvariantCulture))
             End If
 
 

@@ -91,13 +91,13 @@ Public Class PresAlarmPanel
 
         If CheckLimits(txtAlarmHPL.Text, txtAlarmLPL.Text) Then
             ' The values are compared with Val, so "50" against a stored "50.0" is no change and
-            ' nothing is sent. When a value has changed, the text is sent as typed, not the parsed
-            ' number.
+            ' nothing is sent. When a value has changed, the number checked is sent, not the text
+            ' typed, so "1.2.3" goes out as 1.2.
             If Val(txtAlarmHPL.Text) <> Val(allGiDevices(MainForm.CurDevInd).HighPresAlarmLimit) Then
-                SendComandToTxQueue("pa,h," & txtAlarmHPL.Text)
+                SendComandToTxQueue("pa,h," & Val(txtAlarmHPL.Text).ToString(Globalization.CultureInfo.InvariantCulture))
             End If
             If Val(txtAlarmLPL.Text) <> Val(allGiDevices(MainForm.CurDevInd).LowPresAlarmLimit) Then
-                SendComandToTxQueue("pa,l," & txtAlarmLPL.Text)
+                SendComandToTxQueue("pa,l," & Val(txtAlarmLPL.Text).ToString(Globalization.CultureInfo.InvariantCulture))
             End If
             ' RadioButton1 is "Enabled" and RadioButton2 is "Disabled", which is checked at design
             ' time.

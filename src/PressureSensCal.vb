@@ -110,8 +110,13 @@ Public Class PressureSensCal
                     ProgressBar1.Visible = True
                     Timer1.Start()
                 Else
-                    ' Cancel leaves the timer stopped and the start button disabled. Button1
-                    ' resets them.
+                    ' Quitting here leaves the timer stopped and lets a new calibration start.
+                    ComPorts.PresSensorCal = 0
+                    btnStartCal1.Enabled = True
+                    cmdPactStart.Enabled = True
+                    txtHiPressure.Enabled = True
+                    txtLowPressure.Enabled = True
+                    PcalOption = 0
                     Exit Sub
                 End If
 
@@ -133,8 +138,8 @@ Public Class PressureSensCal
                         If dL_ADCOffset < 0 Then
                             ' The saved value is this formatted text, so the scale keeps at most
                             ' six decimals. For example, 1/3250 is written as 0.000308.
-                            lblTscale.Text = Format(dADCscale, "#0.0#####")
-                            lblToffset.Text = Format(dL_ADCOffset, "#0.######")
+                            lblTscale.Text = dADCscale.ToString("#0.0#####", Globalization.CultureInfo.InvariantCulture)
+                            lblToffset.Text = dL_ADCOffset.ToString("#0.######", Globalization.CultureInfo.InvariantCulture)
                             LMSG = "Pressure Sensor calibration has been completed!" & vbCrLf & "Click [OK] to save calibration parameters."
                             MSGR = MsgBox(LMSG, MsgBoxStyle.OkCancel Or MsgBoxStyle.Information Or MsgBoxStyle.DefaultButton2, "Click [OK] to Save, [Cancel] to Quit")
                             If MSGR = MsgBoxResult.Ok Then
@@ -186,8 +191,8 @@ Public Class PressureSensCal
                         dL_ADCOffset = -(dADCscale * dL_ADCOffset)
 
                         If dL_ADCOffset < 0 Then
-                            lblP_Scale.Text = Format(dADCscale, "#0.0#####")
-                            lblP_Offset.Text = Format(dL_ADCOffset, "#0.######")
+                            lblP_Scale.Text = dADCscale.ToString("#0.0#####", Globalization.CultureInfo.InvariantCulture)
+                            lblP_Offset.Text = dL_ADCOffset.ToString("#0.######", Globalization.CultureInfo.InvariantCulture)
                             LMSG = "Pressure Sensor calibration has been completed!" & vbCrLf & "Click [OK] to save calibration parameters."
                             MSGR = MsgBox(LMSG, MsgBoxStyle.OkCancel Or MsgBoxStyle.Information Or MsgBoxStyle.DefaultButton2, "Click [OK] to Save, [Cancel] to Quit")
                             If MSGR = MsgBoxResult.Ok Then

@@ -133,11 +133,10 @@ Public Class PulseOutput
         End If
 
         If (Not (ComPorts.allGiDevices(MainForm.CurDevInd).POStartFlow = txtStartFlow.Text)) Then
-            ' CInt rounds before the range check, but the typed text is what gets sent; for
-            ' example "100.4" checks as 100 and passes.
-            Dim newPoutStartFlow As Double = CInt(Val(txtStartFlow.Text))
+            ' The number checked is the one sent, so "100.4" is refused.
+            Dim newPoutStartFlow As Double = Val(txtStartFlow.Text)
             If (newPoutStartFlow >= 0.0 And newPoutStartFlow <= 100.0) Then
-                ComPorts.SendComandToTxQueue("p,f," & txtStartFlow.Text)
+                ComPorts.SendComandToTxQueue("p,f," & newPoutStartFlow.ToString(Globalization.CultureInfo.InvariantCulture))
             Else
                 MessageBox.Show("Start PO @ Flow value has to be in the range between 0 and 100.0 %FS: " & txtStartFlow.Text & vbCrLf & _
                                 "Please correct settings and try again!")

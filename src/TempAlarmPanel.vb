@@ -84,15 +84,15 @@ Public Class TempAlarmPanel
             Dim strHTL As String
             Dim strLTL As String
 
-            ' Only limits that differ from the stored device values are sent, but the raw text
-            ' goes out, not the parsed number.
+            ' Only limits that differ from the stored device values are sent, as the number
+            ' checked, not the text typed.
             If (Val(Me.txtAlarmHTL.Text) <> Val(allGiDevices(MainForm.CurDevInd).HighTempAlarmLimit)) Then
-                strHTL = Me.txtAlarmHTL.Text
+                strHTL = Val(Me.txtAlarmHTL.Text).ToString(Globalization.CultureInfo.InvariantCulture)
                 ComPorts.SendComandToTxQueue("ta,h," & strHTL)
             End If
 
             If (Val(Me.txtAlarmLTL.Text) <> Val(allGiDevices(MainForm.CurDevInd).LowTempAlarmLimit)) Then
-                strLTL = Me.txtAlarmLTL.Text
+                strLTL = Val(Me.txtAlarmLTL.Text).ToString(Globalization.CultureInfo.InvariantCulture)
                 ComPorts.SendComandToTxQueue("ta,l," & strLTL)
             End If
 

@@ -93,6 +93,12 @@ Public Class TemperatureSensorCal
                     TempSensorCal = 2
                     ProgressBar1.Visible = True
                     Timer1.Start()
+                Else
+                    ' Quitting here lets a new calibration start.
+                    TempSensorCal = 0
+                    btnStartCal1.Enabled = True
+                    NumTempSpan.Enabled = True
+                    NumTempOffset.Enabled = True
                 End If
             ElseIf TempSensorCal = 2 Then
                 Timer1.Stop()
@@ -119,8 +125,8 @@ Public Class TemperatureSensorCal
                     ' A plausible result needs a positive count at 0 deg C, which makes Offset
                     ' negative.
                     If Offset < 0 Then
-                        lblTscale.Text = Format(Scale, "#0.0#####")
-                        lblToffset.Text = Format(Offset, "#0.######")
+                        lblTscale.Text = Scale.ToString("#0.0#####", Globalization.CultureInfo.InvariantCulture)
+                        lblToffset.Text = Offset.ToString("#0.######", Globalization.CultureInfo.InvariantCulture)
                         Dim text As String = "Temperature Sensor calibration has been completed!" & Chr(13) & Chr(10) & _
                       "Click [OK] to save calibration parameters."
                         Dim buttonstyle As MsgBoxStyle = (MsgBoxStyle.OkCancel Or MsgBoxStyle.Information Or MsgBoxStyle.DefaultButton2)

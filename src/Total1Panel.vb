@@ -84,9 +84,10 @@ Public Class Total1Panel
         If LimitsChanged() Then
             ' Val reads the leading number, and an empty box gives 0. The format keeps one or two
             ' decimals, so 5 is sent as "5.0" and 12.3 as "12.3".
-            TVEUNew = Format(Val(txtAlarmHFL.Text), "#0.0#")
-            ' The volume limit is sent exactly as typed, with no reformatting or range check.
-            TVEUIn = txtAlarmLFL.Text
+            TVEUNew = Val(txtAlarmHFL.Text).ToString("#0.0#", Globalization.CultureInfo.InvariantCulture)
+            ' The volume limit is sent as the number compared in LimitsChanged, with no range
+            ' check: an empty box sends 0.
+            TVEUIn = Val(txtAlarmLFL.Text).ToString(Globalization.CultureInfo.InvariantCulture)
             If CheckLimits(TVEUNew) = True Then
                 SendComandToTxQueue("t,f," & TVEUNew)
                 SendComandToTxQueue("t,l," & TVEUIn)

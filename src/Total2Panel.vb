@@ -85,12 +85,12 @@ Public Class Total2Panel
     Private Sub ExececuteMethodButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExececuteMethodButton.Click
         Dim TotalizerMode, HFL, LFL As String
         ' Start flow and volume limit travel in one command, so a change to either one resends
-        ' both. The volume limit is sent as typed.
+        ' both. The volume limit is sent as the number Val reads.
         If LimitsChanged() Then
             ' Format keeps one or two decimals, so an entry of 5 is sent as "5.0" and 12.345 as
             ' "12.35". Text that Val cannot read becomes "0.0".
-            HFL = Format((Val(txtAlarmHFL.Text)), "#0.0#")
-            LFL = txtAlarmLFL.Text
+            HFL = Val(txtAlarmHFL.Text).ToString("#0.0#", Globalization.CultureInfo.InvariantCulture)
+            LFL = Val(txtAlarmLFL.Text).ToString(Globalization.CultureInfo.InvariantCulture)
             If CheckLimits(HFL) = True Then
                 SendComandToTxQueue("t,2,c," & HFL & "," & LFL)
             Else

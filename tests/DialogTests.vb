@@ -342,10 +342,20 @@ Public Class DialogTests
         Using boxes As New MessageBoxes()
             FromMenu(Line.MainForm().ImportConfigToolStripMenuItem, im,
                      Sub()
+                         ' A file cut short: each missing line is an error, and nothing is uploaded.
+                         Dim shortFile As String = path & ".short.epr"
+                         IO.File.WriteAllLines(shortFile, lines.Take(50))
+                         Using dialogs As New FileDialogs(shortFile)
+                             im.Button3.PerformClick()
+                         End Using
+                         Assert.Equal("Read Errors: 58", im.lblError.Text)
+                         Assert.False(im.Button1.Enabled)
+                         IO.File.Delete(shortFile)
                          Using dialogs As New FileDialogs(path)
                              im.Button3.PerformClick()
                          End Using
                          Assert.False(im.lblError.Visible)
+                         Assert.True(im.Button1.Enabled)
                          im.Button1.PerformClick()
                          im.Timer1.Interval = 10
                          Pump(Function()
@@ -485,7 +495,9 @@ Public Class DialogTests
         Line.Answer("fc,s", "FC STD")
         Dim d As PressureSensCal = Forms().PressureSensCal
         Using boxes As New MessageBoxes(DialogResult.OK)
-            FromMenu(Line.MainForm().PressSensorCalibrationToolStripMenuItem, d,
+            ' On a PC that writes a decimal comma the values still go with a point.
+            Line.WithDecimalComma(
+                Sub() FromMenu(Line.MainForm().PressSensorCalibrationToolStripMenuItem, d,
                      Sub()
                          d.btnStartCal1.PerformClick()
                          d.Timer1.Interval = 10
@@ -496,7 +508,7 @@ Public Class DialogTests
                              Pump(Function() Line.Queued().Count > 0, "the next reading")
                          Loop
                          d.Button1.PerformClick()
-                     End Sub)
+                     End Sub))
             Assert.Contains("Pressuree Sensor Calibration has been completed." & vbCrLf & "Click [OK] to continue.", boxes.Texts)
         End Using
         Assert.Equal({"mw,37,0.000313", "mw,38,-0.125"}, Line.Queued())
@@ -520,10 +532,13 @@ Public Class DialogTests
                      grid.EditingControl.Text = "1C"
                      grid.EndEdit()
                      grid.Rows(1).Cells("PresentOnBus").Value = True
-                     grid.Rows(1).Cells("Description").Value = "Meter C"
+                     grid.Rows(1).Cells("Description").Value = "Meter C, north"
                      d.btnSave.PerformClick()
                  End Sub)
-        Assert.Equal({"1,01,Meter A,1", "2,1C,Meter C,1"}, bus.Cast(Of String)().ToArray())
+        Assert.Equal({"1,01,Meter A,1", "2,1C,Meter C, north,1"}, bus.Cast(Of String)().ToArray())
+        ' The saved list is read back with the comma in its description.
+        Line.MainForm().LoadBusTable()
+        Assert.Contains("2: 1C Meter C, north", Line.MainForm().ToolStripComboBox1.Items.Cast(Of String)())
         Assert.True(ComPorts.allGiDevices(1).PresentOnBus)
         Assert.Equal("1C", ComPorts.allGiDevices(1).RS845Address)
         Assert.Equal("Total Devices: 2/2", Line.MainForm().ToolStripStatusLabel8.Text)
@@ -584,6 +599,12 @@ Public Class DialogTests
                 dg.txtDAC2Reg.Text = "5000"
                 PressKey(dg.txtDAC2Reg, ChrW(13))
                 Assert.StartsWith("Flow Analog Output [DAC1] Value is out of the range [0-4095] counts: 5000", boxes.Texts.Last())
+                dg.txtDAC2Reg.Text = ""
+                PressKey(dg.txtDAC2Reg, ChrW(13))
+                Assert.StartsWith("Flow Analog Output [DAC1] Value is out of the range [0-4095] counts: " & vbCrLf, boxes.Texts.Last())
+                dg.txtDAC1.Text = ""
+                PressKey(dg.txtDAC1, ChrW(13))
+                Assert.StartsWith("Sensor Zero Control [DAC0] Value is out of the range [0-4095] counts: " & vbCrLf, boxes.Texts.Last())
 
                 Dim bus As Specialized.StringCollection = Global.TalvaTo.My.MySettings.Default.RS485Bus
                 bus.Clear()
@@ -599,6 +620,12 @@ Public Class DialogTests
                 bus.Clear()
                 Assert.StartsWith("Duplicated value in the Address Field", boxes.Texts.Last())
                 Assert.Equal("02", grid.Rows(1).Cells("Address").Value)
+                For n As Integer = 3 To 66
+                    Line.MainForm().RS485BusTable.Rows.Add(CStr(n), n.ToString("X2"), "Meter", "1")
+                Next
+                bs.btnSave.PerformClick()
+                Assert.StartsWith("The bus list holds at most 65 meters: 66", boxes.Texts.Last())
+                Assert.Empty(bus)
             End Using
             Assert.Empty(Line.Queued())
         Finally

@@ -75,6 +75,13 @@ Public Class EndToEndTests
         f.SetPText_KeyPressCurrent(f.SetPoint(0), New KeyPressEventArgs(ChrW(13)))
         WaitFor(Function() Math.Abs(Val(f.FlowRate(0).Text) - 40) < 0.5)
         Assert.EndsWith(" L/min", f.FlowRate(0).Text)
+
+        ' A global command, which no meter answers, leaves the queue once it is sent.
+        f.StopToolStripMenuItem.PerformClick()
+        WaitFor(Function() ComPorts.TxQueueTailIndex = 0 And f.UserPort1.ReadyToTransmit)
+        f.strCurrentAddress = "00"
+        ComPorts.SendComandToTxQueue("u,s")
+        WaitFor(Function() ComPorts.TxQueueTailIndex = 0, 5)
     End Sub
 
 End Class

@@ -54,6 +54,17 @@ Friend Module Line
         MainForm().AccessForm("AppendToReceiveCommandBufer", framed & vbCr, Color.Black)
     End Sub
 
+    ''' <summary>Runs body as on a PC whose regional settings write a decimal comma.</summary>
+    Friend Sub WithDecimalComma(ByVal body As Action)
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            body()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
     ''' <summary>Sends the head command, checks it, and answers it with the reply.</summary>
     Friend Sub Answer(ByVal expectedCommand As String, ByVal payload As String)
         Assert.Equal(expectedCommand, Send())

@@ -237,6 +237,14 @@ Public Class MainFormTests
         Assert.Equal("L/h", ComPorts.allGiDevices(1).VolFlowUnits)
         Assert.False(f.AllPI_TM2_Request)
         ComPorts.TxQueueTailIndex = 0
+        f.tmrAllPIRead_Tick(Nothing, Nothing)
+        ComPorts.TxQueueTailIndex = 0
+        f.cboEngUnit(1).SelectedItem = "UD"
+        f.tmrAllPIRead_Tick(Nothing, Nothing)
+        Line.Answer("u,UD,1.0,M,N", "UUD,1.0,M,N")
+        Assert.Equal("UD", ComPorts.allGiDevices(1).VolFlowUnits)
+        Assert.False(f.AllPI_TM2_Request)
+        ComPorts.TxQueueTailIndex = 0
 
         Click(f.AlmOnOff(1))
         PressEnter(f.SetPoint(1), "40", AddressOf f.SetPText_KeyPress)

@@ -158,8 +158,9 @@ Public Class PanelTests
         Dim p As PresAlarmPanel = Open(Of PresAlarmPanel)("Pressure Alarm", "Y")
         Replies("pa,s", "PAS:R,20,90", "pa,r", "N")
         Assert.Equal("90", p.txtAlarmHPL.Text)
-        p.txtAlarmLPL.Text = "30"
-        Assert.Equal({"pa,l,30"}, Apply(p))
+        ' The number checked goes out, not a second point typed after it.
+        p.txtAlarmLPL.Text = "30.5.1"
+        Assert.Equal({"pa,l,30.5"}, Apply(p))
     End Sub
 
     <Fact>
@@ -169,7 +170,8 @@ Public Class PanelTests
         Assert.Equal("12.5", p.lblToalReading.Text)
         p.RadioButton1.Checked = True
         p.txtAlarmLFL.Text = "2000"
-        Assert.Equal({"t,f,5.0", "t,l,2000", "t,E"}, Apply(p))
+        ' The start flow goes with a decimal point whatever the regional settings.
+        Line.WithDecimalComma(Sub() Assert.Equal({"t,f,5.0", "t,l,2000", "t,E"}, Apply(p)))
         Line.Reset()
         Using boxes As New MessageBoxes(DialogResult.Yes)
             p.Button1.PerformClick()
@@ -244,6 +246,13 @@ Public Class PanelTests
         Replies("u,v", "UL/min", "u,m", "UL/min", "u,t", "UL/min", "u,p", "UL/min", "mr,135", "0", "mr,54", "0", "ao,2,s", "AO2S:4,0,100")
         p2.txtAlarmHFL.Text = "10"
         Assert.Equal({"ao,2,4,10,100"}, Apply(p2))
+        ' Volumetric flow goes as fractions of full scale (here in %), with a decimal point
+        ' whatever the regional settings.
+        Line.Reset()
+        p2.cmbFlowAlarmPV.SelectedIndex = 1
+        p2.txtAlarmHFL.Text = "20"
+        p2.txtAlarmLFL.Text = "50"
+        Line.WithDecimalComma(Sub() Assert.Equal({"ao,2,1,0.2,0.5"}, Apply(p2)))
     End Sub
 
     <Fact>

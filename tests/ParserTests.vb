@@ -190,6 +190,33 @@ Public Class ParserTests
         Assert.Equal({"20.0", "100.0"}, {ComPorts.allGiDevices(0).AO2Value4mA, ComPorts.allGiDevices(0).AO2Value20mA})
     End Sub
 
+    ''' <summary>Parses the reply to the command with the parser the dispatcher picks for it.</summary>
+    Private Shared Function Parsed(ByVal command As String, ByVal parser As Func(Of String, Boolean), ByVal payload As String) As Boolean
+        Line.Port().GetTxCommandInfo(command)
+        Return parser(payload)
+    End Function
+
+    ''' <summary>A good reply is reported as parsed, and a K status cut short as not.</summary>
+    <Fact>
+    Public Sub Replies_ReportWhetherTheyWereParsed()
+        Modes()
+        Dim port As ComPorts = Line.Port()
+        Assert.True(Parsed("n", AddressOf port.Process_N_Message, "N:D"))
+        Assert.True(Parsed("t,s", AddressOf port.Process_T_Message, "TS:R,10,500"))
+        Assert.True(Parsed("k,s", AddressOf port.Process_K_Message, "KU,1.25"))
+        Assert.True(Parsed("k,D", AddressOf port.Process_K_Message, "KD"))
+        Assert.True(Parsed("k,U,2", AddressOf port.Process_K_Message, "KU,2"))
+        Assert.False(Parsed("k,s", AddressOf port.Process_K_Message, "KI,3[5"))
+        Assert.True(Parsed("de", AddressOf port.Process_DE_Message, "DE:5"))
+        Assert.True(Parsed("dm", AddressOf port.Process_DM_Message, "DM:5"))
+        Assert.True(Parsed("dl", AddressOf port.Process_DL_Message, "DL:5"))
+        Assert.True(Parsed("og,m", AddressOf port.Process_OG_Message, "OGM:1"))
+        Assert.True(Parsed("ng,d", AddressOf port.Process_NG_Message, "NGD:0.8"))
+        Assert.True(Parsed("c,r", AddressOf port.Process_C_Message, "120.5"))
+        Assert.True(Parsed("sl,l", AddressOf port.Process_SL_Message, "SLL:E"))
+        Assert.True(Parsed("l,s", AddressOf port.Process_L_Message, "LS:A"))
+    End Sub
+
     ''' <summary>A settings reply out of shape or range changes nothing.</summary>
     <Fact>
     Public Sub SettingsReplies_OutOfShapeOrRangeAreRefused()
