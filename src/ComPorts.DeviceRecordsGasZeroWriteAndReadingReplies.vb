@@ -171,7 +171,7 @@ Partial Public Class ComPorts
         Friend Arguments() As String
         Friend ValidationField As String
     End Structure
-#Region "part 2 G message response"
+#Region "G message response"
     'command is G, syntax: G,GN x,GN Y, Example G,0,New Table 
     '                        GN = GNOMON, x = gas table index and in this example is 0, 
     '                        Y = GNOMON Gas Table Name, New Table  
@@ -281,7 +281,7 @@ Partial Public Class ComPorts
         Return pComma_exists
     End Function
 #End Region
-#Region "part 2 Z message response"
+#Region "Z message response"
     Friend Function Process_Z_Message(ByVal Reply As String) As Boolean
         Dim pNumOfArguments, pComma As Integer
         Dim pzCommand, pDataField As String
@@ -464,7 +464,7 @@ Partial Public Class ComPorts
         Return pComma_exists
     End Function
 #End Region
-#Region "part 2 MW meassage response"
+#Region "MW meassage response"
     Friend Function Process_MW_Message(ByVal Reply As String) As Boolean
         Dim pComma_exists As Boolean
         Dim mwarg, pComma As Integer
@@ -548,7 +548,7 @@ Partial Public Class ComPorts
     End Function
 
 #End Region
-#Region "part 2 TR and PR message response"
+#Region "TR and PR message response"
     Friend Function Process_TR_Message(ByVal Reply As String) As Boolean
         Dim pCounter As Integer
         Dim pReplyValid As Boolean

@@ -28,7 +28,6 @@ Partial Public Class ComPorts
         isFUCpanel = False
         isAERpanel = False
 
-        'part 12, internal changes
         isAERpanel = AER_Panel.panelInstance Is Nothing
         isFUCpanel = FUC_Panel.panelInstance Is Nothing
 

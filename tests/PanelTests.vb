@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The settings jobs, each from MeterSettingsDialog on meter 0: the panel's own Load queues its
-''' reads, Line.Answer plays the meter's replies (/tmp/spec/replies.md), then a changed value and
+''' reads, Line.Answer plays the meter's replies, then a changed value and
 ''' ExececuteMethodButton queue the set commands.
 ''' </summary>
 Public Class PanelTests
