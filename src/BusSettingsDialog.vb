@@ -87,8 +87,6 @@ Public Class BusSettingsDialog
     End Sub
 
     Public Function GetBusTable() As DataTable
-        Dim iStr As String
-        Dim iLoc As Integer
         Dim RowInfo As DataRow
         Dim StringBreakOut() As String
 
@@ -98,11 +96,8 @@ Public Class BusSettingsDialog
         'Create a new DataArray primary key
         Dim PrimaryKeys(1, 1) As String
         Dim RS485BusSettingsPK(1) As DataColumn
-        'Load application directory location
-        iStr = My.Application.Info.DirectoryPath
 
         ' Add columns.
-        iLoc = 0
         BusTable.Columns.Add("Number", Type.GetType("System.String"))
         BusTable.Columns.Add("Address", Type.GetType("System.String"))
         ' Address is the primary key, so two rows with the same address make Rows.Add throw
@@ -205,7 +200,6 @@ Public Class BusSettingsDialog
     Private Sub btnSave_Click(sender As System.Object, e As System.EventArgs) Handles btnSave.Click
         Dim i As Integer
         Dim DeviceCount As Integer = 0
-        Dim iStr As String
         Dim row As DataRow
         Dim NumberActiveGiDevices As Integer
         Dim sort As String = "Number ASC"
@@ -217,8 +211,6 @@ Public Class BusSettingsDialog
         Dim Rows As Integer
         Dim RowSize As Integer
         Dim PresentOnBus As Boolean
-        'Load application directory location
-        iStr = My.Application.Info.DirectoryPath
         Dim t As DataTable = New DataTable()
 
         Dim RS485BusSettingsPK(1) As DataColumn

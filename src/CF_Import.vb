@@ -42,7 +42,6 @@ Public Class CF_Import
         Dim secondDataSeparator As String = ","
         Dim thirdDataSeparator As String = """"
         Dim isCommaSeparator As Boolean = False
-        Dim isQuoteSeparator As Boolean = False
         Dim isRestart As Boolean = False
         Dim ind As Integer
 

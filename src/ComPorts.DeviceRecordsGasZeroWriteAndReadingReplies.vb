@@ -177,7 +177,6 @@ Partial Public Class ComPorts
     '                        Y = GNOMON Gas Table Name, New Table  
     Friend Function Process_G_Message(ByVal Reply As String) As Boolean
         Dim pComma As Integer
-        Dim pGasName As Boolean
         Dim pNewGName, pGasNumber, pOneChar, pGasField As String
         Dim pCounter As Integer
         Dim pComma_exists As Boolean
@@ -185,10 +184,7 @@ Partial Public Class ComPorts
 
         pComma_exists = False
         pOneChar = "S"
-        pGasName = False
 
-        pGasName = CalibrationPanel.panelInstance Is Nothing
-        Dim pLowFlowPanelGasName As Boolean = CalibrationPanel.panelInstance Is Nothing
         Dim pCopyFilePanelGasName As Boolean = CopyFilePanel.panelInstance Is Nothing
         Dim pGasTableGasName As Boolean = GasTablePanel.panelInstance Is Nothing
         ' With at most one argument the reply is expected as GS<index> <name>; otherwise only the
@@ -286,15 +282,12 @@ Partial Public Class ComPorts
         Dim pNumOfArguments, pComma As Integer
         Dim pzCommand, pDataField As String
         Dim pComma_exists As Boolean
-        Dim pGasTableClosed As Boolean
         Dim pDataSetValue As Double
         Dim pDelimier As String
 
         pComma_exists = False
         pDelimier = ","
-        pGasTableClosed = False
 
-        pGasTableClosed = GasTablePanel.panelInstance Is Nothing
         ' Arguments(0) is read before NumOfArg is checked, so Arguments must hold at least one
         ' element when a Z reply arrives. Subcommands match in either case; any letter other than
         ' N, W, S or V falls through with nothing stored.
@@ -551,9 +544,7 @@ Partial Public Class ComPorts
 #Region "TR and PR message response"
     Friend Function Process_TR_Message(ByVal Reply As String) As Boolean
         Dim pCounter As Integer
-        Dim pReplyValid As Boolean
         Dim pComma_exists As Boolean = False
-        pReplyValid = False
         Dim pNumOfArguments As Integer = 1 'the number of data fields in TR message
 
         If Len(Reply) > 0 Then
@@ -594,9 +585,7 @@ Partial Public Class ComPorts
 
     Friend Function Process_PR_Message(ByVal Reply As String) As Boolean
         Dim pCounter As Integer
-        Dim pReplyValid As Boolean
         Dim pComma_exists As Boolean = False
-        pReplyValid = False
         Dim pNumOfArguments As Integer = 1 'the number of data fields in PR message
 
         If Len(Reply) > 0 Then

@@ -8,7 +8,6 @@ Partial Public Class ComPorts
     ''' </summary>
     Friend Function Process_K_Message(ByVal Reply As String) As Boolean
         Dim NumOfMyDataField As Integer
-        Dim errFlag As Boolean
         Dim delimInd As Integer
         Dim CurCommand As String
         Dim NumOfDataField As Integer
@@ -233,7 +232,6 @@ Partial Public Class ComPorts
     Friend Function Process_OG_Message(ByVal Reply As String) As Boolean
 
         Dim NumOfMyDataField As Integer
-        Dim errFlag As Boolean
         Dim delimInd As Integer
         Dim CurCommand As String
         Dim NumOfDataField As Integer
@@ -515,7 +513,6 @@ Partial Public Class ComPorts
     Friend Function Process_NG_Message(ByVal Reply As String) As Boolean
 
         Dim NumOfMyDataField As Integer
-        Dim errFlag As Boolean
         Dim delimInd As Integer
         Dim CurCommand As String
         Dim NumOfDataField As Integer
@@ -771,12 +768,8 @@ Partial Public Class ComPorts
     ''' </summary>
     Friend Function Process_C_Message(ByVal Reply As String) As Boolean
 
-        Dim NumOfMyDataField As Integer
-        Dim errFlag As Boolean
-        Dim CurDelimiter As String
         Dim panelNotOpen As Boolean
         Dim success As Boolean = False
-        CurDelimiter = ","              'Most of the commands delimiter is comma, we will assign a dfefault here and change it when we find out the delimiter is different
         panelNotOpen = False
         panelNotOpen = (FUC_Panel.panelInstance Is Nothing)
         'The Value of myCommand.Argument is expected for the first letter of Every Message. Select case based on it
@@ -784,7 +777,6 @@ Partial Public Class ComPorts
             Case "r", "R"
                 ' "r" mode is get time from FUC
                 If (myCommandInfo.NumOfArg = 1) Then
-                    NumOfMyDataField = 1
                     If Len(Reply) > 0 Then
                         ' Any non-empty text is accepted and stored as is; no numeric check is
                         ' made.
@@ -803,7 +795,6 @@ Partial Public Class ComPorts
             Case "c", "C"
                 ' "c" action is to reset the calibration timer on the FUC
                 If (myCommandInfo.NumOfArg = 1) Then
-                    NumOfMyDataField = 1
                     If Reply = "CC" Then
                         ' The record and the label both get the fixed text "0.0", so they match
                         ' until the next "r" reply.

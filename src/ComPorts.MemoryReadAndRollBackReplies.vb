@@ -429,14 +429,11 @@ Partial Public Class ComPorts
     Friend Function Process_N_Message(ByVal Reply As String) As Boolean
         Dim Cmd1Argument As String, InsDelimiterPosition As Integer, iRB As Integer
         Dim Del As String
-        Dim N_Updated As Boolean
         Dim N2_ProgRollBack As String
         Process_N_Message = False
         Del = ":" ' delimiter 
 
-        N_Updated = False
         Dim iRB_Expected As Integer = 1
-        N_Updated = FindDirectoriesPanel.panelInstance Is Nothing
 
         InsDelimiterPosition = InStr(Reply, Del)
 

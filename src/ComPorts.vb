@@ -333,7 +333,6 @@ Partial Public Class ComPorts
         Dim sKey As String
         Dim xs As String
         sKey = "!"
-        Dim stringToWrite As String = CStr(ar.AsyncState)
         Dim aw As AsyncResult = DirectCast(ar, AsyncResult)
         del = DirectCast(aw.AsyncDelegate, WriteToComPortDelegate)
         ' EndInvoke returns WriteToComPort's result. After a failed write nothing is dequeued and
@@ -553,7 +552,6 @@ Partial Public Class ComPorts
 
     Friend Function ProcessRxMessage(ByVal ReplyString As String) As Boolean
         Dim flagF As Boolean = False
-        Dim xs As String
         Dim xr As String
         Dim pp As Integer
         Dim vv As Char

@@ -19,14 +19,12 @@ Public Class EL_FromFile
         Dim openFileDialog1 As New OpenFileDialog()
         Dim ind As Integer
         Dim tab As String = vbTab
-        Dim StringsReadB As Boolean = False
 
         openFileDialog1.InitialDirectory = "c:\"
         openFileDialog1.Filter = "TORVEDOR Alarm Events Log Files (*.DAL)|*.dal|All Files (*.*)|*.*"
         openFileDialog1.FilterIndex = 1
         openFileDialog1.RestoreDirectory = True
 
-        StringsReadB = False
         ' Reset so each load fills records from slot 0 and Print stays off until a load succeeds.
         RecInd = 0
         FileReadError = 0

@@ -379,9 +379,6 @@ Public Class EditConfig
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Dim GT_A As Integer = 100
-        Dim i As Integer
-        Dim j As Integer
-        Dim newDate As String
 
 
         ' The timer stops first and restarts only after the write is queued. This keeps at least
@@ -390,8 +387,6 @@ Public Class EditConfig
         Timer1.Stop()
 
         If StateCounter < 10 Then
-            j = CInt(StateCounter / 10 * 100)
-
             ' Builds "mw,<address>,<text>". For example, StateCounter 3 gives "mw,103," followed
             ' by row 3's text exactly as typed. An empty box is sent as "mw,103,".
             ComPorts.SendComandToTxQueue("mw," & GT_A + StateCounter & "," & txtBoxes(StateCounter).Text)

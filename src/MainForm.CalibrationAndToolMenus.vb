@@ -13,7 +13,6 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub SetSpanToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim msg As String
-        Dim RTC_Update As Double = 100
         ' The table number is shown one-based and padded to two digits: a stored "0" shows as "01"
         ' and "9" as "10". A non-numeric value reads as 0 through Val, so it shows as "01".
         msg = "WARNING: Proceeding with this may cause loosing of the device original Calibration Parameters for Gas Table #" + (Format(CInt(Val(ComPorts.allGiDevices(CurDevInd).GasTableNumber)) + 1, "0#")) + ControlChars.CrLf _
@@ -135,7 +134,6 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub HWRS485AddressToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim msg As String
-        Dim RTC_Update As Double = 100
         msg = "WARNING: Make sure only one TORVEDOR Flow Meter which address is beeing searched or changed is connected to RS-485 bus!" + ControlChars.CrLf _
          + "If more than one Devices are connected to the RS-485 bus you may assign the same address" + ControlChars.CrLf _
          + "  to multiple devices. This will create collision during communication and destroy functionality of the RS-485 bus!" + ControlChars.CrLf _
