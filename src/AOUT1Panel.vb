@@ -7,7 +7,7 @@ Partial Public Class AOut1Panel
     ''' Indexed by the device's VolFlowEUindex in ENGtoPFS, so every index the device can report
     ''' needs an entry here.
     ''' </summary>
-    Friend myDblArray() As Double = {0.0,                       ' 0
+    Friend VolFlowUnitFactors() As Double = {0.0,                       ' 0
                                     0.0166666,                  ' 1
                                     1.0,                        ' 2
                                     60.0,                       ' 3
@@ -153,7 +153,7 @@ Partial Public Class AOut1Panel
         Else
             ' E.g. full scale "100" with factor 1.0 at index 2 and entry "25" gives 0.25.
             Dim CurPFS As Double = Val(allGiDevices(MainForm.CurDevInd).FullScaleFlow) *
-                                myDblArray(CInt(Val(allGiDevices(MainForm.CurDevInd).VolFlowEUindex)))
+                                VolFlowUnitFactors(CInt(Val(allGiDevices(MainForm.CurDevInd).VolFlowEUindex)))
             Dim ReturnVal As Double
             ' A zero full scale returns 0 instead of dividing by zero.
             If CurPFS = 0 Then

@@ -6,7 +6,7 @@ Public Class AOut2Panel
     ''' Factor per volumetric flow unit, indexed by VolFlowEUindex and multiplied by FullScaleFlow
     ''' in ENGtoPFS. Entry 0 is never read there, because index 0 is handled as percent.
     ''' </summary>
-    Friend myDblArray() As Double = {0, 0.0166666, 1, 60, 1440, _
+    Friend VolFlowUnitFactors() As Double = {0, 0.0166666, 1, 60, 1440, _
                                      0.0000166, 0.001, 0.06, 1.44, _
                                      5.886000 * 10 ^ -4, 3.531500 * 10 ^ -2, 2.118900, 50.853600, _
                                      4.402900 * 10 ^ -3, 2.641720 * 10 ^ -1, 15.850500, 380.412000, _
@@ -171,7 +171,7 @@ Public Class AOut2Panel
         If Val(ComPorts.allGiDevices(MainForm.CurDevInd).VolFlowEUindex) = 0 Then   'percent
             Return Val(Eng_Value) / 100         'Value / 100
         Else
-            CurFlowInFS = Val(ComPorts.allGiDevices(MainForm.CurDevInd).FullScaleFlow) * myDblArray(Val(ComPorts.allGiDevices(MainForm.CurDevInd).VolFlowEUindex))
+            CurFlowInFS = Val(ComPorts.allGiDevices(MainForm.CurDevInd).FullScaleFlow) * VolFlowUnitFactors(Val(ComPorts.allGiDevices(MainForm.CurDevInd).VolFlowEUindex))
             If CurFlowInFS = 0 Then
                 InFS = 0
             Else

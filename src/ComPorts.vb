@@ -29,7 +29,7 @@ Partial Public Class ComPorts
     ''' Number of queued commands and index of the next free slot; the head is always slot 0.
     ''' </summary>
     Friend Shared TxQueueTailIndex As Integer = 0 ' can be shared
-    Friend myDblArray() As Double =
+    Friend VolFlowUnitFactors() As Double =
         {0, 0.0166666, 1, 60, 1440,
          0.0000166, 0.001, 0.06, 1.44,
          0.0005886, 0.035315, 2.1189, 50.8536,
@@ -328,27 +328,25 @@ Partial Public Class ComPorts
     ''' </summary>
     Friend Sub WriteCompleted(ar As IAsyncResult)
         Dim del As WriteToComPortDelegate
-        Dim p As Integer
-        Dim q As Integer
+        Dim crPos As Integer
+        Dim addressMarkPos As Integer
         Dim sKey As String
-        Dim xs As String
         sKey = "!"
-        Dim aw As AsyncResult = DirectCast(ar, AsyncResult)
-        del = DirectCast(aw.AsyncDelegate, WriteToComPortDelegate)
+        Dim result As AsyncResult = DirectCast(ar, AsyncResult)
+        del = DirectCast(result.AsyncDelegate, WriteToComPortDelegate)
         ' EndInvoke returns WriteToComPort's result. After a failed write nothing is dequeued and
         ' ReadyToTransmit is left unchanged, so the same head command is sent again.
         If del.EndInvoke(ar) = True Then
             TxCommand = TxCommand + WritenText
             Do
-                p = InStr(TxCommand, vbCr)
-                If p Then
-                    q = InStr(TxCommand, sKey)
+                crPos = InStr(TxCommand, vbCr)
+                If crPos Then
+                    addressMarkPos = InStr(TxCommand, sKey)
                     ' An addressed command starts with "!" and the next two characters are the
                     ' address, e.g. "!05,f" gives "05". The head is dropped; for any address
                     ' except "00" further sends are held until ReadyToTransmit is set again.
-                    If q = 1 Then
-                        xs = Mid$(TxCommand, q + 1, 2)
-                        If xs <> "00" Then
+                    If addressMarkPos = 1 Then
+                        If Mid$(TxCommand, addressMarkPos + 1, 2) <> "00" Then
                             ReadyToTransmit = False
                             If TxQueueTailIndex > 0 Then
                                 RecupTxQueue()
@@ -369,14 +367,12 @@ Partial Public Class ComPorts
                             RecupTxQueue()
                         End If
                     End If
-                    xs = Left$(TxCommand, p - 1)
-                    TxCommand = Mid$(TxCommand, p + 1)
-                    RaiseEvent UserInterfaceData("DisplayTransmitedDataInTr", xs, Color.Red)
+                    RaiseEvent UserInterfaceData("DisplayTransmitedDataInTr", Left$(TxCommand, crPos - 1), Color.Red)
                     ' Clearing here discards anything after the first CR and ends the loop on its
                     ' next pass.
                     TxCommand = ""
                 End If
-            Loop Until p = 0
+            Loop Until crPos = 0
             RaiseEvent UserInterfaceData("UpdateStatusLabel", "", Color.Black)
         End If
     End Sub
@@ -434,54 +430,52 @@ Partial Public Class ComPorts
     ''' Command as it was.
     ''' </summary>
     Friend Function GetTxCommandInfo(ByVal Command As String) As Boolean
-        Dim s As String = ","
-        Dim p As Integer
-        Dim q As Integer
-        Dim flagF As Boolean
+        Dim commaPos As Integer
+        Dim fieldCount As Integer
+        Dim hasCommand As Boolean
         ' Five argument slots (0..4); a sixth argument raises IndexOutOfRangeException.
         ReDim myCommandInfo.Arguments(4)
-        Dim xs As String
-        Dim xa As String
-        xs = Command
-        q = 0
+        Dim rest As String
+        Dim field As String
+        rest = Command
+        fieldCount = 0
         Do
-            p = InStr(xs, s)
-            If (p > 0) Then
-                xa = Left$(xs, p - 1)
-                xs = Mid$(xs, p + 1)
-                If (q = 0) Then
-                    myCommandInfo.Command = xa
+            commaPos = InStr(rest, ",")
+            If (commaPos > 0) Then
+                field = Left$(rest, commaPos - 1)
+                rest = Mid$(rest, commaPos + 1)
+                If (fieldCount = 0) Then
+                    myCommandInfo.Command = field
                 Else
-                    myCommandInfo.Arguments(q - 1) = xa
+                    myCommandInfo.Arguments(fieldCount - 1) = field
                 End If
-                q = q + 1
+                fieldCount = fieldCount + 1
             Else
-                If (Len(xs) > 0) And (q > 0) Then
-                    myCommandInfo.Arguments(q - 1) = xs
-                    q = q + 1
+                If (Len(rest) > 0) And (fieldCount > 0) Then
+                    myCommandInfo.Arguments(fieldCount - 1) = rest
+                    fieldCount = fieldCount + 1
                 End If
             End If
-        Loop Until p = 0
-        If q > 0 Then
-            myCommandInfo.NumOfArg = q - 1
-            flagF = True
+        Loop Until commaPos = 0
+        If fieldCount > 0 Then
+            myCommandInfo.NumOfArg = fieldCount - 1
+            hasCommand = True
         Else
-            If Len(xs) > 0 Then
-                flagF = True
-                myCommandInfo.Command = xs
-                q = 0
+            If Len(rest) > 0 Then
+                hasCommand = True
+                myCommandInfo.Command = rest
+                fieldCount = 0
                 myCommandInfo.NumOfArg = 0
             Else
-                flagF = False
+                hasCommand = False
             End If
         End If
         myCommandInfo.ValidationField = ""
-        Return flagF
+        Return hasCommand
     End Function
 
     Friend Function ProcessTxQueue() As Boolean
         Dim sAddress As String = ""
-        Dim flagF As Boolean = False
         If TxQueueTailIndex > 0 Then
             If ReadyToTransmit Then
                 GetTxCommandInfo(TxQueue(0))
@@ -515,12 +509,11 @@ Partial Public Class ComPorts
 
                 ' Address "05" with head "f" sends "!05,f" followed by CR. In RS232 mode sAddress
                 ' stays empty, so only the command and CR are sent.
-                Dim sxstring As String = sAddress + TxQueue(0) + vbCr
-                Dim time As DateTime = DateTime.Now
-                Dim sx As String = time.ToString
+                Dim textToWrite As String = sAddress + TxQueue(0) + vbCr
+                Dim sendTime As String = DateTime.Now.ToString
                 ' The head is not removed here; WriteCompleted removes it once the write has
                 ' finished.
-                Dim ar As IAsyncResult = WriteToComPortDelegate1.BeginInvoke(sxstring, AddressOf WriteCompleted, sx)
+                WriteToComPortDelegate1.BeginInvoke(textToWrite, AddressOf WriteCompleted, sendTime)
                 MainForm.ToolStripStatus_TQ.BackColor = Color.Yellow
                 MainForm.ProgressBar1.PerformStep()
                 If MainForm.ProgressBar1.Value = MainForm.ProgressBar1.Maximum Then
@@ -532,7 +525,7 @@ Partial Public Class ComPorts
         End If
 
         ' End of Procedure.
-        Return flagF
+        Return False
     End Function
 
     ''' <summary>
@@ -551,28 +544,25 @@ Partial Public Class ComPorts
     End Sub
 
     Friend Function ProcessRxMessage(ByVal ReplyString As String) As Boolean
-        Dim flagF As Boolean = False
-        Dim xr As String
-        Dim pp As Integer
-        Dim vv As Char
-        Dim s As String = ","
+        Dim parsed As Boolean = False
+        Dim ReplyData As String
+        Dim commaPos As Integer
         ' On the multi-drop bus a reply must start with "!" and contain a comma. Everything up to
         ' the first comma is stripped, e.g. "!05,12.5" leaves "12.5". Any other reply returns
         ' False unparsed.
         If MainForm.RS232 = False Then
-            vv = ReplyString.Chars(0)
-            If vv = "!"c Then
-                pp = InStr(ReplyString, s)
-                If pp > 0 Then
-                    xr = Mid$(ReplyString, pp + 1)
+            If ReplyString.Chars(0) = "!"c Then
+                commaPos = InStr(ReplyString, ",")
+                If commaPos > 0 Then
+                    ReplyData = Mid$(ReplyString, commaPos + 1)
                 Else
-                    Return flagF
+                    Return parsed
                 End If
             Else
-                Return flagF
+                Return parsed
             End If
         Else
-            xr = ReplyString
+            ReplyData = ReplyString
         End If
 
 
@@ -581,85 +571,85 @@ Partial Public Class ComPorts
         If Len(myCommandInfo.Command) > 0 Then
             Select Case myCommandInfo.Command
                 Case "f"
-                    Process_F_Message(xr)
+                    Process_F_Message(ReplyData)
                 Case "tr"
-                    flagF = Process_TR_Message(xr)
+                    parsed = Process_TR_Message(ReplyData)
                 Case "pr"
-                    flagF = Process_PR_Message(xr)
+                    parsed = Process_PR_Message(ReplyData)
                 Case "g"
-                    flagF = Process_G_Message(xr)
+                    parsed = Process_G_Message(ReplyData)
                 Case "e"
-                    flagF = Process_E_Message(xr)
+                    parsed = Process_E_Message(ReplyData)
                 Case "u"
-                    Process_U_Message(xr)
+                    Process_U_Message(ReplyData)
                 Case "fc"
-                    Process_FC_Message(xr)
+                    Process_FC_Message(ReplyData)
                 Case "mr"
-                    Process_MR_Message(xr)
+                    Process_MR_Message(ReplyData)
                 Case "a"
-                    Process_A_Message(xr)
+                    Process_A_Message(ReplyData)
                 Case "ta"
-                    Process_TA_Message(xr)
+                    Process_TA_Message(ReplyData)
                 Case "pa"
-                    Process_PA_Message(xr)
+                    Process_PA_Message(ReplyData)
                 Case "t"
-                    Process_T_Message(xr)
+                    Process_T_Message(ReplyData)
                 Case "r"
-                    Process_R_Message(xr)
+                    Process_R_Message(ReplyData)
                 Case "mw"
-                    Process_MW_Message(xr)
+                    Process_MW_Message(ReplyData)
                 Case "df"
-                    Process_DF_Message(xr)
+                    Process_DF_Message(ReplyData)
                 Case "ps"
-                    Process_PS_Message(xr)
+                    Process_PS_Message(ReplyData)
                 Case "fp"
-                    Process_FP_Message(xr)
+                    Process_FP_Message(ReplyData)
                 Case "k"
-                    Process_K_Message(xr)
+                    Process_K_Message(ReplyData)
                 Case "n"
-                    Process_N_Message(xr)
+                    Process_N_Message(ReplyData)
                 Case "d"
-                    Process_D_Message(xr)
+                    Process_D_Message(ReplyData)
                 Case "c"
-                    Process_C_Message(xr)
+                    Process_C_Message(ReplyData)
                 Case "z"
-                    Process_Z_Message(xr)
+                    Process_Z_Message(ReplyData)
                 Case "dm"
-                    Process_DM_Message(xr)
+                    Process_DM_Message(ReplyData)
                 Case "sl"
-                    Process_SL_Message(xr)
+                    Process_SL_Message(ReplyData)
                 Case "dl"
-                    Process_DL_Message(xr)
+                    Process_DL_Message(ReplyData)
                 Case "read"
-                    Process_READ_Message(xr)
+                    Process_READ_Message(ReplyData)
                 Case "mi"
-                    Process_DI_Message(xr)
+                    Process_DI_Message(ReplyData)
                 Case "og"
-                    Process_OG_Message(xr)
+                    Process_OG_Message(ReplyData)
                 Case "ng"
-                    Process_NG_Message(xr)
+                    Process_NG_Message(ReplyData)
                 Case "l"
-                    Process_L_Message(xr)
+                    Process_L_Message(ReplyData)
                 Case "de"
-                    Process_DE_Message(xr)
+                    Process_DE_Message(ReplyData)
                 Case "s"
-                    Process_S_Message(xr)
+                    Process_S_Message(ReplyData)
                 Case "ao"
-                    Process_AO_Message(xr)
+                    Process_AO_Message(ReplyData)
                 Case "sc"
-                    Process_SC_Message(xr)
+                    Process_SC_Message(ReplyData)
                 Case "ft"
-                    Process_FT_Message(xr)
+                    Process_FT_Message(ReplyData)
                 Case "ff"
-                    Process_FF_Message(xr)
+                    Process_FF_Message(ReplyData)
                 Case "fd"
-                    Process_FD_Message(xr)
+                    Process_FD_Message(ReplyData)
                 Case "p"
-                    Process_P_Message(xr)
+                    Process_P_Message(ReplyData)
                 Case Else
             End Select
         End If
-        Return flagF
+        Return parsed
     End Function
 
     ''' <summary>
@@ -743,9 +733,9 @@ Partial Public Class ComPorts
     Friend Function Process_A_Message(ByVal Reply As String) As Boolean
         Dim Fields() As String
         Dim ReplyDataString As String
-        Dim isLoading As Boolean
+        Dim panelNotOpen As Boolean
         Process_A_Message = False
-        isLoading = (FlowAlarmPanel.panelInstance Is Nothing)
+        panelNotOpen = (FlowAlarmPanel.panelInstance Is Nothing)
         Select Case myCommandInfo.Arguments(0)
             Case "s"
                 If myCommandInfo.NumOfArg = 1 Then
@@ -756,7 +746,7 @@ Partial Public Class ComPorts
                         allGiDevices(MainForm.CurDevInd).FlowAlarmMode = Fields(0)
                         allGiDevices(MainForm.CurDevInd).LowFlowAlarmLimit = Val(Fields(1))
                         allGiDevices(MainForm.CurDevInd).HighFlowAlarmLimit = Val(Fields(2))
-                        If Not isLoading Then
+                        If Not panelNotOpen Then
                             FlowAlarmPanel.GetInstance.RadioButton1.Checked = (Fields(0) = "R")
                             FlowAlarmPanel.GetInstance.txtAlarmLFL.Text = Fields(1)
                             FlowAlarmPanel.GetInstance.txtAlarmHFL.Text = Fields(2)
@@ -786,7 +776,7 @@ Partial Public Class ComPorts
                         Else
                             allGiDevices(MainForm.CurDevInd).FlowAlarmMode = ReplyDataString
                         End If
-                        If Not isLoading Then
+                        If Not panelNotOpen Then
                             FlowAlarmPanel.GetInstance.RadioButton1.Checked = (allGiDevices(MainForm.CurDevInd).FlowAlarmMode = "E")
                         End If
                         ' In single-device mode the only table row is 0.
@@ -811,11 +801,11 @@ Partial Public Class ComPorts
                     ReplyDataString = Mid(Reply, 3)
                     If Left(Reply, 2) = "AH" And Len(ReplyDataString) > 0 Then
                         allGiDevices(MainForm.CurDevInd).HighFlowAlarmLimit = Val(ReplyDataString)
-                        If Not isLoading Then FlowAlarmPanel.GetInstance.txtAlarmHFL.Text = ReplyDataString
+                        If Not panelNotOpen Then FlowAlarmPanel.GetInstance.txtAlarmHFL.Text = ReplyDataString
                         Process_A_Message = True
                     ElseIf Left(Reply, 2) = "AL" And Len(ReplyDataString) > 0 Then
                         allGiDevices(MainForm.CurDevInd).LowFlowAlarmLimit = Val(ReplyDataString)
-                        If Not isLoading Then FlowAlarmPanel.GetInstance.txtAlarmLFL.Text = ReplyDataString
+                        If Not panelNotOpen Then FlowAlarmPanel.GetInstance.txtAlarmLFL.Text = ReplyDataString
                         Process_A_Message = True
                     Else
                         Console.WriteLine("Command is not: A,H or A,L")
@@ -827,7 +817,7 @@ Partial Public Class ComPorts
                 If myCommandInfo.NumOfArg = 1 Then
                     If Reply = "N" Or Reply = "L" Or Reply = "H" Or Reply = "D" Then
                         allPiDevices(MainForm.CurDevInd).FlowAlarmReading = Reply
-                        If Not isLoading Then
+                        If Not panelNotOpen Then
                             ' A disabled alarm shows a greyed "D", whatever the reading.
                             If allGiDevices(MainForm.CurDevInd).FlowAlarmMode = "S" Or allGiDevices(MainForm.CurDevInd).FlowAlarmMode = "D" Then
                                 FlowAlarmPanel.GetInstance.lblFAlarmStatus.Text = "D"
@@ -991,7 +981,7 @@ Partial Public Class ComPorts
                         If EUindex = 0 Then
                             Fields(i) = Format(Val(Fields(i)) * 100.0, "#0.0###")
                         Else
-                            Fields(i) = Format(Val(Fields(i)) * Val(allGiDevices(MainForm.CurDevInd).FullScaleFlow) * myDblArray(EUindex), "#0.0###")
+                            Fields(i) = Format(Val(Fields(i)) * Val(allGiDevices(MainForm.CurDevInd).FullScaleFlow) * VolFlowUnitFactors(EUindex), "#0.0###")
                         End If
                     Next
                 End If
@@ -1028,20 +1018,20 @@ Partial Public Class ComPorts
     Friend Function Process_SC_Message(ByVal Reply As String) As Boolean
         Dim Data As String = GetReplyData(Reply, "SC" & UCase(myCommandInfo.Arguments(0)))
         Dim Fields() As String = Split(Data, ",")
-        Dim isLoading As Boolean = (PWM_DSP_Panel.panelInstance Is Nothing)
+        Dim panelNotOpen As Boolean = (PWM_DSP_Panel.panelInstance Is Nothing)
         Process_SC_Message = False
         Select Case myCommandInfo.Arguments(0)
             Case "m"
                 If Data = "N" Or Data = "F" Or Data = "A" Then
                     allGiDevices(MainForm.CurDevInd).PWM_VortexFreqSource = Data
                     ' The list order is N, F, A.
-                    If Not isLoading Then PWM_DSP_Panel.GetInstance.ComboBox1.SelectedIndex = InStr("NFA", Data) - 1
+                    If Not panelNotOpen Then PWM_DSP_Panel.GetInstance.ComboBox1.SelectedIndex = InStr("NFA", Data) - 1
                     Process_SC_Message = True
                 End If
             Case "d"
                 If IsNumeric(Data) Then
                     allGiDevices(MainForm.CurDevInd).PWM_FlowDamping = Data
-                    If Not isLoading Then PWM_DSP_Panel.GetInstance.numFlowDamp.Value = CDec(Val(Data))
+                    If Not panelNotOpen Then PWM_DSP_Panel.GetInstance.numFlowDamp.Value = CDec(Val(Data))
                     Process_SC_Message = True
                 End If
             Case "f"
@@ -1050,7 +1040,7 @@ Partial Public Class ComPorts
                         allGiDevices(MainForm.CurDevInd).PWM_NRF_NumSampl = Fields(0)
                         allGiDevices(MainForm.CurDevInd).PWM_NRF_TimeLimit = Fields(1)
                         allGiDevices(MainForm.CurDevInd).PWM_NRF_ErrorLimit = Fields(2)
-                        If Not isLoading Then
+                        If Not panelNotOpen Then
                             PWM_DSP_Panel.GetInstance.numNRF_SN.Value = CDec(Val(Fields(0)))
                             PWM_DSP_Panel.GetInstance.numNRF_TL.Value = CDec(Val(Fields(1)))
                             PWM_DSP_Panel.GetInstance.txtNRF_EL.Text = Fields(2)
@@ -1061,7 +1051,7 @@ Partial Public Class ComPorts
             Case "l"
                 If Data = "E" Or Data = "D" Then
                     allGiDevices(MainForm.CurDevInd).PWM_FlowLinearizer = Data
-                    If Not isLoading Then
+                    If Not panelNotOpen Then
                         PWM_DSP_Panel.GetInstance.RadioButton1.Checked = (Data = "E")
                         PWM_DSP_Panel.GetInstance.RadioButton2.Checked = (Data = "D")
                     End If
@@ -1078,13 +1068,13 @@ Partial Public Class ComPorts
     Friend Function Process_FT_Message(ByVal Reply As String) As Boolean
         Dim Data As String = GetReplyData(Reply, "FT" & UCase(myCommandInfo.Arguments(0)))
         Dim Fields() As String = Split(Data, ",")
-        Dim isLoading As Boolean = (FFT_DSP_Panel.panelInstance Is Nothing)
+        Dim panelNotOpen As Boolean = (FFT_DSP_Panel.panelInstance Is Nothing)
         Process_FT_Message = False
         Select Case myCommandInfo.Arguments(0)
             Case "m"
                 If Data = "E" Or Data = "D" Then
                     allGiDevices(MainForm.CurDevInd).FFT_Mode = Data
-                    If Not isLoading Then
+                    If Not panelNotOpen Then
                         FFT_DSP_Panel.GetInstance.RadioButton1.Checked = (Data = "E")
                         FFT_DSP_Panel.GetInstance.RadioButton2.Checked = (Data = "D")
                     End If
@@ -1093,20 +1083,20 @@ Partial Public Class ComPorts
             Case "t"
                 If IsNumeric(Data) Then
                     allGiDevices(MainForm.CurDevInd).FFT_TriggerLevel = Data
-                    If Not isLoading Then FFT_DSP_Panel.GetInstance.numFFTtrigLevel.Value = CDec(Val(Data))
+                    If Not panelNotOpen Then FFT_DSP_Panel.GetInstance.numFFTtrigLevel.Value = CDec(Val(Data))
                     Process_FT_Message = True
                 End If
             Case "s"
                 ' Stored as the list index text, which the panel compares with CStr(SelectedIndex).
                 If Len(Data) = 1 And InStr("012345", Data) > 0 Then
                     allGiDevices(MainForm.CurDevInd).FFT_SampleRate = Data
-                    If Not isLoading Then FFT_DSP_Panel.GetInstance.ComboBox1.SelectedIndex = CInt(Data)
+                    If Not panelNotOpen Then FFT_DSP_Panel.GetInstance.ComboBox1.SelectedIndex = CInt(Data)
                     Process_FT_Message = True
                 End If
             Case "d"
                 If Data = "E" Or Data = "D" Then
                     allGiDevices(MainForm.CurDevInd).FFT_DampingMode = Data
-                    If Not isLoading Then
+                    If Not panelNotOpen Then
                         FFT_DSP_Panel.GetInstance.RadioButton4.Checked = (Data = "E")
                         FFT_DSP_Panel.GetInstance.RadioButton3.Checked = (Data = "D")
                     End If
@@ -1115,7 +1105,7 @@ Partial Public Class ComPorts
             Case "n"
                 If IsNumeric(Data) Then
                     allGiDevices(MainForm.CurDevInd).FFT_NoizeThresh = Data
-                    If Not isLoading Then FFT_DSP_Panel.GetInstance.numFFT_MNT.Value = CDec(Val(Data))
+                    If Not panelNotOpen Then FFT_DSP_Panel.GetInstance.numFFT_MNT.Value = CDec(Val(Data))
                     Process_FT_Message = True
                 End If
             Case "a"
@@ -1123,7 +1113,7 @@ Partial Public Class ComPorts
                     If (Fields(0) = "A" Or Fields(0) = "M") And IsNumeric(Fields(1)) Then
                         allGiDevices(MainForm.CurDevInd).FFT_AttMode = Fields(0)
                         allGiDevices(MainForm.CurDevInd).FFT_TargetLevel = Fields(1)
-                        If Not isLoading Then
+                        If Not panelNotOpen Then
                             ' The list order is Automatic, Manual.
                             FFT_DSP_Panel.GetInstance.ComboBox2.SelectedIndex = InStr("AM", Fields(0)) - 1
                             FFT_DSP_Panel.GetInstance.numFFT_TL.Value = CDec(Val(Fields(1)))
@@ -1185,12 +1175,12 @@ Partial Public Class ComPorts
     ''' </summary>
     Friend Function Process_P_Message(ByVal Reply As String) As Boolean
         Dim Fields() As String
-        Dim isLoading As Boolean = (PulseOutput.panelInstance Is Nothing)
+        Dim panelNotOpen As Boolean = (PulseOutput.panelInstance Is Nothing)
         Process_P_Message = False
         If myCommandInfo.Arguments(0) = "q" Then
             Dim Data As String = GetReplyData(Reply, "PQ")
             If IsNumeric(Data) Then
-                If Not isLoading Then PulseOutput.GetInstance.lblPoutQueue.Text = Data
+                If Not panelNotOpen Then PulseOutput.GetInstance.lblPoutQueue.Text = Data
                 Process_P_Message = True
             End If
         Else
@@ -1202,7 +1192,7 @@ Partial Public Class ComPorts
                     allGiDevices(MainForm.CurDevInd).POUnitPerPulse = Fields(1)
                     allGiDevices(MainForm.CurDevInd).POActiveTime = Fields(2)
                     allGiDevices(MainForm.CurDevInd).POStartFlow = Fields(3)
-                    If Not isLoading Then
+                    If Not panelNotOpen Then
                         PulseOutput.GetInstance.RadioButton1.Checked = (Fields(0) = "E")
                         PulseOutput.GetInstance.RadioButton2.Checked = (Fields(0) = "D")
                         PulseOutput.GetInstance.txtAlarmHFL.Text = Fields(1)
