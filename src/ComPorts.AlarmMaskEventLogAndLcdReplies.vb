@@ -17,30 +17,30 @@ Partial Public Class ComPorts
     Friend Function Process_DE_Message(Reply As String) As Boolean
         Dim SL, Masked As Integer
         Dim Data As String
-        Dim DataF, SR As Integer
+        Dim DataF, delimInd As Integer
         Dim InnerDelimit As String
-        Dim TORVEDOR_Err As Boolean
-        TORVEDOR_Err = False
+        Dim success As Boolean
+        success = False
         InnerDelimit = ":"
-        Dim isOpened As Boolean = False
-        ' isOpened is True when no AER panel instance exists, so every "If Not isOpened" block
-        ' touches the panel only while it exists. Parsing and counting still run without it.
-        isOpened = AER_Panel.panelInstance Is Nothing
-        Dim IntRepresent As Integer = 1
-        Dim Index As Integer
+        Dim panelNotOpen As Boolean = False
+        ' panelNotOpen is True when no AER panel instance exists, so every "If Not panelNotOpen"
+        ' block touches the panel only while it exists. Parsing and counting still run without it.
+        panelNotOpen = AER_Panel.panelInstance Is Nothing
+        Dim NumOfMyDataField As Integer = 1
+        Dim NumOfDataField As Integer
         Dim dataString As String
 
         ' With no arguments the ElseIf below is never evaluated, so Arguments(0) is only read when
         ' at least one argument exists. If arguments exist but the first is not "r", nothing is
-        ' parsed and Index stays 0.
+        ' parsed and NumOfDataField stays 0.
         If myCommandInfo.NumOfArg = 0 Then 'DE message for display purposes only!
-            ' InStr is 1-based and gives 0 when the delimiter is absent. For "DE:3FFF", SR is 3,
-            ' the prefix is "DE" and the data is "3FFF".
-            SR = InStr(Reply, InnerDelimit)
-            If SR > 0 Then
-                Data = Microsoft.VisualBasic.Left(Reply, SR - 1)
+            ' InStr is 1-based and gives 0 when the delimiter is absent. For "DE:3FFF", delimInd is
+            ' 3, the prefix is "DE" and the data is "3FFF".
+            delimInd = InStr(Reply, InnerDelimit)
+            If delimInd > 0 Then
+                Data = Microsoft.VisualBasic.Left(Reply, delimInd - 1)
                 If Data = "DE" Then
-                    dataString = Microsoft.VisualBasic.Mid(Reply, SR + 1)
+                    dataString = Microsoft.VisualBasic.Mid(Reply, delimInd + 1)
 
                     If Len(dataString) > 0 Then
                         Data = "&H" & dataString
@@ -49,7 +49,7 @@ Partial Public Class ComPorts
                         ' catches it.
                         DataF = CInt(Data)
 
-                        If Not isOpened Then
+                        If Not panelNotOpen Then
                             ' Only bits 0 to 13 are shown, one per label, and higher bits of the
                             ' reply are ignored. Ulabels must hold at least 14 entries.
                             For i As Byte = 0 To 13
@@ -65,32 +65,32 @@ Partial Public Class ComPorts
                                 End If
                             Next
                         End If
-                        Index += 1
+                        NumOfDataField += 1
                     Else
                         Console.WriteLine("Data Field #1 is missing")
-                        Return TORVEDOR_Err
+                        Return success
                     End If
                 Else
                     Console.WriteLine("Command is not: DE")
-                    Return TORVEDOR_Err
+                    Return success
                 End If
             Else
                 Console.WriteLine("Delimiter ':' is missing")
-                Return TORVEDOR_Err
+                Return success
             End If
 
         ElseIf myCommandInfo.Arguments(0) = "r" Then
-            SR = InStr(Reply, InnerDelimit)
-            If SR > 0 Then
-                Data = Microsoft.VisualBasic.Left(Reply, SR - 1)
+            delimInd = InStr(Reply, InnerDelimit)
+            If delimInd > 0 Then
+                Data = Microsoft.VisualBasic.Left(Reply, delimInd - 1)
                 If Data = "DE" Then
-                    dataString = Microsoft.VisualBasic.Mid(Reply, SR + 1)
+                    dataString = Microsoft.VisualBasic.Mid(Reply, delimInd + 1)
 
                     If Len(dataString) > 0 Then
                         Data = "&H" & dataString
                         DataF = CInt(Data)
 
-                        If Not isOpened Then
+                        If Not panelNotOpen Then
                             For i As Byte = 0 To 13
                                 SL = 1 << i
                                 Masked = SL And DataF
@@ -103,27 +103,27 @@ Partial Public Class ComPorts
                                 End If
                             Next
                         End If
-                        Index += 1
+                        NumOfDataField += 1
                     Else
                         Console.WriteLine("Data Field #1 is missing")
-                        Return TORVEDOR_Err
+                        Return success
                     End If
                 Else
                     Console.WriteLine("Command is not: DE")
-                    Return TORVEDOR_Err
+                    Return success
                 End If
             Else
                 Console.WriteLine("Delimiter ':' is missing")
-                Return TORVEDOR_Err
+                Return success
             End If
         End If
 
-        ' Index counts the data fields parsed. TORVEDOR_Err becomes True only when that count equals
-        ' IntRepresent. Every earlier failure path returns while it is still False.
-        If Index = IntRepresent Then
-            TORVEDOR_Err = True
+        ' NumOfDataField counts the data fields parsed. success becomes True only when that count
+        ' equals NumOfMyDataField. Every earlier failure path returns while it is still False.
+        If NumOfDataField = NumOfMyDataField Then
+            success = True
         End If
-        Return TORVEDOR_Err
+        Return success
     End Function
 
     ''' <summary>
@@ -132,22 +132,22 @@ Partial Public Class ComPorts
     Friend Function Process_DM_Message(Reply As String) As Boolean
         Dim SL, Masked As Integer
         Dim Data As String
-        Dim DataF, SR As Integer
+        Dim DataF, delimInd As Integer
         Dim InnerDelimit As String
-        Dim TORVEDOR_Err As Boolean
-        TORVEDOR_Err = False
+        Dim success As Boolean
+        success = False
         InnerDelimit = ":"
-        Dim isOpened As Boolean = False
-        isOpened = AER_Panel.panelInstance Is Nothing
-        Dim IntRepresent As Integer = 1
-        Dim Index As Integer
+        Dim panelNotOpen As Boolean = False
+        panelNotOpen = AER_Panel.panelInstance Is Nothing
+        Dim NumOfMyDataField As Integer = 1
+        Dim NumOfDataField As Integer
         Dim dataString As String
 
-        SR = InStr(Reply, InnerDelimit)
-        If SR > 0 Then
-            Data = Microsoft.VisualBasic.Left(Reply, SR - 1)
+        delimInd = InStr(Reply, InnerDelimit)
+        If delimInd > 0 Then
+            Data = Microsoft.VisualBasic.Left(Reply, delimInd - 1)
             If Data = "DM" Then
-                dataString = Microsoft.VisualBasic.Mid(Reply, SR + 1)
+                dataString = Microsoft.VisualBasic.Mid(Reply, delimInd + 1)
 
                 If Len(dataString) > 0 Then
                     Data = "&H" & dataString
@@ -157,7 +157,7 @@ Partial Public Class ComPorts
                     DataF = CInt(Data)
                     If myCommandInfo.NumOfArg = 0 Then
 
-                        If Not isOpened Then
+                        If Not panelNotOpen Then
                             For i As Byte = 0 To 13
                                 SL = 1 << i
                                 Masked = SL And DataF
@@ -170,24 +170,24 @@ Partial Public Class ComPorts
                         End If
 
                     End If
-                    Index += 1
+                    NumOfDataField += 1
                 Else
                     Console.WriteLine("Data Field #1 is missing")
-                    Return TORVEDOR_Err
+                    Return success
                 End If
             Else
                 Console.WriteLine("Command is not: DM")
-                Return TORVEDOR_Err
+                Return success
             End If
         Else
             Console.WriteLine("Delimiter ':' is missing")
-            Return TORVEDOR_Err
+            Return success
         End If
 
-        If Index = IntRepresent Then
-            TORVEDOR_Err = True
+        If NumOfDataField = NumOfMyDataField Then
+            success = True
         End If
-        Return TORVEDOR_Err
+        Return success
     End Function
 
     ''' <summary>
@@ -197,23 +197,23 @@ Partial Public Class ComPorts
     Friend Function Process_DL_Message(Reply As String) As Boolean
         Dim SL, Masked As Integer
         Dim Data As String
-        Dim DataF, SR As Integer
+        Dim DataF, delimInd As Integer
         Dim InnerDelimit As String
-        Dim TORVEDOR_Err As Boolean
-        TORVEDOR_Err = False
+        Dim success As Boolean
+        success = False
         InnerDelimit = ":"
-        Dim isOpened As Boolean = False
-        isOpened = SEM_Panel.panelInstance Is Nothing
-        Dim IntRepresent As Integer = 1
-        Dim Index As Integer
+        Dim panelNotOpen As Boolean = False
+        panelNotOpen = SEM_Panel.panelInstance Is Nothing
+        Dim NumOfMyDataField As Integer = 1
+        Dim NumOfDataField As Integer
         Dim dataString As String
 
 
-        SR = InStr(Reply, InnerDelimit)
-        If SR > 0 Then
-            Data = Microsoft.VisualBasic.Left(Reply, SR - 1)
+        delimInd = InStr(Reply, InnerDelimit)
+        If delimInd > 0 Then
+            Data = Microsoft.VisualBasic.Left(Reply, delimInd - 1)
             If Data = "DL" Then
-                dataString = Microsoft.VisualBasic.Mid(Reply, SR + 1)
+                dataString = Microsoft.VisualBasic.Mid(Reply, delimInd + 1)
 
                 If Len(dataString) > 0 Then
                     Data = "&H" & dataString
@@ -222,7 +222,7 @@ Partial Public Class ComPorts
                     If myCommandInfo.NumOfArg = 0 Then
 
 
-                        If Not isOpened Then
+                        If Not panelNotOpen Then
                             For i As Byte = 0 To 13
                                 SL = 1 << i
                                 Masked = SL And DataF
@@ -235,24 +235,24 @@ Partial Public Class ComPorts
                             Next
                         End If
                     End If
-                    Index += 1
+                    NumOfDataField += 1
                 Else
                     Console.WriteLine("Data Field #1 is missing")
-                    Return TORVEDOR_Err
+                    Return success
                 End If
             Else
                 Console.WriteLine("Command is not: DL")
-                Return TORVEDOR_Err
+                Return success
             End If
         Else
             Console.WriteLine("Delimiter ':' is missing")
-            Return TORVEDOR_Err
+            Return success
         End If
 
-        If Index = IntRepresent Then
-            TORVEDOR_Err = True
+        If NumOfDataField = NumOfMyDataField Then
+            success = True
         End If
-        Return TORVEDOR_Err
+        Return success
     End Function
 
     ''' <summary>
@@ -262,40 +262,40 @@ Partial Public Class ComPorts
     Friend Function Process_SL_Message(Reply As String) As Boolean
         Dim SL, Masked As Integer
         Dim Data As String
-        Dim DataF, RecordIndex, SR, SEL_CI As Integer
+        Dim DataF, RecordIndex, delimInd, SEL_CI As Integer
         Dim InnerDelimit As String
-        Dim TORVEDOR_Err As Boolean
-        TORVEDOR_Err = False
+        Dim success As Boolean
+        success = False
         InnerDelimit = ":"
-        Dim isOpened As Boolean = False
-        Dim isOpened2 As Boolean = False
-        ' isOpened is True when no SEL panel instance exists, and every SEL panel update in this
-        ' function is gated on it; isOpened2 gates the SEM panel mask.
-        isOpened = SEL_Panel.panelInstance Is Nothing
-        isOpened2 = SEM_Panel.panelInstance Is Nothing
+        Dim panelNotOpen As Boolean = False
+        Dim semPanelNotOpen As Boolean = False
+        ' panelNotOpen is True when no SEL panel instance exists, and every SEL panel update in this
+        ' function is gated on it; semPanelNotOpen gates the SEM panel mask.
+        panelNotOpen = SEL_Panel.panelInstance Is Nothing
+        semPanelNotOpen = SEM_Panel.panelInstance Is Nothing
         Dim dataString As String
-        Dim IntRepresent As Integer
-        Dim Index As Integer
+        Dim NumOfMyDataField As Integer
+        Dim NumOfDataField As Integer
 
 
         '==========================================================================================================
         Select Case myCommandInfo.Arguments(0)
             ' Expects "SLS:<first>,<second>", so two fields must be parsed.
             Case "s"
-                IntRepresent = 2
-                SR = InStr(Reply, InnerDelimit)
-                If SR > 0 Then
-                    Data = Microsoft.VisualBasic.Left(Reply, SR - 1)
+                NumOfMyDataField = 2
+                delimInd = InStr(Reply, InnerDelimit)
+                If delimInd > 0 Then
+                    Data = Microsoft.VisualBasic.Left(Reply, delimInd - 1)
                     If Data = "SLS" Then
-                        dataString = Microsoft.VisualBasic.Mid(Reply, SR + 1)
+                        dataString = Microsoft.VisualBasic.Mid(Reply, delimInd + 1)
                         InnerDelimit = ","
-                        SR = InStr(dataString, InnerDelimit)
-                        If SR > 0 Then
-                            Data = Microsoft.VisualBasic.Left(dataString, SR - 1)
+                        delimInd = InStr(dataString, InnerDelimit)
+                        If delimInd > 0 Then
+                            Data = Microsoft.VisualBasic.Left(dataString, delimInd - 1)
                             ' The record is updated before the second field is checked, so a reply
                             ' missing field 2 still leaves the new SEL_CI stored.
                             allGiDevices(MainForm.CurDevInd).SEL_CI = Data
-                            If Not isOpened Then
+                            If Not panelNotOpen Then
                                 SEL_Panel.GetInstance().lblSEL_CI.Text = Data
                                 ' Val reads leading digits and gives 0 when there are none. "3"
                                 ' shows 2 in the up-down, while "0" or an empty first field shows
@@ -308,46 +308,46 @@ Partial Public Class ComPorts
                                     SEL_Panel.GetInstance().NumericUpDown1.Value = CInt(Val(Data))
                                 End If
                             End If
-                            Index += 1
+                            NumOfDataField += 1
 
-                            Data = Microsoft.VisualBasic.Mid(dataString, SR + 1)
+                            Data = Microsoft.VisualBasic.Mid(dataString, delimInd + 1)
                             If Len(Data) > 0 Then
                                 allGiDevices(MainForm.CurDevInd).SEL_RC = Data
-                                If Not isOpened Then
+                                If Not panelNotOpen Then
                                     SEL_Panel.GetInstance().lblSEL_RC.Text = Data
                                 End If
-                                Index += 1
+                                NumOfDataField += 1
                             Else
                                 Console.WriteLine("Data Field #2 is missing")
-                                Return TORVEDOR_Err
+                                Return success
                             End If
                         Else
                             Console.WriteLine("Data Field #1 is missing")
-                            Return TORVEDOR_Err
+                            Return success
                         End If
                     Else
                         Console.WriteLine("Command is not: SL,S")
-                        Return TORVEDOR_Err
+                        Return success
                     End If
                 Else
                     Console.WriteLine("Delimiter ':' is missing")
-                    Return TORVEDOR_Err
+                    Return success
                 End If
                 '==========================================================================================================
             Case "m"
                 ' With one argument the mask is shown on the checkboxes. Sixteen bits are read
                 ' here, not 14.
                 If myCommandInfo.NumOfArg = 1 Then
-                    SR = InStr(Reply, InnerDelimit)
-                    If SR > 0 Then
-                        Data = Microsoft.VisualBasic.Left(Reply, SR - 1)
+                    delimInd = InStr(Reply, InnerDelimit)
+                    If delimInd > 0 Then
+                        Data = Microsoft.VisualBasic.Left(Reply, delimInd - 1)
                         If Data = "SLM" Then
-                            dataString = Microsoft.VisualBasic.Mid(Reply, SR + 1)
+                            dataString = Microsoft.VisualBasic.Mid(Reply, delimInd + 1)
                             If Len(dataString) > 0 Then
                                 Data = "&H" & dataString
                                 DataF = CInt(Data)
 
-                                If Not isOpened2 Then
+                                If Not semPanelNotOpen Then
                                     For i As Byte = 0 To 15
                                         SL = 1 << i
                                         Masked = SL And DataF
@@ -358,48 +358,48 @@ Partial Public Class ComPorts
                                         End If
                                     Next
                                 End If
-                                Index += 1
+                                NumOfDataField += 1
                             Else
                                 Console.WriteLine("Data Field #1 is missing")
-                                Return TORVEDOR_Err
+                                Return success
                             End If
                         Else
                             Console.WriteLine("Command is not: SL,M")
-                            Return TORVEDOR_Err
+                            Return success
                         End If
                     Else
                         Console.WriteLine("Delimiter ':' is missing")
-                        Return TORVEDOR_Err
+                        Return success
                     End If
 
                 Else
-                    SR = InStr(Reply, InnerDelimit)
-                    If SR > 0 Then
-                        Data = Microsoft.VisualBasic.Left(Reply, SR - 1)
+                    delimInd = InStr(Reply, InnerDelimit)
+                    If delimInd > 0 Then
+                        Data = Microsoft.VisualBasic.Left(Reply, delimInd - 1)
                         If Data = "SLM" Then
-                            dataString = Microsoft.VisualBasic.Mid(Reply, SR + 1)
+                            dataString = Microsoft.VisualBasic.Mid(Reply, delimInd + 1)
                             If Len(dataString) > 0 Then
                                 Data = "&H" & dataString
                                 DataF = CInt(Data)
 
-                                If Not isOpened Then
+                                If Not panelNotOpen Then
                                     For i As Byte = 0 To 15
                                         SL = 1 << i
                                         Masked = SL And DataF
                                     Next
                                 End If
-                                Index += 1
+                                NumOfDataField += 1
                             Else
                                 Console.WriteLine("Data Field #1 is missing")
-                                Return TORVEDOR_Err
+                                Return success
                             End If
                         Else
                             Console.WriteLine("Command is not: SL,M")
-                            Return TORVEDOR_Err
+                            Return success
                         End If
                     Else
                         Console.WriteLine("Delimiter ':' is missing")
-                        Return TORVEDOR_Err
+                        Return success
                     End If
                 End If
                 '==========================================================================================================
@@ -408,18 +408,18 @@ Partial Public Class ComPorts
                 ' count nothing is parsed. RecordIndex must be a valid index into
                 ' EL_FromEE.allELRecords.
                 If myCommandInfo.NumOfArg = 2 Then
-                    IntRepresent = 3
+                    NumOfMyDataField = 3
                     RecordIndex = CInt(Val(myCommandInfo.Arguments(1)))
                     InnerDelimit = "EMPTY"
                     ' Any reply containing "EMPTY" anywhere is treated as an unused log slot. The
-                    ' current device's event fields are cleared, the panel shows EMPTY, and Index
-                    ' stays 0.
-                    SR = InStr(Reply, InnerDelimit)
-                    If SR > 0 Then
+                    ' current device's event fields are cleared, the panel shows EMPTY, and
+                    ' NumOfDataField stays 0.
+                    delimInd = InStr(Reply, InnerDelimit)
+                    If delimInd > 0 Then
                         allGiDevices(MainForm.CurDevInd).SEL_Date = ""
                         allGiDevices(MainForm.CurDevInd).SEL_Time = ""
                         allGiDevices(MainForm.CurDevInd).SEL_Code = ""
-                        If Not isOpened Then
+                        If Not panelNotOpen Then
                             SEL_Panel.GetInstance().lblDate.Text = ""
                             SEL_Panel.GetInstance().lblTime.Text = ""
                             SEL_Panel.GetInstance().lblEventCode.Text = ""
@@ -437,39 +437,39 @@ Partial Public Class ComPorts
                         ' The expected layout is "<date> <time> <third field>", split on the first
                         ' two spaces.
                         InnerDelimit = " "
-                        SR = InStr(Reply, InnerDelimit)
-                        If SR > 0 Then
-                            Data = Microsoft.VisualBasic.Left(Reply, SR - 1)
+                        delimInd = InStr(Reply, InnerDelimit)
+                        If delimInd > 0 Then
+                            Data = Microsoft.VisualBasic.Left(Reply, delimInd - 1)
                             allGiDevices(MainForm.CurDevInd).SEL_Date = Data
                             EL_FromEE.allELRecords(RecordIndex).EL_Date = Data
-                            If Not isOpened Then
+                            If Not panelNotOpen Then
                                 SEL_Panel.GetInstance().lblDate.Text = Data
                             End If
-                            Index += 1
-                            dataString = Microsoft.VisualBasic.Mid(Reply, SR + 1)
-                            SR = InStr(dataString, InnerDelimit)
-                            If SR > 0 Then
-                                Data = Microsoft.VisualBasic.Left(dataString, SR - 1)
+                            NumOfDataField += 1
+                            dataString = Microsoft.VisualBasic.Mid(Reply, delimInd + 1)
+                            delimInd = InStr(dataString, InnerDelimit)
+                            If delimInd > 0 Then
+                                Data = Microsoft.VisualBasic.Left(dataString, delimInd - 1)
                                 allGiDevices(MainForm.CurDevInd).SEL_Time = Data
                                 EL_FromEE.allELRecords(RecordIndex).EL_Time = Data
-                                If Not isOpened Then
+                                If Not panelNotOpen Then
                                     SEL_Panel.GetInstance().lblTime.Text = Data
                                 End If
-                                Index += 1
-                                Data = Microsoft.VisualBasic.Mid(dataString, SR + 1)
+                                NumOfDataField += 1
+                                Data = Microsoft.VisualBasic.Mid(dataString, delimInd + 1)
                                 If Len(Data) > 0 Then
                                     'Process Event Code #
                                     InnerDelimit = ":"
                                     ' The event code is whatever follows the second ':' in the
                                     ' third field: "a:b:12" gives "12". If the third field has
                                     ' fewer than two ':' or nothing after the second, no message
-                                    ' is logged and Index stops at 2.
-                                    SR = InStr(Data, InnerDelimit)
-                                    If SR > 0 Then
-                                        dataString = Microsoft.VisualBasic.Mid(Data, SR + 1)
-                                        SR = InStr(dataString, InnerDelimit)
-                                        If SR > 0 Then
-                                            Data = Microsoft.VisualBasic.Mid(dataString, SR + 1)
+                                    ' is logged and NumOfDataField stops at 2.
+                                    delimInd = InStr(Data, InnerDelimit)
+                                    If delimInd > 0 Then
+                                        dataString = Microsoft.VisualBasic.Mid(Data, delimInd + 1)
+                                        delimInd = InStr(dataString, InnerDelimit)
+                                        If delimInd > 0 Then
+                                            Data = Microsoft.VisualBasic.Mid(dataString, delimInd + 1)
                                             If Len(Data) > 0 Then
                                                 allGiDevices(MainForm.CurDevInd).SEL_Code = Data
                                                 EL_FromEE.allELRecords(RecordIndex).EventCode = Data
@@ -478,7 +478,7 @@ Partial Public Class ComPorts
                                                 ' code past the end of EventCodeDesc throws
                                                 ' IndexOutOfRangeException.
                                                 EL_FromEE.allELRecords(RecordIndex).EventDescription = EventCodeDesc(CInt(Val(Data)))
-                                                If Not isOpened Then
+                                                If Not panelNotOpen Then
                                                     SEL_Panel.GetInstance().lblEventCode.Text = Data
                                                     SEL_Panel.GetInstance().lblEventDesc.Text = EventCodeDesc(CInt(Val(Data)))
                                                 End If
@@ -486,24 +486,24 @@ Partial Public Class ComPorts
                                                     dataString = EL_FromEE.allELRecords(RecordIndex).EventIndex & vbTab & EL_FromEE.allELRecords(RecordIndex).EL_Date & vbTab & EL_FromEE.allELRecords(RecordIndex).EL_Time & vbTab & EL_FromEE.allELRecords(RecordIndex).EventCode & vbTab & EL_FromEE.allELRecords(RecordIndex).EventDescription & vbNewLine
                                                     EL_FromEE.TextBox1.AppendText(dataString)
                                                 End If
-                                                Index += 1
+                                                NumOfDataField += 1
                                             End If
                                         Else
                                             Console.WriteLine("Data Field #3 is missing")
-                                            Return TORVEDOR_Err
+                                            Return success
                                         End If
                                     End If
                                 Else
                                     Console.WriteLine("Data Field #2 is missing")
-                                    Return TORVEDOR_Err
+                                    Return success
                                 End If
                             Else
                                 Console.WriteLine("Data Field #1 is missing")
-                                Return TORVEDOR_Err
+                                Return success
                             End If
                         Else
                             Console.WriteLine("Delimiter ':' is missing")
-                            Return TORVEDOR_Err
+                            Return success
                         End If
                     End If
 
@@ -511,12 +511,12 @@ Partial Public Class ComPorts
                 '==========================================================================================================
             Case "l"
                 ' Expects "SLL:E" or "SLL:D", a single field.
-                IntRepresent = 1
-                SR = InStr(Reply, InnerDelimit)
-                If SR > 0 Then
-                    Data = Microsoft.VisualBasic.Left(Reply, SR - 1)
+                NumOfMyDataField = 1
+                delimInd = InStr(Reply, InnerDelimit)
+                If delimInd > 0 Then
+                    Data = Microsoft.VisualBasic.Left(Reply, delimInd - 1)
                     If Data = "SLL" Then
-                        dataString = Microsoft.VisualBasic.Mid(Reply, SR + 1)
+                        dataString = Microsoft.VisualBasic.Mid(Reply, delimInd + 1)
                         If Len(dataString) > 0 Then
                             ' Only "E" or "D" are accepted, and anything else is rejected before
                             ' the record is touched.
@@ -526,7 +526,7 @@ Partial Public Class ComPorts
                                 ' RadioButton1 and "D" selects RadioButton2.
                                 allGiDevices(MainForm.CurDevInd).SEL_LM = dataString
                                 If myCommandInfo.NumOfArg = 1 Then
-                                    If Not isOpened Then
+                                    If Not panelNotOpen Then
                                         If dataString = "E" Then
                                             SEL_Panel.GetInstance().RadioButton1.Checked = True
                                             SEL_Panel.GetInstance().RadioButton2.Checked = False
@@ -537,30 +537,30 @@ Partial Public Class ComPorts
                                     End If
                                 End If
 
-                                Index += 1
+                                NumOfDataField += 1
                             Else
                                 Console.WriteLine("Value of Loop Mode is out of range.")
-                                Return TORVEDOR_Err
+                                Return success
                             End If
                         Else
                             Console.WriteLine("Argument#1 is missing")
-                            Return TORVEDOR_Err
+                            Return success
                         End If
                     Else
                         Console.WriteLine("Command is not: SL,L")
-                        Return TORVEDOR_Err
+                        Return success
                     End If
                 Else
                     Console.WriteLine("Delimiter ':' is missing")
-                    Return TORVEDOR_Err
+                    Return success
                 End If
 
         End Select
 
-        If Index = IntRepresent Then
-            TORVEDOR_Err = True
+        If NumOfDataField = NumOfMyDataField Then
+            success = True
         End If
-        Return TORVEDOR_Err
+        Return success
     End Function
 
     ''' <summary>
@@ -570,33 +570,32 @@ Partial Public Class ComPorts
     Friend Function Process_L_Message(Reply As String) As Boolean
         Dim SL, Masked As Integer
         Dim Data As String
-        Dim DataF, SR, i As Integer
+        Dim DataF, delimInd, i As Integer
         Dim InnerDelimit As String
-        Dim TORVEDOR_Err As Boolean
-        TORVEDOR_Err = False
+        Dim success As Boolean
+        success = False
         InnerDelimit = ":"
-        Dim isOpened As Boolean = False
-        ' isOpened is True when no LCD panel instance exists, so panel controls are set only when
-        ' one does.
-        isOpened = LCD_Panel.panelInstance Is Nothing
-        Dim IntRepresent As Integer
-        Dim Index As Integer = 0
-        Dim sa As String
+        Dim panelNotOpen As Boolean = False
+        ' panelNotOpen is True when no LCD panel instance exists, so panel controls are set only
+        ' when one does.
+        panelNotOpen = LCD_Panel.panelInstance Is Nothing
+        Dim NumOfMyDataField As Integer
+        Dim NumOfDataField As Integer = 0
 
         ' Each case checks that the reply prefix is "L" plus the upper-case sub-command letter,
         ' for example "m" expects "LM:".
         Select Case myCommandInfo.Arguments(0)
 
             Case "m"
-                IntRepresent = 1
-                SR = InStr(Reply, InnerDelimit)
-                If SR > 0 Then
-                    Data = Microsoft.VisualBasic.Left(Reply, SR - 1)
+                NumOfMyDataField = 1
+                delimInd = InStr(Reply, InnerDelimit)
+                If delimInd > 0 Then
+                    Data = Microsoft.VisualBasic.Left(Reply, delimInd - 1)
                     If Data = "LM" Then
-                        Data = Microsoft.VisualBasic.Mid(Reply, SR + 1)
+                        Data = Microsoft.VisualBasic.Mid(Reply, delimInd + 1)
                         If Len(Data) > 0 Then
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not isOpened Then
+                                If Not panelNotOpen Then
                                     ' Only "S" selects the first entry, and every other non-empty
                                     ' value selects the second. The mode is not stored in the
                                     ' device record.
@@ -607,127 +606,126 @@ Partial Public Class ComPorts
                                     End If
                                 End If
                             End If
-                            Index += 1
+                            NumOfDataField += 1
                         Else
                             Console.WriteLine("Data Field #1 is missing")
-                            Return TORVEDOR_Err
+                            Return success
                         End If
                     Else
                         Console.WriteLine("Command is not: L,M")
-                        Return TORVEDOR_Err
+                        Return success
                     End If
                 Else
                     Console.WriteLine("Delimiter ':' is missing")
-                    Return TORVEDOR_Err
+                    Return success
                 End If
             Case "t"
-                IntRepresent = 1
-                SR = InStr(Reply, InnerDelimit)
+                NumOfMyDataField = 1
+                delimInd = InStr(Reply, InnerDelimit)
 
-                If SR > 0 Then
-                    Data = Microsoft.VisualBasic.Left(Reply, SR - 1)
+                If delimInd > 0 Then
+                    Data = Microsoft.VisualBasic.Left(Reply, delimInd - 1)
 
                     If Data = "LT" Then
-                        Data = Microsoft.VisualBasic.Mid(Reply, SR + 1)
+                        Data = Microsoft.VisualBasic.Mid(Reply, delimInd + 1)
 
                         If Len(Data) > 0 Then
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not isOpened Then
+                                If Not panelNotOpen Then
                                     ' Val gives 0 for a non-numeric value, and a value outside the
                                     ' up-down's range makes NumericUpDown throw.
                                     LCD_Panel.GetInstance().NumericUpDown1.Value = CInt(Val(Data))
                                 End If
                             End If
-                            Index += 1
+                            NumOfDataField += 1
                         Else
                             Console.WriteLine("Data Field #1is missing")
-                            Return TORVEDOR_Err
+                            Return success
                         End If
                     Else
                         Console.WriteLine("Command is not: L,T")
-                        Return TORVEDOR_Err
+                        Return success
                     End If
                 Else
                     Console.WriteLine("Delimiter ':' is missing")
-                    Return TORVEDOR_Err
+                    Return success
                 End If
             Case "c"
-                IntRepresent = 1
-                SR = InStr(Reply, InnerDelimit)
-                If SR > 0 Then
-                    Data = Microsoft.VisualBasic.Left(Reply, SR - 1)
+                NumOfMyDataField = 1
+                delimInd = InStr(Reply, InnerDelimit)
+                If delimInd > 0 Then
+                    Data = Microsoft.VisualBasic.Left(Reply, delimInd - 1)
                     If Data = "LC" Then
-                        Data = Microsoft.VisualBasic.Mid(Reply, SR + 1)
+                        Data = Microsoft.VisualBasic.Mid(Reply, delimInd + 1)
                         If Len(Data) > 0 Then
                             ' Contrast is stored as the raw reply text whether or not the panel is
                             ' open or the command had arguments.
                             allGiDevices(MainForm.CurDevInd).LCD_Contrast = Data
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not isOpened Then
+                                If Not panelNotOpen Then
                                     LCD_Panel.GetInstance().NumLCDContrast.Value = CInt(Val(Data))
                                 End If
                             End If
-                            Index += 1
+                            NumOfDataField += 1
                         Else
                             Console.WriteLine("Data Field #1 is missing")
-                            Return TORVEDOR_Err
+                            Return success
                         End If
                     Else
                         Console.WriteLine("Command is not: L,C")
-                        Return TORVEDOR_Err
+                        Return success
                     End If
                 Else
                     Console.WriteLine("Delimiter ':' is missing")
-                    Return TORVEDOR_Err
+                    Return success
                 End If
 
             Case "b"
-                IntRepresent = 1
-                SR = InStr(Reply, InnerDelimit)
-                If SR > 0 Then
-                    Data = Microsoft.VisualBasic.Left(Reply, SR - 1)
+                NumOfMyDataField = 1
+                delimInd = InStr(Reply, InnerDelimit)
+                If delimInd > 0 Then
+                    Data = Microsoft.VisualBasic.Left(Reply, delimInd - 1)
                     If Data = "LB" Then
-                        Data = Microsoft.VisualBasic.Mid(Reply, SR + 1)
+                        Data = Microsoft.VisualBasic.Mid(Reply, delimInd + 1)
                         If Len(Data) > 0 Then
                             ' Backlight is stored as the raw reply text whether or not the panel
                             ' is open or the command had arguments.
                             allGiDevices(MainForm.CurDevInd).LCD_BackLight = Data
                             If myCommandInfo.NumOfArg = 1 Then
-                                If Not isOpened Then
+                                If Not panelNotOpen Then
                                     LCD_Panel.GetInstance().NumLCD_BL.Value = CInt(Val(Data))
                                 End If
                             End If
-                            Index += 1
+                            NumOfDataField += 1
                         Else
                             Console.WriteLine("Data Field #1 is missing")
-                            Return TORVEDOR_Err
+                            Return success
                         End If
                     Else
                         Console.WriteLine("Command is not: L,B")
-                        Return TORVEDOR_Err
+                        Return success
                     End If
                 Else
                     Console.WriteLine("Delimiter ':' is missing")
-                    Return TORVEDOR_Err
+                    Return success
                 End If
 
             Case "s"
-                IntRepresent = 1
-                SR = InStr(Reply, InnerDelimit)
-                If SR > 0 Then
-                    Data = Microsoft.VisualBasic.Left(Reply, SR - 1)
+                NumOfMyDataField = 1
+                delimInd = InStr(Reply, InnerDelimit)
+                If delimInd > 0 Then
+                    Data = Microsoft.VisualBasic.Left(Reply, delimInd - 1)
                     If Data = "LS" Then
-                        Data = Microsoft.VisualBasic.Mid(Reply, SR + 1)
+                        Data = Microsoft.VisualBasic.Mid(Reply, delimInd + 1)
                         If Len(Data) > 0 Then
                             ' The mask is stored as raw hex text. It is parsed only when the panel
                             ' is open and the command had one argument, so otherwise a malformed
                             ' value is stored without error.
                             allGiDevices(MainForm.CurDevInd).LCD_Mask = Data
-                            Index += 1
-                            If Not isOpened Then
-                                sa = "&H" & Data
+                            NumOfDataField += 1
+                            If Not panelNotOpen Then
                                 If myCommandInfo.NumOfArg = 1 Then
-                                    DataF = CInt(sa)
+                                    DataF = CInt("&H" & Data)
                                     ' There are four mask bits, one per checkbox. "LS:A" (0xA)
                                     ' checks boxes 1 and 3 and clears boxes 0 and 2.
                                     For i = 0 To 3
@@ -745,22 +743,22 @@ Partial Public Class ComPorts
 
                         Else
                             Console.WriteLine("Data Field #1 is missing")
-                            Return TORVEDOR_Err
+                            Return success
                         End If
                     Else
                         Console.WriteLine("Command is not: L,S")
-                        Return TORVEDOR_Err
+                        Return success
                     End If
                 Else
                     Console.WriteLine("Delimiter ':' is missing")
-                    Return TORVEDOR_Err
+                    Return success
                 End If
 
         End Select
 
 
-        If Index = IntRepresent Then TORVEDOR_Err = True
-        Return TORVEDOR_Err
+        If NumOfDataField = NumOfMyDataField Then success = True
+        Return success
     End Function
 
 

@@ -14,21 +14,21 @@ Partial Public Class ComPorts
         Dim tmp As Double
         Dim DataNum As Integer
         Dim DataCounter As Integer
-        Dim Paneliinstance As Boolean
+        Dim panelNotOpen As Boolean
         Dim Delimiter As String
         Dim Tmp_Data As String
-        Dim StringMaxSize As Integer
+        Dim NumOfMyDataField As Integer
         Dim tmp_string As String
 
         Process_DI_Message = False
         Delimiter = ":"
-        Paneliinstance = False
+        panelNotOpen = False
 
-        StringMaxSize = 6
+        NumOfMyDataField = 6
 
 
         ' True means no CopyFilePanel instance exists, so the panel labels below are skipped.
-        Paneliinstance = (CopyFilePanel.panelInstance Is Nothing)
+        panelNotOpen = (CopyFilePanel.panelInstance Is Nothing)
 
         ' InStr is 1-based and returns 0 when the delimiter is absent. A reply starting with ":"
         ' yields an empty command and is rejected.
@@ -68,7 +68,7 @@ Partial Public Class ComPorts
                             End If
                         End If
                     End If
-                    If Not Paneliinstance Then
+                    If Not panelNotOpen Then
                         CopyFilePanel.GetInstance.lblMeterFullScale.Text = allGiDevices(MainForm.CurDevInd).FullScaleFlow
                     End If
                     ' The edit boxes are filled only while ReadyToReadEE is set. Index 3 takes
@@ -98,7 +98,7 @@ Partial Public Class ComPorts
                                 End If
                             End If
                         End If
-                        If Not Paneliinstance Then
+                        If Not panelNotOpen Then
                             CopyFilePanel.GetInstance.lblDeviceFunction.Text = allGiDevices(MainForm.CurDevInd).DeviceFunction
                         End If
                         Tmp_Data = Microsoft.VisualBasic.Mid(Tmp_Data, DataNum + 1)
@@ -124,7 +124,7 @@ Partial Public Class ComPorts
                                     End If
                                 End If
                             End If
-                            If Not Paneliinstance Then
+                            If Not panelNotOpen Then
                                 CopyFilePanel.GetInstance.lblTPOption.Text = allGiDevices(MainForm.CurDevInd).TPoption
                             End If
                             Tmp_Data = Microsoft.VisualBasic.Mid(Tmp_Data, DataNum + 1)
@@ -244,7 +244,7 @@ Partial Public Class ComPorts
 
         ' DataCounter reaches 6 only when the full chain succeeds, since every missing-field
         ' branch exits before this point.
-        If DataCounter = StringMaxSize Then
+        If DataCounter = NumOfMyDataField Then
             Process_DI_Message = True
         End If
 
@@ -252,25 +252,25 @@ Partial Public Class ComPorts
     ''' <summary>
     ''' Parses an "S:" set-point reply. With NumOfArg up to 1, the whole text after ":" is the
     ''' value. Otherwise the form is "S:value,S". It returns True when DataCounter equals
-    ''' StringMaxSize, so 1 for the first form and 2 for the second.
+    ''' NumOfMyDataField, so 1 for the first form and 2 for the second.
     ''' </summary>
     Friend Function Process_S_Message(ByVal Reply As String) As Boolean
         Dim Data As String
         Dim tmp_data2 As String
         Dim DataNum As Integer
-        Dim Paneliinstance As Boolean
+        Dim panelNotOpen As Boolean
         Dim Delimiter As String
         Dim DataCounter As Integer
         Dim Tmp_Data As String
-        Dim StringMaxSize As Integer
-        Dim cntrld As Control
+        Dim NumOfMyDataField As Integer
+        Dim focusedControl As Control
         Dim MixDev As Integer
 
 
         Process_S_Message = False
         Delimiter = ":"
-        Paneliinstance = False
-        Paneliinstance = (FF_Panel.panelInstance Is Nothing)
+        panelNotOpen = False
+        panelNotOpen = (FF_Panel.panelInstance Is Nothing)
         DataNum = InStr(Reply, Delimiter)
 
 
@@ -282,7 +282,7 @@ Partial Public Class ComPorts
                 ' in the single-argument form.
                 If Len(Tmp_Data) > 0 Then
                     If myCommandInfo.NumOfArg <= 1 Then
-                        StringMaxSize = 1
+                        NumOfMyDataField = 1
                         If MainForm.RunAllPIupdateActive Then
                             ' During an all-device update, a single-argument reply is stored only
                             ' while AllPISPRequest is set. The flag is then cleared, so later
@@ -307,10 +307,10 @@ Partial Public Class ComPorts
                             End If
                         End If
                         If MainForm.RunPIupdateActive Then
-                            cntrld = MainForm.FindFocussedControl(MainForm)
+                            focusedControl = MainForm.FindFocussedControl(MainForm)
                             ' The SetPoint(0) box is left unchanged while the control with
                             ' TabIndex 50 has focus.
-                            If cntrld.TabIndex <> 50 Then
+                            If focusedControl.TabIndex <> 50 Then
                                 MainForm.SetPoint(0).Text = Tmp_Data
                             End If
                         End If
@@ -328,7 +328,7 @@ Partial Public Class ComPorts
                             End If
                         End If
                     Else
-                        StringMaxSize = 2
+                        NumOfMyDataField = 2
                         Delimiter = ","
                         DataNum = InStr(Tmp_Data, Delimiter)
                         If DataNum > 0 Then
@@ -368,7 +368,7 @@ Partial Public Class ComPorts
             Exit Function
         End If
 
-        If DataCounter = StringMaxSize Then
+        If DataCounter = NumOfMyDataField Then
             Process_S_Message = True
         End If
 

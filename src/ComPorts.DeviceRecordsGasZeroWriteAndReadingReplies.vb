@@ -177,16 +177,16 @@ Partial Public Class ComPorts
     '                        Y = GNOMON Gas Table Name, New Table  
     Friend Function Process_G_Message(ByVal Reply As String) As Boolean
         Dim pComma As Integer
-        Dim pNewGName, pGasNumber, pOneChar, pGasField As String
+        Dim pNewGName, pFluidName, pOneChar, pGasField As String
         Dim pCounter As Integer
-        Dim pComma_exists As Boolean
+        Dim pReplyValid As Boolean
         Dim pNumOfArguments As Integer = 1  'the number of data fields in G message
 
-        pComma_exists = False
+        pReplyValid = False
         pOneChar = "S"
 
-        Dim pCopyFilePanelGasName As Boolean = CopyFilePanel.panelInstance Is Nothing
-        Dim pGasTableGasName As Boolean = GasTablePanel.panelInstance Is Nothing
+        Dim pCopyFilePanelClosed As Boolean = CopyFilePanel.panelInstance Is Nothing
+        Dim pGasTablePanelClosed As Boolean = GasTablePanel.panelInstance Is Nothing
         ' With at most one argument the reply is expected as GS<index> <name>; otherwise only the
         ' text after the first "T" is stored as the table index.
         If myCommandInfo.NumOfArg <= 1 Then
@@ -208,27 +208,27 @@ Partial Public Class ComPorts
                             pNewGName = Left(pGasField, pComma)
                             If Not MainForm.SyncAllActive Then
                                 allGiDevices(MainForm.CurDevInd).GasTableNumber = pNewGName
-                                pGasNumber = Mid(pGasField, pComma + 1)
-                                allGiDevices(MainForm.CurDevInd).FlowingFluid = pGasNumber
+                                pFluidName = Mid(pGasField, pComma + 1)
+                                allGiDevices(MainForm.CurDevInd).FlowingFluid = pFluidName
                                 ' The instrument sends a zero-based index; the status bar shows it
                                 ' one-based.
-                                MainForm.ToolStripStatusLabel10.Text = "GT:" & CInt(pNewGName) + 1 & "," & pGasNumber
+                                MainForm.ToolStripStatusLabel10.Text = "GT:" & CInt(pNewGName) + 1 & "," & pFluidName
                             Else
                                 ' During a sync-all pass the reply is stored and shown on the
                                 ' status bar only while CurDevIndexTmp equals CurDevInd.
                                 If MainForm.CurDevIndexTmp = MainForm.CurDevInd Then
                                     allGiDevices(MainForm.CurDevInd).GasTableNumber = pNewGName
-                                    pGasNumber = Mid(pGasField, pComma + 1)
-                                    allGiDevices(MainForm.CurDevInd).FlowingFluid = pGasNumber
-                                    MainForm.ToolStripStatusLabel10.Text = "GT:" & CInt(pNewGName) + 1 & "," & pGasNumber
+                                    pFluidName = Mid(pGasField, pComma + 1)
+                                    allGiDevices(MainForm.CurDevInd).FlowingFluid = pFluidName
+                                    MainForm.ToolStripStatusLabel10.Text = "GT:" & CInt(pNewGName) + 1 & "," & pFluidName
                                 End If
                             End If
                             ' These panel updates run even when the sync-all check skipped the
                             ' store, so they show whatever GasTableNumber and FlowingFluid already
                             ' hold for CurDevInd. "0#" pads to two digits, so index 4 shows
                             ' "GT:05".
-                            If Not pCopyFilePanelGasName Then CopyFilePanel.GetInstance().lblFlowingFluid.Text = "GT:" & Format(CInt(Val(allGiDevices(MainForm.CurDevInd).GasTableNumber)) + 1, "0#") & " " & allGiDevices(MainForm.CurDevInd).FlowingFluid
-                            If Not pGasTableGasName Then
+                            If Not pCopyFilePanelClosed Then CopyFilePanel.GetInstance().lblFlowingFluid.Text = "GT:" & Format(CInt(Val(allGiDevices(MainForm.CurDevInd).GasTableNumber)) + 1, "0#") & " " & allGiDevices(MainForm.CurDevInd).FlowingFluid
+                            If Not pGasTablePanelClosed Then
                                 ' NumericUpDown.Value throws if index + 1 falls outside the
                                 ' control's Minimum and Maximum.
                                 GasTablePanel.GetInstance().NumericUpDown1.Value = CInt(allGiDevices(MainForm.CurDevInd).GasTableNumber) + 1
@@ -242,15 +242,15 @@ Partial Public Class ComPorts
                         End If
                     Else
                         Console.WriteLine("Gus Number Data Field is missing")
-                        Return pComma_exists
+                        Return pReplyValid
                     End If
                 Else
                     Console.WriteLine("Command is not: G")
-                    Return pComma_exists
+                    Return pReplyValid
                 End If
             Else
                 Console.WriteLine("Delimiter 'G' is missing")
-                Return pComma_exists
+                Return pReplyValid
             End If
 
         Else
@@ -273,19 +273,19 @@ Partial Public Class ComPorts
                 Console.WriteLine("Not a 'GT' command")
             End If
         End If
-        If pCounter = pNumOfArguments Then pComma_exists = True
-        Return pComma_exists
+        If pCounter = pNumOfArguments Then pReplyValid = True
+        Return pReplyValid
     End Function
 #End Region
 #Region "Z message response"
     Friend Function Process_Z_Message(ByVal Reply As String) As Boolean
         Dim pNumOfArguments, pComma As Integer
         Dim pzCommand, pDataField As String
-        Dim pComma_exists As Boolean
+        Dim pReplyValid As Boolean
         Dim pDataSetValue As Double
         Dim pDelimier As String
 
-        pComma_exists = False
+        pReplyValid = False
         pDelimier = ","
 
         ' Arguments(0) is read before NumOfArg is checked, so Arguments must hold at least one
@@ -300,11 +300,11 @@ Partial Public Class ComPorts
                             allPiDevices(MainForm.CurDevInd).AutoZeroStatus = "N"
                         Case Else
                             Console.WriteLine("Not a Z,N command")
-                            Return pComma_exists
+                            Return pReplyValid
                     End Select
                 Else
                     Console.WriteLine("Wrong Number of Arguments for Z,N command")
-                    Return pComma_exists
+                    Return pReplyValid
                 End If
             Case "w", "W"
                 If myCommandInfo.NumOfArg = 1 Then
@@ -314,11 +314,11 @@ Partial Public Class ComPorts
                         ' ZW is accepted as an acknowledgement only; no device state changes.
                         Case Else
                             Console.WriteLine("Not a Z,W command")
-                            Return pComma_exists
+                            Return pReplyValid
                     End Select
                 Else
                     Console.WriteLine("Wrong Number of Arguments for Z,W command")
-                    Return pComma_exists
+                    Return pReplyValid
                 End If
             Case "s", "S"
                 If myCommandInfo.NumOfArg = 1 Then
@@ -388,7 +388,7 @@ Partial Public Class ComPorts
                                         End If
                                     Else
                                         Console.WriteLine("Zero value Argument is missing for Z,S command")
-                                        Return pComma_exists
+                                        Return pReplyValid
                                     End If
                                 Else
                                     ' Any other comma-separated reply while a zero-now run is
@@ -408,7 +408,7 @@ Partial Public Class ComPorts
                                     Else
                                         Console.WriteLine("Command is not: Z,S")
                                     End If
-                                    Return pComma_exists
+                                    Return pReplyValid
                                 End If
                             Else
                                 ' A reply with no comma is only logged; it does not end an active
@@ -418,7 +418,7 @@ Partial Public Class ComPorts
                     End Select
                 Else
                     Console.WriteLine("Wrong Number of Arguments for Z,S command")
-                    Return pComma_exists
+                    Return pReplyValid
                 End If
             Case "v", "V"
                 If myCommandInfo.NumOfArg = 1 Then
@@ -438,41 +438,41 @@ Partial Public Class ComPorts
                                 End If
                             Else
                                 Console.WriteLine("Second argument is missing for Z,V command")
-                                Return pComma_exists
+                                Return pReplyValid
                             End If
                         Else
                             Console.WriteLine("Not a Z,V command")
-                            Return pComma_exists
+                            Return pReplyValid
                         End If
                     Else
                         Console.WriteLine("Delimiter is missing for Z,V command")
-                        Return pComma_exists
+                        Return pReplyValid
                     End If
 
                 Else
                     Console.WriteLine("Wrong Number of Arguments for Z,V command")
-                    Return pComma_exists
+                    Return pReplyValid
                 End If
         End Select
-        Return pComma_exists
+        Return pReplyValid
     End Function
 #End Region
 #Region "MW meassage response"
     Friend Function Process_MW_Message(ByVal Reply As String) As Boolean
-        Dim pComma_exists As Boolean
-        Dim mwarg, pComma As Integer
+        Dim pReplyValid As Boolean
+        Dim pEEIndex, pComma As Integer
         Dim pDataField, pCommandID As String
         Dim pDelimier As String
-        pComma_exists = False
+        pReplyValid = False
         pDelimier = ","
         ' CInt throws if Arguments(0) is not numeric, before the reply is looked at.
-        mwarg = CInt(myCommandInfo.Arguments(0))
+        pEEIndex = CInt(myCommandInfo.Arguments(0))
         ' The raw reply is shown on the EE access form for every index, including those outside
         ' 100 to 109 that are not parsed.
         If EE_Access.EE_Access_Active Then EE_Access.Label5.Text = Reply
 
         ' For any index outside 100 to 109 the reply is not checked and nothing is stored.
-        If mwarg >= 100 And mwarg <= 109 Then
+        If pEEIndex >= 100 And pEEIndex <= 109 Then
             'only the first data filed is TP value, all others I should not update
             'mw1_SP,target,setpoint, GN,0,new gas
             If Len(Reply) > 0 Then
@@ -489,13 +489,13 @@ Partial Public Class ComPorts
                             pCommandID = Left(pDataField, pComma - 1)
                             ' The echoed index must equal the one sent, so a reply echoing a
                             ' different index is rejected; CInt throws if the echo is not numeric.
-                            If CInt(pCommandID) = mwarg Then
+                            If CInt(pCommandID) = pEEIndex Then
                                 pDataField = Mid(pDataField, pComma + 1) ' value field
                                 If Len(pDataField) > 0 Then
 
                                     ' Only 100, 101 and 104 store anything; the other indices in
                                     ' range pass every check and are dropped.
-                                    Select Case mwarg - 100
+                                    Select Case pEEIndex - 100
                                         Case 0 'GasTable index and Name
                                             allGiDevices(MainForm.CurDevInd).FlowingFluid = pDataField
                                             ' The number comes from the stored GasTableNumber, not
@@ -511,31 +511,31 @@ Partial Public Class ComPorts
                                         Case 4
                                             allGiDevices(MainForm.CurDevInd).FD_at_STD = pDataField
                                         Case Else
-                                            Return pComma_exists
+                                            Return pReplyValid
                                     End Select
                                 Else
                                     Console.WriteLine("The length of second argument in MW command is zero")
-                                    Return pComma_exists
+                                    Return pReplyValid
                                 End If
                             Else
                                 Console.WriteLine("Received EE Index does not match with EE index in MW command")
-                                Return pComma_exists
+                                Return pReplyValid
                             End If
                         Else
                             Console.WriteLine("Second delimiter missing for MW command")
-                            Return pComma_exists
+                            Return pReplyValid
                         End If
                     Else
                         Console.WriteLine("Not a MW command")
-                        Return pComma_exists
+                        Return pReplyValid
                     End If
                 Else
                     Console.WriteLine("First delimiter missing for MW command")
-                    Return pComma_exists
+                    Return pReplyValid
                 End If
             Else
                 Console.WriteLine("No Reply for MW command")
-                Return pComma_exists
+                Return pReplyValid
             End If
         End If
     End Function
@@ -544,7 +544,7 @@ Partial Public Class ComPorts
 #Region "TR and PR message response"
     Friend Function Process_TR_Message(ByVal Reply As String) As Boolean
         Dim pCounter As Integer
-        Dim pComma_exists As Boolean = False
+        Dim pReplyValid As Boolean = False
         Dim pNumOfArguments As Integer = 1 'the number of data fields in TR message
 
         If Len(Reply) > 0 Then
@@ -577,15 +577,15 @@ Partial Public Class ComPorts
             pCounter = pCounter + 1
         Else
             Console.WriteLine("Data Field is missing for TR command")
-            Return pComma_exists
+            Return pReplyValid
         End If
-        If pCounter = pNumOfArguments Then pComma_exists = True
-        Return pComma_exists
+        If pCounter = pNumOfArguments Then pReplyValid = True
+        Return pReplyValid
     End Function
 
     Friend Function Process_PR_Message(ByVal Reply As String) As Boolean
         Dim pCounter As Integer
-        Dim pComma_exists As Boolean = False
+        Dim pReplyValid As Boolean = False
         Dim pNumOfArguments As Integer = 1 'the number of data fields in PR message
 
         If Len(Reply) > 0 Then
@@ -598,10 +598,10 @@ Partial Public Class ComPorts
             pCounter = pCounter + 1
         Else
             Console.WriteLine("Data Field is missing for PR command")
-            Return pComma_exists
+            Return pReplyValid
         End If
-        If pCounter = pNumOfArguments Then pComma_exists = True
-        Return pComma_exists
+        If pCounter = pNumOfArguments Then pReplyValid = True
+        Return pReplyValid
     End Function
 #End Region
 End Class

@@ -18,18 +18,18 @@ Partial Public Class ComPorts
         Dim myDelimiter As String
         Dim pos As Integer
         Dim indx As Integer
-        Dim isAERpanel As Boolean
-        Dim isFUCpanel As Boolean
+        Dim aerPanelNotOpen As Boolean
+        Dim fucPanelNotOpen As Boolean
         Dim Status As Boolean = False
         Dim myIndex As Integer
         Dim code As Integer = 1
 
         myDelimiter = ":"
-        isFUCpanel = False
-        isAERpanel = False
+        fucPanelNotOpen = False
+        aerPanelNotOpen = False
 
-        isAERpanel = AER_Panel.panelInstance Is Nothing
-        isFUCpanel = FUC_Panel.panelInstance Is Nothing
+        aerPanelNotOpen = AER_Panel.panelInstance Is Nothing
+        fucPanelNotOpen = FUC_Panel.panelInstance Is Nothing
 
         ' InStr is 1-based and returns 0 when the delimiter is absent, so "pos > 0" is the found
         ' test and Left(pos - 1) drops the delimiter.
@@ -60,7 +60,7 @@ Partial Public Class ComPorts
                             ' "205" gives 517, which sets bits 0, 2 and 9, so labels 0, 2 and 9
                             ' show a red X and the other seven show a green O.
                             myCode = CInt(myWord2)
-                            If Not isAERpanel Then
+                            If Not aerPanelNotOpen Then
                                 'update TORVEDOR relay nextbar and labels - show X if Error active,  O - if not
                                 For indx = 0 To 9 Step 1
                                     ' Only bits 0 to 9 are mapped onto the ten labels, and any
@@ -101,7 +101,7 @@ Partial Public Class ComPorts
                                 If Len(myWord3) > 0 Then
                                     allGiDevices(MainForm.CurDevInd).LCD_Diagnostic = myWord3
                                     'Upadate FUC_Panel with LCD state: if V error is active "on"
-                                    If Not isFUCpanel Then
+                                    If Not fucPanelNotOpen Then
                                         ' The comparison is case-sensitive, so only an uppercase
                                         ' "E" checks the box and any other LCD value clears it.
                                         ' The argument branch below also accepts lowercase.
@@ -127,12 +127,12 @@ Partial Public Class ComPorts
                         myWord2 = myCommandInfo.Arguments(0)
                         If (myWord2 = "E") Or (myWord2 = "e") Then
                             allGiDevices(MainForm.CurDevInd).LCD_Diagnostic = "E"
-                            If Not isFUCpanel Then
+                            If Not fucPanelNotOpen Then
                                 FUC_Panel.GetInstance.CheckBox1.Checked = True
                             End If
                         ElseIf (myWord2 = "D") Or (myWord2 = "d") Then
                             allGiDevices(MainForm.CurDevInd).LCD_Diagnostic = "D"
-                            If Not isFUCpanel Then
+                            If Not fucPanelNotOpen Then
                                 FUC_Panel.GetInstance.CheckBox1.Checked = False
                             End If
                         End If
@@ -162,17 +162,17 @@ Partial Public Class ComPorts
     Friend Function Process_FC_Message(ByVal Reply As String) As Boolean
         Dim myWord2, myWord3 As String
         Dim pos As Integer
-        Dim myIsPanelObjectInUse As Boolean
+        Dim panelNotOpen As Boolean
         Dim myDelimiter As String
         Dim Status As Boolean = False
         Dim myIndex As Integer
         Dim code As Integer = 1
         myDelimiter = " "
 
-        myIsPanelObjectInUse = False
+        panelNotOpen = False
         ' True when no FUC panel instance exists. The panel is updated only when this is False,
         ' which avoids creating it here.
-        myIsPanelObjectInUse = FUC_Panel.panelInstance Is Nothing
+        panelNotOpen = FUC_Panel.panelInstance Is Nothing
 
         ' A reply with no space is not a normal "FC <state>" answer and is handled below as a '#'
         ' code.
@@ -273,7 +273,7 @@ Partial Public Class ComPorts
 
                         ' The radio buttons mirror STD versus any other reply, and GroupBox3 is
                         ' enabled in both cases.
-                        If Not myIsPanelObjectInUse Then
+                        If Not panelNotOpen Then
                             If myWord3 = "STD" Then
                                 FUC_Panel.GetInstance.RadioButton1.Checked = True
                                 FUC_Panel.GetInstance.GroupBox3.Enabled = True
@@ -320,7 +320,7 @@ Partial Public Class ComPorts
                         MainForm.TempSensorCalibrationToolStripMenuItem.Enabled = False
                         MainForm.PressSensorCalibrationToolStripMenuItem.Enabled = False
                         'disable FUC pannel
-                        If Not myIsPanelObjectInUse Then
+                        If Not panelNotOpen Then
                             FUC_Panel.GetInstance.GroupBox3.Enabled = False
                         End If
                     Else

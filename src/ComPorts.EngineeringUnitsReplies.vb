@@ -13,7 +13,7 @@ Partial Public Class ComPorts
     Friend Function Process_U_Message(ByVal Reply As String) As Boolean
         Dim ReplyPI As String = ""
         Dim ReplyCode As String
-        Dim NumDFMsg As Integer
+        Dim NumOfDataField As Integer
         Dim seperatorInd As Integer
         Dim ReturStatus As Boolean = False
         Dim SeperatorList As String = "U"
@@ -23,7 +23,7 @@ Partial Public Class ComPorts
         Dim UDUnitTimeBaseTemp As String
         Dim UdynUnitsInText As String
 
-        Dim CurrentUnitInd As Integer = 1
+        Dim NumOfMyDataField As Integer = 1
         Dim VolUnitTextSeacrhInd As Integer
         Dim FindDirPanelNotOpenFlag As Boolean
         Dim TotalPanelNotOpenFlag As Boolean
@@ -31,7 +31,7 @@ Partial Public Class ComPorts
         Dim SearchSting As String
         Dim UnitSymbol As String
 
-        NumDFMsg = 0
+        NumOfDataField = 0
         ' InStr finds the first "U" anywhere in the reply, so the test below is what forces it to
         ' be the first character.
         seperatorInd = InStr(Reply, SeperatorList)    'Check for delimiters, make sure "U" is at the beginning of the message
@@ -64,7 +64,7 @@ Partial Public Class ComPorts
                         End If
                         ' This count is what makes the return value True, and only this branch
                         ' increments it.
-                        NumDFMsg += 1
+                        NumOfDataField += 1
                         ' When no sync or run-all pass is active, the unit is stored for the
                         ' current device and shown in the status bar. During a sync, it is stored
                         ' only if the device being synchronised is the current one.
@@ -250,7 +250,7 @@ Partial Public Class ComPorts
             Console.WriteLine("Delimiter ':' is missing")
             Return ReturStatus
         End If
-        If (NumDFMsg = CurrentUnitInd) Then ReturStatus = True
+        If (NumOfDataField = NumOfMyDataField) Then ReturStatus = True
         Return ReturStatus
     End Function
 

@@ -14,9 +14,9 @@ Partial Public Class ComPorts
         Dim sResult As Boolean = False
         Dim CopyIsUpdated As Boolean = False
         Dim FDatIsUpdated As Boolean = False
-        Dim sFlagFU_Config_Updated As Boolean = False
-        Dim sFlagFUC_Updated As Boolean = False
-        Dim sFlagGasStandardDensity_Updated As Boolean = False
+        Dim findDirPanelNotOpen As Boolean = False
+        Dim fucPanelNotOpen As Boolean = False
+        Dim gasTablePanelNotOpen As Boolean = False
 
         If CF_Export.EE_Export_Active Then
             Ind = myCommandInfo.Arguments(0)
@@ -94,9 +94,9 @@ Partial Public Class ComPorts
             ' Silent MR
             CopyIsUpdated = CopyFilePanel.panelInstance Is Nothing
             FDatIsUpdated = LCD_Panel.panelInstance Is Nothing
-            sFlagFU_Config_Updated = FindDirectoriesPanel.panelInstance Is Nothing
-            sFlagFUC_Updated = FUC_Panel.panelInstance Is Nothing
-            sFlagGasStandardDensity_Updated = GasTablePanel.panelInstance Is Nothing
+            findDirPanelNotOpen = FindDirectoriesPanel.panelInstance Is Nothing
+            fucPanelNotOpen = FUC_Panel.panelInstance Is Nothing
+            gasTablePanelNotOpen = GasTablePanel.panelInstance Is Nothing
             ' Matching is on the exact text, so the argument must be a plain decimal index string
             ' such as "28".
             Dim MemIndex As String = myCommandInfo.Arguments(0)
@@ -159,11 +159,11 @@ Partial Public Class ComPorts
                         ' The reply must be numeric, or CInt throws. Zero checks the box and any
                         ' other number clears it.
                         If CInt(Reply) = 0 Then ' 0= Simplified HW version 
-                            If Not sFlagFUC_Updated Then
+                            If Not fucPanelNotOpen Then
                                 FUC_Panel.GetInstance.CheckBox1.Checked = True
                             End If
                         Else
-                            If Not sFlagFUC_Updated Then
+                            If Not fucPanelNotOpen Then
                                 FUC_Panel.GetInstance.CheckBox1.Checked = False
                             End If
                         End If
@@ -175,7 +175,7 @@ Partial Public Class ComPorts
                 Case "20"
                     If Len(Reply) > 0 Then
                         allGiDevices(MainForm.CurDevInd).KFInternalIndex = Reply
-                        If Not sFlagFU_Config_Updated Then
+                        If Not findDirPanelNotOpen Then
                             ' Val turns non-numeric text into 0. NumericUpDown.Value throws if the
                             ' number is outside the control's Minimum and Maximum.
                             FindDirectoriesPanel.GetInstance.numInternalIndex.Value = CDec(Val(Reply))
@@ -187,7 +187,7 @@ Partial Public Class ComPorts
                 Case "21"
                     If Len(Reply) > 0 Then
                         allGiDevices(MainForm.CurDevInd).KfactorMode = Reply
-                        If Not sFlagFU_Config_Updated Then
+                        If Not findDirPanelNotOpen Then
                             FindDirectoriesPanel.GetInstance.txtUDKfactor.Text = Reply
                         End If
                     Else
@@ -197,7 +197,7 @@ Partial Public Class ComPorts
                 Case "22"
                     If Len(Reply) > 0 Then
                         allGiDevices(MainForm.CurDevInd).UDUnitKfactor = Reply
-                        If Not sFlagFU_Config_Updated Then
+                        If Not findDirPanelNotOpen Then
                             FindDirectoriesPanel.GetInstance.txtUDUfactor.Text = allGiDevices(MainForm.CurDevInd).UDUnitKfactor
                         End If
                     Else
@@ -207,7 +207,7 @@ Partial Public Class ComPorts
                 Case "23"
                     If Len(Reply) > 0 Then
                         allGiDevices(MainForm.CurDevInd).UDUnitTimeBase = "M" ' default Minute time base
-                        If Not sFlagFU_Config_Updated Then
+                        If Not findDirPanelNotOpen Then
                             Dim sTimeBase As String
                             sTimeBase = "Minute" ' default Minute time base
                             ' Val matches "60" and "60.0" alike. Any value other than 1, 60 or
@@ -232,7 +232,7 @@ Partial Public Class ComPorts
                 Case "24"
                     If Len(Reply) > 0 Then
                         allGiDevices(MainForm.CurDevInd).UDUnitUseDensity = Reply
-                        If Not sFlagFU_Config_Updated Then
+                        If Not findDirPanelNotOpen Then
                             ' Only "Y" checks the box. "N" and every other value clear it.
                             If allGiDevices(MainForm.CurDevInd).UDUnitUseDensity = "N" Then
                                 FindDirectoriesPanel.GetInstance.chbUseDensity.Checked = False
@@ -251,7 +251,7 @@ Partial Public Class ComPorts
                 Case "104"
                     If Len(Reply) > 0 Then
                         allGiDevices(MainForm.CurDevInd).FD_at_STD = Reply
-                        If Not sFlagGasStandardDensity_Updated Then
+                        If Not gasTablePanelNotOpen Then
                             GasTablePanel.GetInstance.lbGasStdDensity.Text = allGiDevices(MainForm.CurDevInd).FD_at_STD
                         End If
                         sResult = True
@@ -261,12 +261,12 @@ Partial Public Class ComPorts
 
                 Case "1000"
                     If Len(Reply) > 0 Then
-                        Dim k As Integer
+                        Dim colonPos As Integer
                         ' The reply has the form "prefix:value", and the value is everything after
                         ' the first colon.
-                        k = InStr(Reply, ":")
-                        If k > 0 Then
-                            strValue = Mid(Reply, k + 1)
+                        colonPos = InStr(Reply, ":")
+                        If colonPos > 0 Then
+                            strValue = Mid(Reply, colonPos + 1)
                             ' Any value other than exactly "N" or "Y" is recorded as "N". With no
                             ' colon, the stored setting is left as it was.
                             If strValue = "N" Or strValue = "Y" Then
@@ -290,7 +290,7 @@ Partial Public Class ComPorts
                         If Not CopyIsUpdated Then
 
                         End If
-                        If Not sFlagGasStandardDensity_Updated Then
+                        If Not gasTablePanelNotOpen Then
                             GasTablePanel.GetInstance.lbCalibrationGas.Text = allGiDevices(MainForm.CurDevInd).CalibrationFluidName
                         End If
 
@@ -308,7 +308,7 @@ Partial Public Class ComPorts
                         ' and "2.7" gives 3. With 3, neither radio button changes.
                         If Val(Reply) >= 0.0 And Val(Reply) < 3.0 Then
                             allGiDevices(MainForm.CurDevInd).FlowReadingAveraging = Reply
-                            If Not sFlagFUC_Updated Then
+                            If Not fucPanelNotOpen Then
                                 If CInt(allGiDevices(MainForm.CurDevInd).FlowReadingAveraging) = 0 Then
                                     FUC_Panel.GetInstance.RadioButton1.Checked = True
                                     FUC_Panel.GetInstance.RadioButton2.Checked = False
@@ -332,7 +332,7 @@ Partial Public Class ComPorts
 
                         End If
 
-                        If Not sFlagFUC_Updated Then
+                        If Not fucPanelNotOpen Then
 
                         End If
 
@@ -347,7 +347,7 @@ Partial Public Class ComPorts
                     If Len(Reply) > 0 Then
                         allGiDevices(MainForm.CurDevInd).GT_CalibrationDate = Reply
 
-                        If Not sFlagGasStandardDensity_Updated Then
+                        If Not gasTablePanelNotOpen Then
                             GasTablePanel.GetInstance.lblDateCalibrated.Text = allGiDevices(MainForm.CurDevInd).GT_CalibrationDate
                         End If
 
@@ -379,7 +379,7 @@ Partial Public Class ComPorts
                         If EditConfig.ReadyToReadEE Then
                             EditConfig.txtBoxes(12).Text = Reply
                         End If
-                        If Not sFlagGasStandardDensity_Updated Then
+                        If Not gasTablePanelNotOpen Then
                             GasTablePanel.GetInstance.lbDateCalibrationDue.Text = allGiDevices(MainForm.CurDevInd).GT_CalDateDue
                         End If
                     Else
@@ -427,25 +427,25 @@ Partial Public Class ComPorts
     ''' empty value are logged and leave all state unchanged.
     ''' </summary>
     Friend Function Process_N_Message(ByVal Reply As String) As Boolean
-        Dim Cmd1Argument As String, InsDelimiterPosition As Integer, iRB As Integer
+        Dim ReplyCommand As String, InsDelimiterPosition As Integer, NumOfDataField As Integer
         Dim Del As String
         Dim N2_ProgRollBack As String
         Process_N_Message = False
         Del = ":" ' delimiter 
 
-        Dim iRB_Expected As Integer = 1
+        Dim NumOfMyDataField As Integer = 1
 
         InsDelimiterPosition = InStr(Reply, Del)
 
         If InsDelimiterPosition > 0 Then
             ' Only the text before the first colon is taken as the command. The value keeps any
             ' further colons, so "N:D:1" gives "D:1".
-            Cmd1Argument = Left(Reply, InsDelimiterPosition - 1)
-            If Cmd1Argument = "N" Then
+            ReplyCommand = Left(Reply, InsDelimiterPosition - 1)
+            If ReplyCommand = "N" Then
                 N2_ProgRollBack = Mid(Reply, InsDelimiterPosition + 1)
 
                 If Len(N2_ProgRollBack) > 0 Then
-                    iRB = iRB + 1
+                    NumOfDataField = NumOfDataField + 1
                     ' During an address search, only "D" or "E" marks the address as found, and
                     ' the device record is not updated.
                     If HW_RS485Find.SearchAddress_Active Then
@@ -481,7 +481,7 @@ Partial Public Class ComPorts
             Exit Function
         End If
 
-        If iRB = iRB_Expected Then
+        If NumOfDataField = NumOfMyDataField Then
             Process_N_Message = True
         End If
     End Function

@@ -10,14 +10,14 @@ Partial Public Class ComPorts
         Dim colonpos As Integer
         Dim strLeft As String
         Dim replyIndx As Integer
-        Dim hasError As Boolean = False
+        Dim success As Boolean = False
         Dim delimiter As String = ":"
-        Dim isLoading As Boolean = False
+        Dim panelNotOpen As Boolean = False
         Dim replybuffer As String
         Dim nofArgs As Integer
         ' With no panel instance, only the device record is written and the panel controls are
         ' left alone.
-        isLoading = (TempAlarmPanel.panelInstance Is Nothing)
+        panelNotOpen = (TempAlarmPanel.panelInstance Is Nothing)
         ' Case-sensitive match: "s", "h", "l" and "r" are lower case, but "E" and "D" are upper
         ' case.
         Select Case myCommandInfo.Arguments(0)
@@ -43,7 +43,7 @@ Partial Public Class ComPorts
                                 Else
                                     allGiDevices(MainForm.CurDevInd).TempAlarmMode = "D"
                                 End If
-                                If Not isLoading Then
+                                If Not panelNotOpen Then
                                     If strLeft = "R" Then
                                         TempAlarmPanel.GetInstance.RadioButton1.Checked = True
                                     Else
@@ -58,38 +58,38 @@ Partial Public Class ComPorts
                                 If colonpos > 0 Then
                                     strLeft = Microsoft.VisualBasic.Left(replybuffer, colonpos - 1)
                                     allGiDevices(MainForm.CurDevInd).LowTempAlarmLimit = strLeft
-                                    If Not isLoading Then TempAlarmPanel.GetInstance.txtAlarmLTL.Text = strLeft
+                                    If Not panelNotOpen Then TempAlarmPanel.GetInstance.txtAlarmLTL.Text = strLeft
                                     replybuffer = Microsoft.VisualBasic.Mid(replybuffer, colonpos + 1)
                                     replyIndx += 1
                                     ' The high limit is the whole rest of the reply, so
                                     ' "R,10,50,7" stores "50,7".
                                     If Microsoft.VisualBasic.Len(replybuffer) > 0 Then
                                         allGiDevices(MainForm.CurDevInd).HighTempAlarmLimit = replybuffer
-                                        If Not isLoading Then TempAlarmPanel.GetInstance.txtAlarmHTL.Text = replybuffer
+                                        If Not panelNotOpen Then TempAlarmPanel.GetInstance.txtAlarmHTL.Text = replybuffer
                                         replyIndx += 1
                                     Else
                                         Console.WriteLine("Argument#3 is missing")
-                                        Return hasError
+                                        Return success
                                     End If
 
                                 Else
                                     Console.WriteLine("Argument#2 is missing")
-                                    Return hasError
+                                    Return success
                                 End If
                             Else
                                 Console.WriteLine("Argument#1 is missing")
-                                Return hasError
+                                Return success
                             End If
                         Else
                             Console.WriteLine("Command is not: ta")
-                            Return hasError
+                            Return success
                         End If
                     Else
                         Console.WriteLine("Delimiter ':' is missing")
-                        Return hasError
+                        Return success
                     End If
                     If replyIndx = nofArgs Then
-                        hasError = True
+                        success = True
                     End If
 
                 End If
@@ -120,11 +120,11 @@ Partial Public Class ComPorts
                             End If
                         Else
                             Console.WriteLine("Argument#1 is missing")
-                            Return hasError
+                            Return success
                         End If
                     Else
                         Console.WriteLine("Command is not: TA,E or TA,D")
-                        Return hasError
+                        Return success
                     End If
                 End If
             ' Unlike the other branches, a wrong argument count here is logged.
@@ -141,11 +141,11 @@ Partial Public Class ComPorts
                         allGiDevices(MainForm.CurDevInd).LowTempAlarmLimit = replybuffer
                     Else
                         Console.WriteLine("Command is not: TA,H or TA,L")
-                        Return hasError
+                        Return success
                     End If
                 Else
                     Console.WriteLine("Wrong number of arguments")
-                    Return hasError
+                    Return success
                 End If
             ' Reading reply is a single letter: N, L, H or D.
             Case "r"
@@ -156,7 +156,7 @@ Partial Public Class ComPorts
                         ' its old value.
                         If Reply = "N" Or Reply = "L" Or Reply = "H" Or Reply = "D" Then
                             allPiDevices(MainForm.CurDevInd).TempAlarmReading = Reply
-                            If Not isLoading Then
+                            If Not panelNotOpen Then
                                 ' A disabled alarm always shows a greyed "D", whatever the
                                 ' reading.
                                 If allGiDevices(MainForm.CurDevInd).TempAlarmMode = "D" Then
@@ -177,11 +177,11 @@ Partial Public Class ComPorts
                         End If
                     Else
                         Console.WriteLine("Delimiter ':' is missing")
-                        Return hasError
+                        Return success
                     End If
                 End If
         End Select
-        Return hasError
+        Return success
     End Function
     ''' <summary>
     ''' Parses a reply to a PA command; mirrors Process_TA_Message but uses the pressure fields and
@@ -191,14 +191,14 @@ Partial Public Class ComPorts
         Dim colonpos As Integer
         Dim strLeft As String
         Dim replyIndx As Integer
-        Dim hasError As Boolean = False
+        Dim success As Boolean = False
         Dim delimiter As String = ":"
-        Dim isLoading As Boolean = False
+        Dim panelNotOpen As Boolean = False
         Dim replybuffer As String
         Dim nofArgs As Integer
         ' With no panel instance, only the device record is written and the panel controls are
         ' left alone.
-        isLoading = (PresAlarmPanel.panelInstance Is Nothing)
+        panelNotOpen = (PresAlarmPanel.panelInstance Is Nothing)
         Select Case myCommandInfo.Arguments(0)
             ' Status reply has the form "PAS:<mode>,<low>,<high>", for example "PAS:D,1,9" stores
             ' mode "D", low "1" and high "9".
@@ -221,7 +221,7 @@ Partial Public Class ComPorts
                                 Else
                                     allGiDevices(MainForm.CurDevInd).PresAlarmMode = "D"
                                 End If
-                                If Not isLoading Then
+                                If Not panelNotOpen Then
                                     If strLeft = "R" Then
                                         PresAlarmPanel.GetInstance.RadioButton1.Checked = True
                                     Else
@@ -235,38 +235,38 @@ Partial Public Class ComPorts
                                 If colonpos > 0 Then
                                     strLeft = Microsoft.VisualBasic.Left(replybuffer, colonpos - 1)
                                     allGiDevices(MainForm.CurDevInd).LowPresAlarmLimit = strLeft
-                                    If Not isLoading Then PresAlarmPanel.GetInstance.txtAlarmLPL.Text = strLeft
+                                    If Not panelNotOpen Then PresAlarmPanel.GetInstance.txtAlarmLPL.Text = strLeft
                                     replybuffer = Microsoft.VisualBasic.Mid(replybuffer, colonpos + 1)
                                     replyIndx += 1
                                     ' The high limit is the rest of the reply, including any
                                     ' further commas.
                                     If Microsoft.VisualBasic.Len(replybuffer) > 0 Then
                                         allGiDevices(MainForm.CurDevInd).HighPresAlarmLimit = replybuffer
-                                        If Not isLoading Then PresAlarmPanel.GetInstance.txtAlarmHPL.Text = replybuffer
+                                        If Not panelNotOpen Then PresAlarmPanel.GetInstance.txtAlarmHPL.Text = replybuffer
                                         replyIndx += 1
                                     Else
                                         Console.WriteLine("Argument#3 is missing")
-                                        Return hasError
+                                        Return success
                                     End If
 
                                 Else
                                     Console.WriteLine("Argument#2 is missing")
-                                    Return hasError
+                                    Return success
                                 End If
                             Else
                                 Console.WriteLine("Argument#1 is missing")
-                                Return hasError
+                                Return success
                             End If
                         Else
                             Console.WriteLine("Command is not: pa")
-                            Return hasError
+                            Return success
                         End If
                     Else
                         Console.WriteLine("Delimiter ':' is missing")
-                        Return hasError
+                        Return success
                     End If
                     If replyIndx = nofArgs Then
-                        hasError = True
+                        success = True
                     End If
 
                 End If
@@ -294,11 +294,11 @@ Partial Public Class ComPorts
                             End If
                         Else
                             Console.WriteLine("Argument#1 is missing")
-                            Return hasError
+                            Return success
                         End If
                     Else
                         Console.WriteLine("Command is not: PA,E or PA,D")
-                        Return hasError
+                        Return success
                     End If
                 End If
             ' A wrong argument count here is logged, unlike the other branches.
@@ -315,11 +315,11 @@ Partial Public Class ComPorts
                         allGiDevices(MainForm.CurDevInd).LowPresAlarmLimit = replybuffer
                     Else
                         Console.WriteLine("Command is not: PA,H or PA,L")
-                        Return hasError
+                        Return success
                     End If
                 Else
                     Console.WriteLine("Wrong number of arguments")
-                    Return hasError
+                    Return success
                 End If
             ' Reading reply is one letter: N, L, H or D.
             Case "r"
@@ -329,7 +329,7 @@ Partial Public Class ComPorts
                         ' Other replies are ignored silently and the previous reading stays.
                         If Reply = "N" Or Reply = "L" Or Reply = "H" Or Reply = "D" Then
                             allPiDevices(MainForm.CurDevInd).PressAlarmReading = Reply
-                            If Not isLoading Then
+                            If Not panelNotOpen Then
                                 ' A disabled alarm shows a greyed "D" regardless of the reading.
                                 If allGiDevices(MainForm.CurDevInd).PresAlarmMode = "D" Then
                                     PresAlarmPanel.GetInstance.lblPAlarmStatus.Text = "D"
@@ -349,11 +349,11 @@ Partial Public Class ComPorts
                         End If
                     Else
                         Console.WriteLine("Delimiter ':' is missing")
-                        Return hasError
+                        Return success
                     End If
                 End If
         End Select
-        Return hasError
+        Return success
     End Function
 
 #End Region

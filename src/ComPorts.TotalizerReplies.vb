@@ -7,7 +7,7 @@ Partial Public Class ComPorts
     ''' stored equals the count expected for that subcommand.
     ''' </summary>
     Friend Function Process_T_Message(ByVal Reply As String) As Boolean
-        Dim AllArgReadCondition As Integer
+        Dim NumOfMyDataField As Integer
 
         Dim ReplyDataString As String
         Dim ReplyTruePosition As Integer
@@ -15,7 +15,7 @@ Partial Public Class ComPorts
         Dim RawStartTotal As String
         Dim RawTotalLimit As String
 
-        Dim i As Integer
+        Dim NumOfDataField As Integer
         Dim UnitsTruePosition As Integer
 
         Dim p As Integer
@@ -33,7 +33,7 @@ Partial Public Class ComPorts
         Select Case myCommandInfo.Arguments(0)
             Case "s"
                 If (myCommandInfo.NumOfArg = 1) Then             'we expect one argument only
-                    AllArgReadCondition = 3
+                    NumOfMyDataField = 3
                     ' Example: "TS:R,10,500" has ':' at 3, so the header is "TS" and the rest is
                     ' "R,10,500". Only the first ':' counts.
                     ReplyTruePosition = InStr(Reply, PositionedSymbol)
@@ -97,7 +97,7 @@ Partial Public Class ComPorts
                                 ' Reuses the first ',' position from the search above to cut off
                                 ' the mode field. For "R,10,500" this leaves "10,500".
                                 RawStartTotal = (Mid(RawStartTotal, (ReplyTruePosition + 1)))
-                                i = i + 1
+                                NumOfDataField = NumOfDataField + 1
                                 ReplyTruePosition = InStr(RawStartTotal, PositionedSymbol)
                                 If (ReplyTruePosition > 0) Then                             ' character ',' is found
                                     ReplyDataString = Left(RawStartTotal, ReplyTruePosition - 1)  'ReplyDataString should be the starting value of Total1 when flow goes up 
@@ -117,7 +117,7 @@ Partial Public Class ComPorts
                                     If Not IsPanelNull Then
                                         Total1Panel.GetInstance.txtAlarmHFL.Text = allGiDevices(MainForm.CurDevInd).StartTotal1atFlow    'put Total1HFL on panel limit
                                     End If
-                                    i = i + 1
+                                    NumOfDataField = NumOfDataField + 1
 
                                     ' Everything after the second ',' is the limit. For "10,500"
                                     ' this is "500". Any further commas stay in the text shown on
@@ -125,7 +125,7 @@ Partial Public Class ComPorts
                                     RawTotalLimit = (Mid(RawStartTotal, (ReplyTruePosition + 1)))       'we are expecting the last argument
 
                                     If (Len(RawTotalLimit) > 0) Then                                    'We have something
-                                        i = i + 1
+                                        NumOfDataField = NumOfDataField + 1
                                         RawStartTotal = Reply                                           'Saving previous string
                                         PositionedSymbol = "/"                                          'Searching '/' character
                                         allGiDevices(MainForm.CurDevInd).Total1VolLimit = Val(RawTotalLimit)
@@ -187,7 +187,7 @@ Partial Public Class ComPorts
 
             Case "E", "D"
                 If (myCommandInfo.NumOfArg = 1) Then                            'We expect only 1 argument
-                    AllArgReadCondition = 1
+                    NumOfMyDataField = 1
                     ' Only the exact replies "TD" and "TE" are accepted. The mode stored is the
                     ' single letter after 'T'.
                     If Reply = "TD" Or Reply = "TE" Then
@@ -242,7 +242,7 @@ Partial Public Class ComPorts
                                     End If
                                 End If
                             End If
-                            i = i + 1
+                            NumOfDataField = NumOfDataField + 1
                         Else
                             Console.WriteLine("Argument#1 is missing")
                             Return Process_T_Message
@@ -258,7 +258,7 @@ Partial Public Class ComPorts
 
             Case "r"
                 If (myCommandInfo.NumOfArg = 1) Then             'we expect one argument only
-                    AllArgReadCondition = 1
+                    NumOfMyDataField = 1
                     If (Len(Reply) > 0) Then
                         ' The reading is stored as the raw reply text, with no number conversion.
                         allPiDevices(MainForm.CurDevInd).Total1Reading = Reply         'Saving Total1 reading into main memory
@@ -330,7 +330,7 @@ Partial Public Class ComPorts
                                 MainForm.tmrAllPIRead.Start()                                               'Restart timer for next round of reading
                             End If
                         End If
-                        i = i + 1
+                        NumOfDataField = NumOfDataField + 1
                     Else
                         Console.WriteLine("T,R reply is empty")
                         Return Process_T_Message
@@ -342,7 +342,7 @@ Partial Public Class ComPorts
 
             Case "l"
                 If (myCommandInfo.NumOfArg = 2) Then             'we expect two arguments
-                    AllArgReadCondition = 1
+                    NumOfMyDataField = 1
                     ' Example: "TL500" has 'L' at 2. Left keeps the 'L', giving "TL", and Mid from
                     ' 3 gives "500". A reply with no 'L' at position 2 fails the "TL" test.
                     ReplyTruePosition = InStr(Reply, "L")       'the delimiter symbol is "L"
@@ -351,7 +351,7 @@ Partial Public Class ComPorts
                         If ReplyDataString = "TL" Then
                             RawTotalLimit = Mid(Reply, ReplyTruePosition + 1)
                             If Len(RawTotalLimit) > 0 Then    'Get total limit 
-                                i = i + 1
+                                NumOfDataField = NumOfDataField + 1
                                 allGiDevices(MainForm.CurDevInd).Total1VolLimit = Val(RawTotalLimit)  'save it into main memory                                
                                 If Not IsPanelNull Then
                                     Total1Panel.GetInstance.txtAlarmLFL.Text = allGiDevices(MainForm.CurDevInd).Total1VolLimit
@@ -373,7 +373,7 @@ Partial Public Class ComPorts
 
             Case "f"
                 If (myCommandInfo.NumOfArg = 2) Then             'we expect two arguments
-                    AllArgReadCondition = 1
+                    NumOfMyDataField = 1
                     ' Same layout as T,L: "TF10" gives "TF" and "10".
                     ReplyTruePosition = InStr(Reply, "F")
                     If (ReplyTruePosition > 0) Then
@@ -381,7 +381,7 @@ Partial Public Class ComPorts
                         If ReplyDataString = "TF" Then
                             RawStartTotal = Mid(Reply, ReplyTruePosition + 1)
                             If Len(RawStartTotal) > 0 Then    'Get start total at flow
-                                i = i + 1
+                                NumOfDataField = NumOfDataField + 1
                                 allGiDevices(MainForm.CurDevInd).StartTotal1atFlow = Val(RawStartTotal)  'save it into main memory
                                 MainForm.ToolStripStatusLabel15.Text = "T:" + allGiDevices(MainForm.CurDevInd).Total1Mode + "," & allGiDevices(MainForm.CurDevInd).StartTotal1atFlow & "%FS"
                                 If Not IsPanelNull Then
@@ -403,9 +403,9 @@ Partial Public Class ComPorts
 
             Case "z"
                 If (myCommandInfo.NumOfArg = 1) Then             'we expect one arguments
-                    AllArgReadCondition = 1
+                    NumOfMyDataField = 1
                     If Reply = "TZ" Then
-                        i = i + 1
+                        NumOfDataField = NumOfDataField + 1
                         ' The reading is set to "0.0" on the TZ reply itself, without reading the
                         ' meter back.
                         allPiDevices(MainForm.CurDevInd).Total1Reading = "0.0"
@@ -425,19 +425,19 @@ Partial Public Class ComPorts
                 ' Totalizer #2: "t,2,r" gives the bare total, "t,2,z" gives "TZ", and "t,2,s" and
                 ' every t,2 set give "TS:<E|D>,<start %FS>,<limit>,<direction 0|1>,<PO delay>,
                 ' <AR delay>,<auto reset 0|1>,<locked Y|N>".
-                AllArgReadCondition = 1
+                NumOfMyDataField = 1
                 Select Case myCommandInfo.Arguments(1)
                     Case "r"
                         If (Len(Reply) > 0) Then
                             If Not IsTotal2PanelNull Then Total2Panel.GetInstance.lblToalReading.Text = Reply
-                            i = i + 1
+                            NumOfDataField = NumOfDataField + 1
                         Else
                             Console.WriteLine("T,2,R reply is empty")
                         End If
                     Case "z"
                         If Reply = "TZ" Then
                             If Not IsTotal2PanelNull Then Total2Panel.GetInstance.lblToalReading.Text = "0.0"
-                            i = i + 1
+                            NumOfDataField = NumOfDataField + 1
                         Else
                             Console.WriteLine("Reply is not TZ")
                         End If
@@ -462,7 +462,7 @@ Partial Public Class ComPorts
                                 Total2Panel.GetInstance.txtARDelay.Text = Fields(5)
                                 Total2Panel.GetInstance.chbARMode.Checked = (Fields(6) = "1")
                             End If
-                            i = i + 1
+                            NumOfDataField = NumOfDataField + 1
                         Else
                             Console.WriteLine("T,2 reply is not TS:<mode>,...,<locked>: " & Reply)
                         End If
@@ -472,7 +472,7 @@ Partial Public Class ComPorts
 
         ' Both counts start at zero, so a path that sets neither, such as an unmatched subcommand
         ' or a wrong argument count, returns False.
-        If (AllArgReadCondition > 0 And i = AllArgReadCondition) Then
+        If (NumOfMyDataField > 0 And NumOfDataField = NumOfMyDataField) Then
             Process_T_Message = True
         End If
 
