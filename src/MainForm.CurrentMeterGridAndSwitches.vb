@@ -40,9 +40,9 @@ Partial Public Class MainForm
     ''' filled.
     ''' </summary>
     Friend Sub InitializeTableLayoutCurrent()
-        Dim i As Integer
+        Dim intSpacePos As Integer
         Dim m As Integer
-        Dim myBorderSize As Padding
+        Dim myMargin As Padding
         Dim strTot1Units As String = ""
         GroupBox1.Text = "Meter PI Data"
         GroupBox1.Visible = True
@@ -87,64 +87,63 @@ Partial Public Class MainForm
 
         TableLayoutPanel1.ColumnStyles.Clear()
 
-        ' Columns are numbered by the order they are added, not by the variable names: Column5 is
-        ' column 1 (tag) and Column4 is column 2 (flow rate). The seven base widths total 610 px.
+        ' The seven base widths total 610 px.
         Dim Column1 As ColumnStyle = New ColumnStyle()
         Column1.SizeType = SizeType.Absolute
         Column1.Width = 40
         TableLayoutPanel1.ColumnStyles.Add(Column1)
 
-        Dim Column5 As ColumnStyle = New ColumnStyle()
-        Column5.SizeType = SizeType.Absolute
-        Column5.Width = 140
-        TableLayoutPanel1.ColumnStyles.Add(Column5)
-
-        Dim Column4 As ColumnStyle = New ColumnStyle()
-        Column4.SizeType = SizeType.Absolute
-        Column4.Width = 120
-        TableLayoutPanel1.ColumnStyles.Add(Column4)
+        Dim Column2 As ColumnStyle = New ColumnStyle()
+        Column2.SizeType = SizeType.Absolute
+        Column2.Width = 140
+        TableLayoutPanel1.ColumnStyles.Add(Column2)
 
         Dim Column3 As ColumnStyle = New ColumnStyle()
         Column3.SizeType = SizeType.Absolute
-        Column3.Width = 30
+        Column3.Width = 120
         TableLayoutPanel1.ColumnStyles.Add(Column3)
+
+        Dim Column4 As ColumnStyle = New ColumnStyle()
+        Column4.SizeType = SizeType.Absolute
+        Column4.Width = 30
+        TableLayoutPanel1.ColumnStyles.Add(Column4)
+
+        Dim Column5 As ColumnStyle = New ColumnStyle()
+        Column5.SizeType = SizeType.Absolute
+        Column5.Width = 160
+        TableLayoutPanel1.ColumnStyles.Add(Column5)
+
+        Dim Column6 As ColumnStyle = New ColumnStyle()
+        Column6.SizeType = SizeType.Absolute
+        Column6.Width = 50
+        TableLayoutPanel1.ColumnStyles.Add(Column6)
 
         Dim Column7 As ColumnStyle = New ColumnStyle()
         Column7.SizeType = SizeType.Absolute
-        Column7.Width = 160
+        Column7.Width = 70
         TableLayoutPanel1.ColumnStyles.Add(Column7)
-
-        Dim Column8 As ColumnStyle = New ColumnStyle()
-        Column8.SizeType = SizeType.Absolute
-        Column8.Width = 50
-        TableLayoutPanel1.ColumnStyles.Add(Column8)
-
-        Dim Column9 As ColumnStyle = New ColumnStyle()
-        Column9.SizeType = SizeType.Absolute
-        Column9.Width = 70
-        TableLayoutPanel1.ColumnStyles.Add(Column9)
 
         ' The four TP columns add 210 px, 820 px in all.
         If ComPorts.allGiDevices(CurDevInd).TPoption = "Y" Then
+            Dim Column8 As ColumnStyle = New ColumnStyle()
+            Column8.SizeType = SizeType.Absolute
+            Column8.Width = 50
+            TableLayoutPanel1.ColumnStyles.Add(Column8)
+
+            Dim Column9 As ColumnStyle = New ColumnStyle()
+            Column9.SizeType = SizeType.Absolute
+            Column9.Width = 50
+            TableLayoutPanel1.ColumnStyles.Add(Column9)
+
             Dim Column10 As ColumnStyle = New ColumnStyle()
             Column10.SizeType = SizeType.Absolute
-            Column10.Width = 50
+            Column10.Width = 60
             TableLayoutPanel1.ColumnStyles.Add(Column10)
 
             Dim Column11 As ColumnStyle = New ColumnStyle()
             Column11.SizeType = SizeType.Absolute
             Column11.Width = 50
             TableLayoutPanel1.ColumnStyles.Add(Column11)
-
-            Dim Column12 As ColumnStyle = New ColumnStyle()
-            Column12.SizeType = SizeType.Absolute
-            Column12.Width = 60
-            TableLayoutPanel1.ColumnStyles.Add(Column12)
-
-            Dim Column6 As ColumnStyle = New ColumnStyle()
-            Column6.SizeType = SizeType.Absolute
-            Column6.Width = 50
-            TableLayoutPanel1.ColumnStyles.Add(Column6)
         End If
 
         TableLayoutPanel1.RowStyles.Clear()
@@ -159,8 +158,8 @@ Partial Public Class MainForm
         DeviceNum(0) = New Label
         DeviceNum(0).Size = New Size(34, 14)
         DeviceNum(0).TextAlign = ContentAlignment.BottomLeft
-        myBorderSize = DeviceNum(0).Margin
-        DeviceNum(0).Margin = New Padding(myBorderSize.Left, 4, myBorderSize.Right, myBorderSize.Bottom)
+        myMargin = DeviceNum(0).Margin
+        DeviceNum(0).Margin = New Padding(myMargin.Left, 4, myMargin.Right, myMargin.Bottom)
         If CurDevInd >= 0 Then DeviceNum(0).Text = CStr(CurDevInd + 1)
         TableLayoutPanel1.Controls.Add(DeviceNum(0), 0, 0)
 
@@ -278,9 +277,9 @@ Partial Public Class MainForm
                 ' Removes every space so the stored unit can match a list entry, e.g. "mL / min"
                 ' becomes "mL/min".
                 Do
-                    i = InStr(strUnit, " ")
-                    If (i <> 0) Then strUnit = Strings.Left(strUnit, i - 1) & Mid(strUnit, i + 1)
-                Loop While (i <> 0)
+                    intSpacePos = InStr(strUnit, " ")
+                    If (intSpacePos <> 0) Then strUnit = Strings.Left(strUnit, intSpacePos - 1) & Mid(strUnit, intSpacePos + 1)
+                Loop While (intSpacePos <> 0)
                 ' A unit that is not in the list leaves SelectedIndex at -1, which the handler
                 ' skips.
                 cboEngUnit(0).SelectedItem = strUnit

@@ -46,7 +46,7 @@ Partial Public Class MainForm
         Dim intPos As Integer
         Dim intSpacePos As Integer
         Dim strTotalUnits As String = ""
-        Dim strSubstring As String
+        Dim strUnit As String
         Dim myColumnStyle As ColumnStyle
 
         GroupBox1.Visible = True
@@ -285,16 +285,16 @@ Partial Public Class MainForm
                     ' Add the items to the ComboBox.
                     cboEngUnit(intPos).Items.AddRange(New Object() {"%", "L/min", "L/h", "mL/min", "mL/h", "CFH", "CFM", "LBPH", "LBPM", "UD"})
                     If Len(allGiDevices(intAllPIGIIndex).VolFlowUnits) > 0 Then
-                        strSubstring = allGiDevices(intAllPIGIIndex).VolFlowUnits
+                        strUnit = allGiDevices(intAllPIGIIndex).VolFlowUnits
                         Do
                             ' All spaces are stripped so the device's unit text matches the list
                             ' entries, e.g. "mL / min" becomes "mL/min".
-                            intSpacePos = InStr(strSubstring, " ")
+                            intSpacePos = InStr(strUnit, " ")
                             If intSpacePos Then
-                                strSubstring = Microsoft.VisualBasic.Left(strSubstring, intSpacePos - 1) & Mid(strSubstring, intSpacePos + 1)
+                                strUnit = Microsoft.VisualBasic.Left(strUnit, intSpacePos - 1) & Mid(strUnit, intSpacePos + 1)
                             End If
                         Loop Until intSpacePos = 0
-                        cboEngUnit(intPos).SelectedItem = strSubstring
+                        cboEngUnit(intPos).SelectedItem = strUnit
                     Else
                         ' A device with no unit text defaults to "%".
                         cboEngUnit(intPos).SelectedItem = "%"
@@ -331,7 +331,7 @@ Partial Public Class MainForm
         Dim lastControl As Control
         ' Was the key press a number, ., or delete ?
         Dim KeyAscii = Asc(e.KeyChar)
-        Dim book As Integer
+        Dim intRow As Integer
         Dim intAllPIGIIndex As Integer
 
         ' 8 is backspace and 46 is the period. Digits, backspace and period pass straight through;
@@ -343,16 +343,16 @@ Partial Public Class MainForm
                     ' The row comes from the sender's TabIndex, taking each row's
                     ' controls to start at 50 + 4 * row. For example, 58 gives (58 - 50) / 4 = 2.
                     ' "/" yields a Double that is rounded when stored in the Integer.
-                    book = (lastControl.TabIndex - 50) / 4
-                    intAllPIGIIndex = AllPIDevIndexes(book)
+                    intRow = (lastControl.TabIndex - 50) / 4
+                    intAllPIGIIndex = AllPIDevIndexes(intRow)
                     ' An empty box lets Enter through unhandled and records nothing.
-                    If Len(SetPoint(book).Text.ToString) > 0 Then
+                    If Len(SetPoint(intRow).Text) > 0 Then
                         AllPI_SP_Index = intAllPIGIIndex
                         strAllPI_SP_Address = allGiDevices(intAllPIGIIndex).RS845Address
                         ' Val reads up to the first character it cannot parse, so "12.5.3" gives
                         ' 12.5. Its Double result is stored as text, with a point whatever the
                         ' regional settings.
-                        AllPI_SP_Value = Val(SetPoint(book).Text).ToString(Globalization.CultureInfo.InvariantCulture)
+                        AllPI_SP_Value = Val(SetPoint(intRow).Text).ToString(Globalization.CultureInfo.InvariantCulture)
                         ' This only records the request and raises AllPISPRequest. No command is
                         ' queued here, unlike the single-device handler below.
                         AllPISPRequest = True
@@ -375,7 +375,7 @@ Partial Public Class MainForm
         Dim KeyAscii = Asc(e.KeyChar)
         If Not IsNumeric(Chr(KeyAscii)) And KeyAscii <> 8 And KeyAscii <> 46 Then
             If KeyAscii = 13 Then
-                If Len(SetPoint(0).Text.ToString) > 0 Then
+                If Len(SetPoint(0).Text) > 0 Then
                     allPiDevices(CurDevInd).SetPoint = Val(SetPoint(0).Text).ToString(Globalization.CultureInfo.InvariantCulture)
                     ' The address is updated before the command goes on the queue, so it already
                     ' matches when the command is queued.
