@@ -281,7 +281,7 @@ Public Class BusSettingsDialog
                 NumberActiveGiDevices = NumberActiveGiDevices + 1
                 'ACTIVE GI DEVICE
                 ComPorts.allGiDevices(Rows).PresentOnBus = True
-                ComPorts.allGiDevices(Rows).RS845Address = DataGridView1.Rows.Item(Rows).Cells("Address").Value.ToString
+                ComPorts.allGiDevices(Rows).RS485Address = DataGridView1.Rows.Item(Rows).Cells("Address").Value.ToString
 
 
             Else

@@ -27,7 +27,7 @@ Partial Public Class ComPorts
         Public LowFlowAlarmLimit As Double
         Public FlowAlarmDelay As String
         Public FlowAlarmLatch As Boolean
-        Public RS845Address As String
+        Public RS485Address As String
         Public HighTempAlarmLimit As String '4095 is max Value
         Public LowTempAlarmLimit As String
         Public TempAlarmDelay As String

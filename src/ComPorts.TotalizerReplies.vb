@@ -326,7 +326,7 @@ Partial Public Class ComPorts
                                 ' AllDev is a table row, and AllPIDevIndexes maps it to the device
                                 ' index used by allGiDevices and allPiDevices.
                                 MainForm.CurDevInd = MainForm.AllPIDevIndexes(MainForm.AllDev)
-                                MainForm.strCurrentAddress = allGiDevices(MainForm.CurDevInd).RS845Address  'Figure out what is the RS485 address of the curent device
+                                MainForm.strCurrentAddress = allGiDevices(MainForm.CurDevInd).RS485Address  'Figure out what is the RS485 address of the curent device
                                 MainForm.tmrAllPIRead.Start()                                               'Restart timer for next round of reading
                             End If
                         End If

@@ -155,8 +155,8 @@ Partial Public Class MainForm
         If response = MsgBoxResult.Ok Then    ' User chose Yes.
             ' The current device's address is copied both here and into the find dialog before it
             ' opens. MeterSettingsDialog shows strCurrentAddress in its title.
-            strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS845Address
-            HW_RS485Find.AddressHold = ComPorts.allGiDevices(CurDevInd).RS845Address
+            strCurrentAddress = ComPorts.allGiDevices(CurDevInd).RS485Address
+            HW_RS485Find.AddressHold = ComPorts.allGiDevices(CurDevInd).RS485Address
             HW_RS485Find.ShowDialog()
         End If
     End Sub

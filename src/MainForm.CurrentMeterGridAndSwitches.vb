@@ -418,7 +418,7 @@ Partial Public Class MainForm
             i = AllPIDevIndexes(RawIndex)
             AllPI_TM2_Index = i
             AllPI_TM2_RawIndex = RawIndex
-            strAllPI_TM2_Address = ComPorts.allGiDevices(i).RS845Address
+            strAllPI_TM2_Address = ComPorts.allGiDevices(i).RS485Address
             If cboEngUnit(RawIndex).SelectedIndex < 9 Then
                 If cboEngUnit(RawIndex).SelectedItem.ToString <> Replace(ComPorts.allGiDevices(i).VolFlowUnits, " ", "") Then
                     AllPI_TM2_Value = cboEngUnit(RawIndex).SelectedItem.ToString
@@ -469,7 +469,7 @@ Partial Public Class MainForm
             i = AllPIDevIndexes(RawIndex)
             AllPI_TM1_Index = i
             AllPI_TM1_RawIndex = RawIndex
-            strAllPI_TM1_Address = ComPorts.allGiDevices(i).RS845Address
+            strAllPI_TM1_Address = ComPorts.allGiDevices(i).RS485Address
             If Tot1OnOff(RawIndex).Text = "D" Then
                 AllPI_TM1_Value = "E"
             Else
@@ -494,7 +494,7 @@ Partial Public Class MainForm
             i = AllPIDevIndexes(RawIndex)
             AllPI_Alm_Index = i
             AllPI_Alm_RawIndex = RawIndex
-            strAllPI_Alm_Address = ComPorts.allGiDevices(i).RS845Address
+            strAllPI_Alm_Address = ComPorts.allGiDevices(i).RS485Address
             If AlmOnOff(RawIndex).Text = "D" Then
                 AllPI_Alm_Value = "E"
             Else

@@ -348,7 +348,7 @@ Partial Public Class MainForm
                     ' An empty box lets Enter through unhandled and records nothing.
                     If Len(SetPoint(intRow).Text) > 0 Then
                         AllPI_SP_Index = intAllPIGIIndex
-                        strAllPI_SP_Address = allGiDevices(intAllPIGIIndex).RS845Address
+                        strAllPI_SP_Address = allGiDevices(intAllPIGIIndex).RS485Address
                         ' Val reads up to the first character it cannot parse, so "12.5.3" gives
                         ' 12.5. Its Double result is stored as text, with a point whatever the
                         ' regional settings.
@@ -379,7 +379,7 @@ Partial Public Class MainForm
                     allPiDevices(CurDevInd).SetPoint = Val(SetPoint(0).Text).ToString(Globalization.CultureInfo.InvariantCulture)
                     ' The address is updated before the command goes on the queue, so it already
                     ' matches when the command is queued.
-                    strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+                    strCurrentAddress = allGiDevices(CurDevInd).RS485Address
                     ' The command is the letter s, a comma and the value, e.g. "s,25". It always
                     ' goes to SetPoint(0) and CurDevInd, whatever row has focus.
                     ComPorts.SendComandToTxQueue("s," & allPiDevices(CurDevInd).SetPoint)
@@ -469,7 +469,7 @@ Partial Public Class MainForm
         If TableExsist Then
             For intPos = 0 To RS485BusTable.Rows.Count - 1
                 row = RS485BusTable.Rows(intPos)
-                allGiDevices(intPos).RS845Address = row("Address").ToString
+                allGiDevices(intPos).RS485Address = row("Address").ToString
                 allGiDevices(intPos).PresentOnBus = (row("Active").ToString = "1")
                 If allGiDevices(intPos).PresentOnBus Then intActive = intActive + 1
             Next
@@ -524,14 +524,14 @@ Partial Public Class MainForm
         ElseIf ToolStripComboBox1.SelectedIndex >= 0 Then
             CurDevInd = ToolStripComboBox1.SelectedIndex
         End If
-        strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+        strCurrentAddress = allGiDevices(CurDevInd).RS485Address
         If UserPort1 IsNot Nothing Then AccessForm("DisplayCurrentSettings", "", Color.Black)
     End Sub
 
     Private Sub ToolStripComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripComboBox1.SelectedIndexChanged
         If ToolStripComboBox1.SelectedIndex >= 0 Then
             CurDevInd = ToolStripComboBox1.SelectedIndex
-            strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+            strCurrentAddress = allGiDevices(CurDevInd).RS485Address
         End If
     End Sub
 
@@ -650,7 +650,7 @@ Partial Public Class MainForm
                 AllPIallRead = True
             End If
             CurDevInd = AllPIDevIndexes(AllDev)
-            strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+            strCurrentAddress = allGiDevices(CurDevInd).RS485Address
             tmrAllPIRead.Start()
         ElseIf RunPIupdateActive And ComPorts.TxQueueTailIndex = 0 Then
             PI_Current_TimerTimeOut = PI_Current_TimerTimeOut + 1
@@ -685,7 +685,7 @@ Partial Public Class MainForm
         tmrAllPIRead.Stop()
         If RunAllPIupdateActive Then
             CurDevInd = CurDevIndexTmp
-            strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+            strCurrentAddress = allGiDevices(CurDevInd).RS485Address
         End If
         RunPIupdateActive = False
         RunAllPIupdateActive = False
@@ -699,7 +699,7 @@ Partial Public Class MainForm
     Private Sub SyncCurrent(ByVal live As Boolean)
         StopRuns()
         OpenPort()
-        strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+        strCurrentAddress = allGiDevices(CurDevInd).RS485Address
         RunPIupdateActive = live
         SyncCurrentActive = True
         If live Then
@@ -754,7 +754,7 @@ Partial Public Class MainForm
             PressAlarm(0).Text = allPiDevices(CurDevInd).PressAlarmReading
         End If
 
-        strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+        strCurrentAddress = allGiDevices(CurDevInd).RS485Address
         ComPorts.SendComandToTxQueue("f")
         ComPorts.SendComandToTxQueue("e")
         ComPorts.SendComandToTxQueue("a,r")
@@ -830,7 +830,7 @@ Partial Public Class MainForm
         SyncAllPos = SyncAllPos + 1
         If SyncAllPos < TotalPIDev Then
             CurDevInd = AllPIDevIndexes(SyncAllPos)
-            strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+            strCurrentAddress = allGiDevices(CurDevInd).RS485Address
             For Each query As String In SyncQueries
                 ComPorts.SendComandToTxQueue(query)
             Next
@@ -839,7 +839,7 @@ Partial Public Class MainForm
         SyncAllActive = False
         AllDevSynchronized = True
         CurDevInd = CurDevIndexTmp
-        strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+        strCurrentAddress = allGiDevices(CurDevInd).RS485Address
         NumOfControllers = 0
         For i = 0 To TotalPIDev - 1
             If allGiDevices(AllPIDevIndexes(i)).TPoption = "Y" Then NumOfControllers = NumOfControllers + 1
@@ -859,7 +859,7 @@ Partial Public Class MainForm
             AllPIallRead = False
             AllPIRequestSent = 0
             CurDevInd = AllPIDevIndexes(0)
-            strCurrentAddress = allGiDevices(CurDevInd).RS845Address
+            strCurrentAddress = allGiDevices(CurDevInd).RS485Address
             tmrAllPIRead.Start()
         End If
         If MixtureActive Then

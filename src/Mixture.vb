@@ -70,13 +70,13 @@ Public Class Mixture
         Loop While MixDevInd < 4 AndAlso numDevNum(MixDevInd).Value = 0
         If MixDevInd < 4 Then
             meter = CInt(numDevNum(MixDevInd).Value) - 1
-            MainForm.strCurrentAddress = allGiDevices(meter).RS845Address
+            MainForm.strCurrentAddress = allGiDevices(meter).RS485Address
             MixtureConfLoaded = True
             ComPorts.SendComandToTxQueue("s," & lblSetPoint(MixDevInd).Text)
             Timer1.Start()
         Else
             ' Back to the meter the main window works with.
-            MainForm.strCurrentAddress = allGiDevices(MainForm.CurDevInd).RS845Address
+            MainForm.strCurrentAddress = allGiDevices(MainForm.CurDevInd).RS485Address
             MixtureConfLoaded = False
             Button1.Enabled = True
             lblNotify.Text = "The Mixture has been set."
@@ -85,7 +85,7 @@ Public Class Mixture
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Timer1.Stop()
-        MainForm.strCurrentAddress = allGiDevices(MainForm.CurDevInd).RS845Address
+        MainForm.strCurrentAddress = allGiDevices(MainForm.CurDevInd).RS485Address
         MixtureConfLoaded = False
         MainForm.MixtureActive = False
         Me.Hide()

@@ -216,7 +216,7 @@ Public Class DialogTests
     <Fact>
     Public Sub GasMixture_SetsEachMeterInTurn()
         Line.Reset()
-        ComPorts.allGiDevices(1).RS845Address = "02"
+        ComPorts.allGiDevices(1).RS485Address = "02"
         Line.MainForm().MixtureActive = True
         Dim m As Mixture = Forms().Mixture
         WhileModal(m, Sub() m.ShowDialog(),
@@ -540,7 +540,7 @@ Public Class DialogTests
         Line.MainForm().LoadBusTable()
         Assert.Contains("2: 1C Meter C, north", Line.MainForm().ToolStripComboBox1.Items.Cast(Of String)())
         Assert.True(ComPorts.allGiDevices(1).PresentOnBus)
-        Assert.Equal("1C", ComPorts.allGiDevices(1).RS845Address)
+        Assert.Equal("1C", ComPorts.allGiDevices(1).RS485Address)
         Assert.Equal("Total Devices: 2/2", Line.MainForm().ToolStripStatusLabel8.Text)
         d.Dispose()
         bus.Clear()

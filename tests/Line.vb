@@ -26,7 +26,7 @@ Friend Module Line
         MainForm().RS232 = rs232
         MainForm().CurDevInd = 0
         MainForm().strCurrentAddress = Address
-        ComPorts.allGiDevices(0).RS845Address = Address
+        ComPorts.allGiDevices(0).RS485Address = Address
         Port().ReadyToTransmit = True
     End Sub
 

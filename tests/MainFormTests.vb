@@ -51,7 +51,7 @@ Public Class MainFormTests
         Dim f As MainForm = Fresh()
         ComPorts.allGiDevices(0).PresentOnBus = True
         ComPorts.allGiDevices(1).PresentOnBus = True
-        ComPorts.allGiDevices(1).RS845Address = "02"
+        ComPorts.allGiDevices(1).RS485Address = "02"
         If live Then f.ReadAllToolStripMenuItem.PerformClick() Else f.SynchronizeAllToolStripMenuItem.PerformClick()
         f.tmrSincAll_Tick(Nothing, Nothing)
         AnswerSync("SN0000001")
@@ -431,7 +431,7 @@ Public Class MainFormTests
         Dim f As MainForm = Fresh()
         ComPorts.allGiDevices(0).PresentOnBus = True
         ComPorts.allGiDevices(1).PresentOnBus = True
-        ComPorts.allGiDevices(1).RS845Address = "02"
+        ComPorts.allGiDevices(1).RS485Address = "02"
         ComPorts.allGiDevices(1).VolFlowUnits = "L/min"
         f.ReadAllToolStripMenuItem.PerformClick()
         f.tmrSincAll_Tick(Nothing, Nothing)
