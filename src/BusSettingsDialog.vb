@@ -94,7 +94,7 @@ Public Class BusSettingsDialog
         Dim BusTable As DataTable = New DataTable()
 
         'Create a new DataArray primary key
-        Dim PrimaryKeys(1, 1) As String
+        Dim BusFields(1, 1) As String
         Dim RS485BusSettingsPK(1) As DataColumn
 
         ' Add columns.
@@ -115,7 +115,7 @@ Public Class BusSettingsDialog
             ' Each entry holds Number, Address, Description and Active. An entry with fewer fields
             ' throws, and the Catch shows the message.
             Dim Rowlength As Integer = 3
-            ReDim PrimaryKeys(RowSize, Rowlength)
+            ReDim BusFields(RowSize, Rowlength)
             For NumberLoc = 0 To RowSize - 1
 
                 ' A description may hold commas: everything between the address and the last
@@ -124,13 +124,13 @@ Public Class BusSettingsDialog
                 StringBreakOut = {StringBreakOut(0), StringBreakOut(1), String.Join(",", StringBreakOut, 2, StringBreakOut.Length - 3), StringBreakOut(StringBreakOut.Length - 1)}
 
                 For i = 0 To Rowlength
-                    PrimaryKeys(NumberLoc, i) = StringBreakOut(i)
+                    BusFields(NumberLoc, i) = StringBreakOut(i)
                     Dim iLeft As Integer
                     Do
                         ' Removes every line feed inside the field, so "1A" followed by a line
                         ' feed becomes "1A".
-                        iLeft = InStr(PrimaryKeys(NumberLoc, i), vbLf)
-                        If iLeft Then PrimaryKeys(NumberLoc, i) = Microsoft.VisualBasic.Left(PrimaryKeys(NumberLoc, i), iLeft - 1) & Mid(PrimaryKeys(NumberLoc, i), iLeft + 1)
+                        iLeft = InStr(BusFields(NumberLoc, i), vbLf)
+                        If iLeft Then BusFields(NumberLoc, i) = Microsoft.VisualBasic.Left(BusFields(NumberLoc, i), iLeft - 1) & Mid(BusFields(NumberLoc, i), iLeft + 1)
                     Loop While iLeft
 
                 Next i
@@ -141,10 +141,10 @@ Public Class BusSettingsDialog
             MainForm.TableExsist = True
             For NumberLoc = 0 To RowSize - 1
                 RowInfo = BusTable.NewRow()
-                RowInfo("Number") = PrimaryKeys(NumberLoc, 0)
-                RowInfo("Address") = PrimaryKeys(NumberLoc, 1)
-                RowInfo("Description") = PrimaryKeys(NumberLoc, 2)
-                RowInfo("Active") = PrimaryKeys(NumberLoc, 3)
+                RowInfo("Number") = BusFields(NumberLoc, 0)
+                RowInfo("Address") = BusFields(NumberLoc, 1)
+                RowInfo("Description") = BusFields(NumberLoc, 2)
+                RowInfo("Active") = BusFields(NumberLoc, 3)
 
                 BusTable.Rows.Add(RowInfo)
 
@@ -208,7 +208,7 @@ Public Class BusSettingsDialog
         Dim Datarow As DataRow
         Dim CurrentRow As DataGridViewRow
         Dim count As Integer
-        Dim Rows As Integer
+        Dim rowIndex As Integer
         Dim RowSize As Integer
         Dim PresentOnBus As Boolean
         Dim t As DataTable = New DataTable()
@@ -218,7 +218,7 @@ Public Class BusSettingsDialog
 
         ' PrintColumns appends to these strings, so each slot must start empty or a second save
         ' would add onto the previous text.
-        For i = 0 To 64
+        For i = 0 To UBound(CSFStringArray)
             CSFStringArray(i) = ""
         Next
 
@@ -275,20 +275,20 @@ Public Class BusSettingsDialog
         NumberActiveGiDevices = 0
         ' allGiDevices is indexed by row position, so it must have at least as many entries as the
         ' table. Grid row n and table row n are the same device because t was built in grid order.
-        For Rows = 0 To CurrentRowSize - 1
-            row = MainForm.RS485BusTable.Rows(Rows)
+        For rowIndex = 0 To CurrentRowSize - 1
+            row = MainForm.RS485BusTable.Rows(rowIndex)
             If row("Active").ToString = "1" Then
                 NumberActiveGiDevices = NumberActiveGiDevices + 1
                 'ACTIVE GI DEVICE
-                ComPorts.allGiDevices(Rows).PresentOnBus = True
-                ComPorts.allGiDevices(Rows).RS485Address = DataGridView1.Rows.Item(Rows).Cells("Address").Value.ToString
+                ComPorts.allGiDevices(rowIndex).PresentOnBus = True
+                ComPorts.allGiDevices(rowIndex).RS485Address = DataGridView1.Rows.Item(rowIndex).Cells("Address").Value.ToString
 
 
             Else
                 'Not an active GI DEVICE
-                ComPorts.allGiDevices(Rows).PresentOnBus = False
+                ComPorts.allGiDevices(rowIndex).PresentOnBus = False
             End If
-        Next Rows
+        Next rowIndex
 
         i = 0
         foundRows = MainForm.RS485BusTable.Select(filter, sort)

@@ -83,26 +83,26 @@ Partial Public Class CF_Export
         End If
     End Sub
     Private Sub Timer2_Tick(sender As System.Object, e As System.EventArgs) Handles Timer2.Tick
-        Dim innX As Integer = 0
+        Dim depInd As Integer = 0
         ProgressBar1.Visible = False
         Label1.Visible = False
         Dim Ind As Integer
-        Dim Indx, strMyOutput As String
-        Indx = "[Gas Independent Variables]" & vbCrLf
-        TextBox1.AppendText(Indx)
+        Dim strHeader, strMyOutput As String
+        strHeader = "[Gas Independent Variables]" & vbCrLf
+        TextBox1.AppendText(strHeader)
         TextBox1.ScrollToCaret()
         For Ind = 0 To 72
             strMyOutput = myIndex(Ind) & vbTab & myValue(Ind) & vbCrLf   'Here's where to strip out zero or multiple values for Gas table Block entries
             TextBox1.AppendText(strMyOutput)
             TextBox1.ScrollToCaret()
         Next
-        Indx = "[Gas Dependent Variables]" & vbCrLf : Ind = 100
-        TextBox1.AppendText(Indx)
+        strHeader = "[Gas Dependent Variables]" & vbCrLf : Ind = 100
+        TextBox1.AppendText(strHeader)
         TextBox1.ScrollToCaret()
-        For innX = 0 To 34
+        For depInd = 0 To 34
             ' The 35 gas-dependent entries sit in slots 73 to 107, after the 73 gas-independent
             ' ones, not at their device addresses 100 to 134.
-            strMyOutput = myIndex(innX + 73) & vbTab & myValue(innX + 73) & vbCrLf
+            strMyOutput = myIndex(depInd + 73) & vbTab & myValue(depInd + 73) & vbCrLf
             TextBox1.AppendText(strMyOutput)
             TextBox1.ScrollToCaret()
         Next
@@ -125,15 +125,13 @@ Partial Public Class CF_Export
 
 
             Dim strFilename As String = myValue(1)
-            Dim filenm As String = strFilename
             Dim p As Integer
             ' Keeps only the text after the last colon, so "A:B:C" becomes "C". A value with no
             ' colon is used whole.
             Do
-                p = InStr(filenm, ":")
-                If p <> 0 Then filenm = Mid(filenm, p + 1)
+                p = InStr(strFilename, ":")
+                If p <> 0 Then strFilename = Mid(strFilename, p + 1)
             Loop While p <> 0
-            strFilename = filenm
             SaveFileDialog1.FileName = strFilename
 
             Try
@@ -194,13 +192,9 @@ Partial Public Class CF_Export
         e.MarginBounds.Width, _
         e.MarginBounds.Height - printFont.GetHeight(e.Graphics))
 
-        Dim lineHeight1 As Single = 100.0F
-        Dim lineHeights1 As Single = 100.0F
-        Dim lineHeights2 As Single = 100.0F
-        Dim defaultTab As Single = 100.0F
         ' These are four tab stops 100 page units apart, each offset measured from the previous
         ' stop.
-        Dim tabStops() As Single = New Single(3) {lineHeight1, lineHeights1, lineHeights2, defaultTab}
+        Dim tabStops() As Single = New Single(3) {100.0F, 100.0F, 100.0F, 100.0F}
 
         ' Set the tab stops.
         stringFormat.SetTabStops(0.0F, tabStops)

@@ -117,7 +117,7 @@ Public Class EL_FromEE
             Case 0
                 If Len(ComPorts.allGiDevices(MainForm.CurDevInd).SEL_CI) > 0 Then
                     If Val(ComPorts.allGiDevices(MainForm.CurDevInd).SEL_RC) > 0 Then
-                        ELCount = 512
+                        ELCount = allELRecords.Length
                     Else
                         ELCount = CInt(Val(ComPorts.allGiDevices(MainForm.CurDevInd).SEL_CI))
                     End If

@@ -3,7 +3,7 @@ Imports System.IO '.StreamReader
 Imports System.Drawing.Printing
 
 Public Class EL_FromFile
-    Public PI_Loaded As Boolean = False
+    Public EL_Loaded As Boolean = False
     Friend FileReadError As Integer = 0
     Friend RecInd As Integer = 0
 
@@ -53,7 +53,7 @@ Public Class EL_FromFile
                             RecInd += 1
                             Label3.Text = RecInd.ToString
                             ' The eleventh tab-less line stops the load. Exit Sub skips the RecInd
-                            ' check below, so PI_Loaded and Print are not enabled.
+                            ' check below, so EL_Loaded and Print are not enabled.
                             If FileReadError > 10 Then
                                 MessageBox.Show("Not Supported format of the Events Log File: Log Events Data are missing!" & vbNewLine & _
                                                 "Select only file with .DAL extension!Click [OK] to continue.", "System Monitor")
@@ -72,9 +72,9 @@ Public Class EL_FromFile
             End Try
 
             ' Print is enabled only after at least one line was read. An empty file leaves
-            ' PI_Loaded as it was, because nothing here sets it back to False.
+            ' EL_Loaded as it was, because nothing here sets it back to False.
             If RecInd > 0 Then
-                PI_Loaded = True
+                EL_Loaded = True
                 Button4.Enabled = True
             End If
         End If
@@ -85,7 +85,7 @@ Public Class EL_FromFile
         Label3.Text = ""
         Button4.Enabled = False
         Button3.Enabled = True
-        ' Hide keeps the form and PI_Loaded for reuse.
+        ' Hide keeps the form and EL_Loaded for reuse.
         Hide()
     End Sub
 
@@ -131,7 +131,7 @@ Public Class EL_FromFile
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        If PI_Loaded = True Then
+        If EL_Loaded = True Then
             ' The page handler consumes StringToPrint, so it is refilled from the text box on
             ' every print.
             StringToPrint = TextBox1.Text

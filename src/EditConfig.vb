@@ -161,28 +161,28 @@ Public Class EditConfig
             txtBoxes(1).Text = ""
             ' Rows 1 to 4 (range, temperature, pressure, density) accept only numeric keys. The
             ' name and date rows take free text.
-            AddHandler txtBoxes(1).KeyPress, AddressOf TextBox3_KeyPress
+            AddHandler txtBoxes(1).KeyPress, AddressOf DecimalTextBox_KeyPress
             TableLayoutPanel1.Controls.Add(txtBoxes(1), 2, 1)
 
             txtBoxes(2) = New System.Windows.Forms.TextBox
             txtBoxes(2).BackColor = System.Drawing.Color.White
             txtBoxes(2).Size = New System.Drawing.Size(75, 20)
             txtBoxes(2).Text = ""
-            AddHandler txtBoxes(2).KeyPress, AddressOf TextBox3_KeyPress
+            AddHandler txtBoxes(2).KeyPress, AddressOf DecimalTextBox_KeyPress
             TableLayoutPanel1.Controls.Add(txtBoxes(2), 2, 2)
 
             txtBoxes(3) = New System.Windows.Forms.TextBox
             txtBoxes(3).BackColor = System.Drawing.Color.White
             txtBoxes(3).Size = New System.Drawing.Size(75, 20)
             txtBoxes(3).Text = ""
-            AddHandler txtBoxes(3).KeyPress, AddressOf TextBox3_KeyPress
+            AddHandler txtBoxes(3).KeyPress, AddressOf DecimalTextBox_KeyPress
             TableLayoutPanel1.Controls.Add(txtBoxes(3), 2, 3)
 
             txtBoxes(4) = New System.Windows.Forms.TextBox
             txtBoxes(4).BackColor = System.Drawing.Color.White
             txtBoxes(4).Size = New System.Drawing.Size(75, 20)
             txtBoxes(4).Text = ""
-            AddHandler txtBoxes(4).KeyPress, AddressOf TextBox3_KeyPress
+            AddHandler txtBoxes(4).KeyPress, AddressOf DecimalTextBox_KeyPress
             TableLayoutPanel1.Controls.Add(txtBoxes(4), 2, 4)
 
             txtBoxes(5) = New System.Windows.Forms.TextBox
@@ -290,7 +290,7 @@ Public Class EditConfig
     ''' Lets through digits, backspace (8), '.' (46) and Enter (13). Any other key is swallowed by
     ''' setting Handled.
     ''' </summary>
-    Friend Sub TextBox3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Friend Sub DecimalTextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         'This event handler let allows only numbers and dot in the TextBox
         Dim KeyAscii As Integer = Asc(e.KeyChar)
 
@@ -311,7 +311,7 @@ Public Class EditConfig
     ''' <summary>
     ''' Same filter as above but without '.', for whole numbers only.
     ''' </summary>
-    Friend Sub TextBox5_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Friend Sub IntegerTextBox_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         'This event handler let allows only numbers in the TextBox
         Dim KeyAscii As Integer = Asc(e.KeyChar)
 

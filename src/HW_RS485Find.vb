@@ -9,7 +9,7 @@ Public Class HW_RS485Find
     Public NewAddressCheck_Request As Boolean = False
     Dim intStage As Integer = 0
     Public AddressChanged_Success As Boolean = False
-    Dim dblPFS As Double = 0
+    Dim dblProgress As Double = 0
 
     Private Sub HW_RS485Find_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         FindChangeAddress_Active = True
@@ -84,8 +84,8 @@ Public Class HW_RS485Find
 
             ComPorts.SendComandToTxQueue("u,s")
 
-            dblPFS = (CDbl(ProgressBar1.Value) / CDbl(ProgressBar1.Maximum)) * 100
-            lblProg.Text = Format(CDbl(dblPFS), "##0.#") & " %"
+            dblProgress = (ProgressBar1.Value / ProgressBar1.Maximum) * 100
+            lblProg.Text = Format(dblProgress, "##0.#") & " %"
             lblProg.Visible = True
             ProgressBar1.PerformStep()
 
@@ -136,8 +136,8 @@ Public Class HW_RS485Find
                 ComPorts.SendComandToTxQueue("u,s")
                 ' The percentage comes from the value before PerformStep, so the first probe shows
                 ' 0.0 %. At Value 128 it shows 128 / 255 * 100, about 50.2 %.
-                dblPFS = (CDbl(ProgressBar1.Value) / CDbl(ProgressBar1.Maximum)) * 100
-                lblProg.Text = Format(CDbl(dblPFS), "##0.0#") & " %"
+                dblProgress = (ProgressBar1.Value / ProgressBar1.Maximum) * 100
+                lblProg.Text = Format(dblProgress, "##0.0#") & " %"
                 ProgressBar1.PerformStep()
                 Timer1.Start()
             Else

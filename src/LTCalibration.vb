@@ -235,7 +235,7 @@ Public Class LTCalibration
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Dim i As Byte
         Dim addr As Integer
-        Dim senscounts, currFlowrate, diff As Double
+        Dim pointPFS, currFlowrate, diff As Double
 
         ' The first tick, 2000 ms after GetLinTable queued the PFS reads, queues the count reads;
         ' every later tick polls the flow rate.
@@ -267,11 +267,11 @@ Public Class LTCalibration
             ' Auto adjust compares the point's PFS with the measured flow, which only makes sense
             ' when the units are "%".
             If cmbVolUnits.SelectedIndex = 0 Then
-                senscounts = Val(txtPFS(ActiveTBIndex).Text)
+                pointPFS = Val(txtPFS(ActiveTBIndex).Text)
                 currFlowrate = Val(TextBox1.Text)
                 ' For example, PFS 50 and flow 48.7 give diff 1.3, which is within 2.5 and enables
                 ' Auto Adjust.
-                diff = Math.Abs(senscounts - currFlowrate)
+                diff = Math.Abs(pointPFS - currFlowrate)
 
                 ' The end points are never auto adjusted.
                 If ActiveTBIndex > 0 And ActiveTBIndex < 10 Then

@@ -81,7 +81,7 @@ Public Class SEL_Panel
 
         ' Read Next wraps from 511, the designer Maximum, back to 0. The new Value fires
         ' ValueChanged, which queues the read, so this handler sends nothing itself.
-        If Me.NumericUpDown1.Value < 511 Then Me.NumericUpDown1.Value += 1 Else Me.NumericUpDown1.Value = 0
+        If Me.NumericUpDown1.Value < Me.NumericUpDown1.Maximum Then Me.NumericUpDown1.Value += 1 Else Me.NumericUpDown1.Value = 0
 
     End Sub
 

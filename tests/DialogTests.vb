@@ -142,7 +142,7 @@ Public Class DialogTests
                  End Sub)
         Assert.Equal({first, "1" & vbTab & "01/02/25" & vbTab & "11:30:00" & vbTab & "7" & vbTab & ComPorts.EventCodeDesc(7)}, IO.File.ReadAllLines(path))
 
-        Array.Clear(f.allELRecords, 0, 512)
+        Array.Clear(f.allELRecords, 0, f.allELRecords.Length)
         FromMenu(Line.MainForm().EventsLogFromFileToolStripMenuItem, g,
                  Sub()
                      Using dialogs As New FileDialogs(path)
