@@ -32,7 +32,7 @@ Partial Public Class AER_Panel
 
     End Function
 
-    Private Sub FindDirectories_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub AER_Panel_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         ' Layout is suspended so the ten rows are placed in one pass. Update then paints the table
         ' before the status request is queued.

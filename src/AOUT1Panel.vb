@@ -55,7 +55,7 @@ Partial Public Class AOut1Panel
         Return panelInstance
     End Function
 
-    Private Sub FindDirectories_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub AOut1Panel_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Me.SuspendLayout()
         Me.GroupBox2.Text = "Analog 4-20 mA #1"
         ExececuteMethodButton.Visible = True

@@ -29,7 +29,7 @@ Public Class AOut2Panel
         Return panelInstance
     End Function
 
-    Private Sub FindDirectories_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub AOut2Panel_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.SuspendLayout()
         GroupBox2.Text = "Analog 4-20 mA #2"
         Me.ExececuteMethodButton.Visible = True

@@ -20,7 +20,7 @@ Partial Public Class CalibrationPanel
         Return panelInstance
     End Function
 
-    Private Sub FindDirectories_Load(sender As System.Object,
+    Private Sub CalibrationPanel_Load(sender As System.Object,
     e As System.EventArgs) Handles Me.Load
         Me.SuspendLayout()
 

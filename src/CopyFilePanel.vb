@@ -16,7 +16,7 @@ Public Class CopyFilePanel
         Return panelInstance
     End Function
 
-    Private Sub FindDirectories_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub CopyFilePanel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.SuspendLayout()
         Me.GroupBox2.Text = "General Info"
         ' The page only shows the meter's identity, so there is nothing to set.

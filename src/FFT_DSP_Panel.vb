@@ -28,7 +28,7 @@ Public Class FFT_DSP_Panel
     ''' Current values are queried only after the controls are filled, and SetUpCompleted is set
     ''' once those queries are queued.
     ''' </summary>
-    Private Sub FindDirectories_Load(ByVal sender As System.Object, _
+    Private Sub FFT_DSP_Panel_Load(ByVal sender As System.Object, _
     ByVal e As System.EventArgs) Handles Me.Load
         Me.SuspendLayout()
         GroupBox2.Text = "FFT DSP Parameters"
@@ -62,7 +62,7 @@ Public Class FFT_DSP_Panel
     Private Sub ExececuteMethodButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExececuteMethodButton.Click
         Dim cmndSubIndex As String
         Dim cmndAction As String
-        Dim SelInd As Integer = 0
+        Dim commandCount As Integer = 0
         ' Mode and target level go out together in one command, so a change to either one resends
         ' both.
         If (Attenuator_Values_Changed(CInt(numFFT_TL.Value))) Then
@@ -73,7 +73,7 @@ Public Class FFT_DSP_Panel
                     cmndSubIndex = "M"
                 End If
                 cmndAction = CStr(numFFT_TL.Value)
-                SelInd = SelInd + 1
+                commandCount = commandCount + 1
                 SendComandToTxQueue("ft,a," & cmndSubIndex & "," & cmndAction)
             End If
         End If
@@ -84,21 +84,21 @@ Public Class FFT_DSP_Panel
         If (Not CStr(ComboBox1.SelectedIndex) = allGiDevices(MainForm.CurDevInd).FFT_SampleRate) Then
             cmndSubIndex = CStr(ComboBox1.SelectedIndex)
             SendComandToTxQueue("ft,s," & cmndSubIndex)
-            SelInd = SelInd + 1
+            commandCount = commandCount + 1
         End If
 
 
         If (Not CDbl(numFFTtrigLevel.Value) = Val(allGiDevices(MainForm.CurDevInd).FFT_TriggerLevel)) Then
             cmndSubIndex = CStr(numFFTtrigLevel.Value)
             SendComandToTxQueue("ft,t," & cmndSubIndex)
-            SelInd = SelInd + 1
+            commandCount = commandCount + 1
         End If
 
 
         If (Not CDbl(numFFT_MNT.Value) = Val(allGiDevices(MainForm.CurDevInd).FFT_NoizeThresh)) Then
             cmndSubIndex = CStr(numFFT_MNT.Value)
             SendComandToTxQueue("ft,n," & cmndSubIndex)
-            SelInd = SelInd + 1
+            commandCount = commandCount + 1
         End If
 
 
@@ -109,7 +109,7 @@ Public Class FFT_DSP_Panel
         End If
         If (Not allGiDevices(MainForm.CurDevInd).FFT_DampingMode = cmndAction) Then
             SendComandToTxQueue("ft,d," & cmndAction)
-            SelInd = SelInd + 1
+            commandCount = commandCount + 1
         End If
 
 
@@ -120,17 +120,17 @@ Public Class FFT_DSP_Panel
         End If
         If (Not allGiDevices(MainForm.CurDevInd).FFT_Mode = cmndSubIndex) Then
             SendComandToTxQueue("ft,m," & cmndSubIndex)
-            SelInd = SelInd + 1
+            commandCount = commandCount + 1
         End If
 
 
         ' The bar's maximum is the number of commands queued above; when nothing changed, nothing
         ' is sent and the bar is left alone.
-        If (SelInd > 0) Then
+        If (commandCount > 0) Then
             With MainForm.ProgressBar1
                 .Visible = True
                 .Minimum = 1
-                .Maximum = SelInd
+                .Maximum = commandCount
                 .Value = 1
                 .Step = 1
             End With

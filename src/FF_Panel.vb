@@ -16,7 +16,7 @@ Public Class FF_Panel
         Return panelInstance
     End Function
 
-    Private Sub FindDirectories_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FF_Panel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.SuspendLayout()
         Me.GroupBox2.Text = "Flowing Fluid"
         Me.ExececuteMethodButton.Visible = False
@@ -86,8 +86,8 @@ Public Class FF_Panel
             If KeyAsciiCode = 13 Then
                 ' Sends only when the entry differs from the device's stored density. Val reads
                 ' the leading number, so empty text counts as 0.
-                If Val(ComPorts.allGiDevices(MainForm.CurDevInd).FD_at_STD) <> CDbl(Val(Me.txtFDatSTD.Text)) Then
-                    If (CDbl(Val(Me.txtFDatSTD.Text)) >= 0) And (CDbl(Val(Me.txtFDatSTD.Text)) < 100) Then
+                If Val(ComPorts.allGiDevices(MainForm.CurDevInd).FD_at_STD) <> Val(Me.txtFDatSTD.Text) Then
+                    If (Val(Me.txtFDatSTD.Text) >= 0) And (Val(Me.txtFDatSTD.Text) < 100) Then
                         ' The number checked is sent, not the text typed.
                         ComPorts.SendComandToTxQueue("fd" + "," + Val(Me.txtFDatSTD.Text).ToString(Globalization.CultureInfo.InvariantCulture))
                     Else

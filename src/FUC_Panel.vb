@@ -16,7 +16,7 @@ Public Class FUC_Panel
         Return panelInstance
     End Function
 
-    Private Sub FindDirectories_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FUC_Panel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.SuspendLayout()
         Me.GroupBox2.Text = "General Settings"
         Me.ExececuteMethodButton.Visible = True

@@ -29,7 +29,7 @@ Public Class FindDirectoriesPanel
         Return panelInstance
     End Function
 
-    Private Sub FindDirectories_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FindDirectoriesPanel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.SuspendLayout()
         Me.GroupBox2.Text = "Measuring Units && K-Factors"
         Me.ExececuteMethodButton.Visible = True

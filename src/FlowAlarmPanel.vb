@@ -18,7 +18,7 @@ Public Class FlowAlarmPanel
     End Function
 
     '' Runs when the panel loads
-    Private Sub FindDirectories_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FlowAlarmPanel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Me.SuspendLayout()
         Me.GroupBox2.Text = "Flow Alarm"

@@ -16,7 +16,7 @@ Public Class GasTablePanel
         Return panelInstance
     End Function
 
-    Private Sub FindDirectories_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub GasTablePanel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.SuspendLayout()
         Me.GroupBox2.Text = "Current Gas Table"
         Me.ExececuteMethodButton.Visible = True

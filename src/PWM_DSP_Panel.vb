@@ -20,7 +20,7 @@ Partial Public Class PWM_DSP_Panel
 
     End Sub
     '~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~
-    Private Sub FindDirectories_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub PWM_DSP_Panel_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
         Me.SuspendLayout()
         MyBase.GroupBox2.Text = "Signal Conditioner"
         InitializeUserControls()
@@ -54,7 +54,7 @@ Partial Public Class PWM_DSP_Panel
     '~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~~
     Private Sub ExececuteMethodButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExececuteMethodButton.Click
 
-        Dim commandsLeft As Integer = 0
+        Dim commandCount As Integer = 0
         Dim SamplN As String
         Dim TimeOut As String
         Dim SignConditMod As String
@@ -67,7 +67,7 @@ Partial Public Class PWM_DSP_Panel
             If CheckLimits(numNRF_SN.Value, numNRF_TL.Value, txtNRF_EL.Text) Then
                 SamplN = numNRF_SN.Value
                 TimeOut = numNRF_TL.Value
-                commandsLeft = commandsLeft + 1
+                commandCount = commandCount + 1
                 'Send command to the device to pass parameters
                 Call ComPorts.SendComandToTxQueue("sc,f," & SamplN & "," & TimeOut & "," & Val(txtNRF_EL.Text).ToString(Globalization.CultureInfo.InvariantCulture))
             End If
@@ -86,14 +86,14 @@ Partial Public Class PWM_DSP_Panel
         'Check Signal Conditioner mode
         If (SignConditMod <> ComPorts.allGiDevices(MainForm.CurDevInd).PWM_VortexFreqSource) Then
             Call ComPorts.SendComandToTxQueue("sc,m," & SignConditMod)
-            commandsLeft = commandsLeft + 1
+            commandCount = commandCount + 1
         End If
         'Check Flow Damping value; if differs- sendout
         If (numFlowDamp.Value <> Val(ComPorts.allGiDevices(MainForm.CurDevInd).PWM_FlowDamping)) Then
 
             TimeOut = numFlowDamp.Value
             Call ComPorts.SendComandToTxQueue("sc,d," & TimeOut)
-            commandsLeft = commandsLeft + 1
+            commandCount = commandCount + 1
         End If
         'Check Flow Linearizer value; if differs- sendout
         If (RadioButton1.Checked) Then
@@ -103,16 +103,16 @@ Partial Public Class PWM_DSP_Panel
 
         If (ComPorts.allGiDevices(MainForm.CurDevInd).PWM_FlowLinearizer <> SignConditMod) Then
             Call ComPorts.SendComandToTxQueue("sc,l," & SignConditMod)
-            commandsLeft = commandsLeft + 1
+            commandCount = commandCount + 1
 
         End If
 
         ' The bar runs from 1 to the number of commands queued, e.g. three changed settings give a
         ' range of 1 to 3. With no changes, the bar is left as it was.
-        If (commandsLeft > 0) Then
+        If (commandCount > 0) Then
             MainForm.ProgressBar1.Visible = True
             MainForm.ProgressBar1.Minimum = 1
-            MainForm.ProgressBar1.Maximum = commandsLeft
+            MainForm.ProgressBar1.Maximum = commandCount
             MainForm.ProgressBar1.Value = 1
             MainForm.ProgressBar1.Step = 1
 

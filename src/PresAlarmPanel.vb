@@ -27,7 +27,7 @@ Public Class PresAlarmPanel
     End Function
 
     ' Replacement for form load.
-    Private Sub FindDirectories_Load(sender As System.Object, e As System.EventArgs) _
+    Private Sub PresAlarmPanel_Load(sender As System.Object, e As System.EventArgs) _
         Handles MyBase.Load
 
         Me.SuspendLayout()

@@ -23,7 +23,7 @@ Public Class PulseOutput
 
     End Function
 
-    Private Sub FindDirectories_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub PulseOutput_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         SuspendLayout()
 
         GroupBox2.Text = "Pulse Output"

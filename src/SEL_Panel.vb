@@ -20,7 +20,7 @@ Public Class SEL_Panel
         Return panelInstance
     End Function
 
-    Private Sub FindDirectories_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub SEL_Panel_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Me.SuspendLayout()
 

@@ -23,7 +23,7 @@ Public Class TempAlarmPanel
     End Function
 
     '' Runs when the panel loads
-    Private Sub FindDirectories_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub TempAlarmPanel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Me.SuspendLayout()
         Me.GroupBox2.Text = "Temperature Alarm"

@@ -26,7 +26,7 @@ Public Class Total1Panel
     ''' Layout is finished before UpdateParameters runs. SetUpCompleted is set only after the device
     ''' queries are queued.
     ''' </summary>
-    Private Sub FindDirectories_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub Total1Panel_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         Me.SuspendLayout()
         Me.GroupBox2.Text = "Totalizer"
         Me.ExececuteMethodButton.Visible = True
@@ -74,9 +74,9 @@ Public Class Total1Panel
 
     End Sub
     Private Sub ExececuteMethodButton_Click(sender As Object, e As System.EventArgs) Handles ExececuteMethodButton.Click
-        Dim TVEU As String
-        Dim TVEUNew As String
-        Dim TVEUIn As String
+        Dim strModeRead As String
+        Dim strStartFlow As String
+        Dim strVolLimit As String
         Dim TotalMode As String
 
         ' Both limits are sent together when either differs from the stored device value. If the
@@ -84,13 +84,13 @@ Public Class Total1Panel
         If LimitsChanged() Then
             ' Val reads the leading number, and an empty box gives 0. The format keeps one or two
             ' decimals, so 5 is sent as "5.0" and 12.3 as "12.3".
-            TVEUNew = Val(txtAlarmHFL.Text).ToString("#0.0#", Globalization.CultureInfo.InvariantCulture)
+            strStartFlow = Val(txtAlarmHFL.Text).ToString("#0.0#", Globalization.CultureInfo.InvariantCulture)
             ' The volume limit is sent as the number compared in LimitsChanged, with no range
             ' check: an empty box sends 0.
-            TVEUIn = Val(txtAlarmLFL.Text).ToString(Globalization.CultureInfo.InvariantCulture)
-            If CheckLimits(TVEUNew) = True Then
-                SendComandToTxQueue("t,f," & TVEUNew)
-                SendComandToTxQueue("t,l," & TVEUIn)
+            strVolLimit = Val(txtAlarmLFL.Text).ToString(Globalization.CultureInfo.InvariantCulture)
+            If CheckLimits(strStartFlow) = True Then
+                SendComandToTxQueue("t,f," & strStartFlow)
+                SendComandToTxQueue("t,l," & strVolLimit)
 
             Else
                 Exit Sub
@@ -98,14 +98,14 @@ Public Class Total1Panel
         End If
         If RadioButton1.Checked = True Then
             TotalMode = "E"
-            TVEU = "R"
+            strModeRead = "R"
         Else
             TotalMode = "D"
-            TVEU = "S"
+            strModeRead = "S"
         End If
 
         '                     Check totalizer mode  
-        If Not allGiDevices(MainForm.CurDevInd).Total1Mode = TVEU Then SendComandToTxQueue("t," & TotalMode)
+        If Not allGiDevices(MainForm.CurDevInd).Total1Mode = strModeRead Then SendComandToTxQueue("t," & TotalMode)
 
     End Sub
     Private Sub ResetValuesButton_Click(sender As System.Object, e As System.EventArgs) Handles ResetValuesButton.Click
@@ -113,26 +113,26 @@ Public Class Total1Panel
         UpdateParameters()
     End Sub
     Private Function LimitsChanged() As Boolean
-        Dim TVEUNew As Double
-        Dim TVEUIn As Double
+        Dim dblStartFlow As Double
+        Dim dblVolLimit As Double
         Dim retVal As Boolean = False
 
-        TVEUNew = Val(txtAlarmHFL.Text)
-        If Not TVEUNew = allGiDevices(MainForm.CurDevInd).StartTotal1atFlow Then retVal = True
+        dblStartFlow = Val(txtAlarmHFL.Text)
+        If Not dblStartFlow = allGiDevices(MainForm.CurDevInd).StartTotal1atFlow Then retVal = True
 
-        TVEUIn = Val(txtAlarmLFL.Text)
-        If Not TVEUIn = allGiDevices(MainForm.CurDevInd).Total1VolLimit Then retVal = True
+        dblVolLimit = Val(txtAlarmLFL.Text)
+        If Not dblVolLimit = allGiDevices(MainForm.CurDevInd).Total1VolLimit Then retVal = True
 
         LimitsChanged = retVal
     End Function
 
     Private Function CheckLimits(ByVal HiLimit As String) As Boolean
-        Dim MaxTVEU As Double
+        Dim dblStartFlow As Double
         Dim retVal As Boolean = True
 
-        MaxTVEU = Val(HiLimit)
+        dblStartFlow = Val(HiLimit)
         ' Exactly 100 %FS is accepted. Only the upper bound is checked here.
-        If MaxTVEU > 100.0 Then
+        If dblStartFlow > 100.0 Then
             MessageBox.Show("Totalizer Start @ Flow Value more than 100 %FS: " & HiLimit & vbCrLf & _
                             "Please correct settings and try again!")
             retVal = False

@@ -24,7 +24,7 @@ Public Class Total2Panel
         Return panelInstance
     End Function
 
-    Private Sub FindDirectories_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub Total2Panel_Load(sender As Object, e As EventArgs) Handles Me.Load
         Me.SuspendLayout()
         GroupBox2.Text = "Totalizer #2"
         ExececuteMethodButton.Visible = True
