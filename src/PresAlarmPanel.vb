@@ -1,15 +1,7 @@
-Imports System.Collections.ObjectModel
-Imports System.IO
-
 Public Class PresAlarmPanel
     Inherits TaskPanelBase
 
     Public Shared panelInstance As PresAlarmPanel
-
-    Private searchResults As ReadOnlyCollection(Of String)
-    Private directory As String
-    Private recurse As Boolean
-    Private wildCards() As String
 
     Friend SetUpCompleted As Boolean = False
 

@@ -2,11 +2,6 @@ Public Class TempAlarmPanel
 
     Public Shared panelInstance As TempAlarmPanel
 
-    Private searchResults As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
-    Private directory As String
-    Private recurse As Boolean
-    Private wildCards() As String
-
     Friend SetUpCompleted As Boolean
 
     Public Sub New()
