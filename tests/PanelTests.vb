@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The settings jobs, each from MeterSettingsDialog on meter 0: the panel's own Load queues its
-''' reads, Line.Answer plays the meter's replies, then a changed value and
-''' ExececuteMethodButton queue the set commands.
+''' reads, Line.Answer plays the meter's replies, then a changed value and ExececuteMethodButton
+''' queue the set commands.
 ''' </summary>
 Public Class PanelTests
     Implements IDisposable
